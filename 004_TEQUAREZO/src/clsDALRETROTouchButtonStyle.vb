@@ -1,0 +1,254 @@
+Imports System.IO
+
+Imports ZalleRex
+Imports ZalleRex.GlobalKonstsVars
+Imports ZalleRex.clsFormatFarbeText
+Imports ZalleRex.clsFormatText
+Imports ZalleRex.clsFormatRasterText
+Imports ZalleRex.clsFormatFarbeSimpleButton
+Imports ZalleRex.GlobalTypeDefs
+
+Public Class clsDALRETROTouchButtonStyle
+    Inherits clsDALRETROBaseTouchbuttonStyle
+
+    Public Sub New()
+        myFormatText.Fontsize = 12
+    End Sub
+
+
+    ''' <summary>
+    ''' Previewsize is ByRef. For ohne_LibButton and TextOnlyDALRETROButton it is grown to fit the text,
+    ''' and the caller gets the new size. Sizing and text follow the stored myDarstellung, while
+    ''' fill and border follow the Darstellung argument.
+    ''' </summary>
+    Public Overrides Function Preview(ByRef Previewsize As Size, ByVal Text As String, ByVal State As clsDALRETROBaseTouchbuttonStyle.eButtonState, ByVal Darstellung As ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung) As System.Drawing.Bitmap
+        Dim vorder As Color
+        Dim PreviewBild As Bitmap
+        Dim sz As New Size()
+        myFormatRasterText.Parent = Me
+        sz = myFormatRasterText.GetTextsize(Text)
+
+        Select Case myDarstellung
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ohne_LibButton, ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.TextOnlyDALRETROButton
+                If sz.Width > Previewsize.Width Then Previewsize.Width = sz.Width
+                If sz.Height > Previewsize.Height Then Previewsize.Height = sz.Height
+        End Select
+        PreviewBild = New Bitmap(Previewsize.Width, Previewsize.Height)
+
+        ' The device hardware must be a clsDeviceBaseDALRETROSystem, otherwise the cast throws before
+        ' anything is drawn.
+        With CType(CType(Geraet, clsGeraet).Hardware, clsDeviceBaseDALRETROSystem)
+            PreviewBild.SetResolution(.DPI_X, .DPI_Y)
+        End With
+        Dim Gr As Drawing.Graphics = Drawing.Graphics.FromImage(PreviewBild)
+
+        ' Reset on every call; only a PNG style image sets it again.
+        myUseSeitenhintergrund = False
+        Select Case Darstellung
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ohne_LibButton, ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ImageMHIVirtButton
+
+                Dim MyBrush As Drawing.Brush
+                Select Case State
+                    Case eButtonState.UP
+                        vorder = myFarbeSimpleButton.Vordergrund
+                    Case eButtonState.DOWN
+                        vorder = myFarbeSimpleButton.Invertierung
+                    Case eButtonState.Active
+                        vorder = myFarbeSimpleButton.Invertierung
+                End Select
+                ' Compared by ARGB value because Color equality also compares the colour name, so
+                ' a colour with the same value as Color.Transparent but made another way would not
+                ' match.
+                If vorder.ToArgb = Color.Transparent.ToArgb Then
+                    MyBrush = New SolidBrush(GlobalKonstsVars.Farbe_transparent)
+                    Gr.FillRectangle(MyBrush, 0, 0, Previewsize.Width, Previewsize.Height)
+                    ' The hatch keeps transparent areas visible in the preview.
+                    If SymbolischeTransparenz Then
+                        MyBrush = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.WideDownwardDiagonal, Color.LightBlue, Color.Transparent)
+                        Gr.FillRectangle(MyBrush, 0, 0, Previewsize.Width, Previewsize.Height)
+                    End If
+                Else
+                    MyBrush = New SolidBrush(vorder)
+                    Gr.FillRectangle(MyBrush, 0, 0, Previewsize.Width, Previewsize.Height)
+                End If
+                MyBrush.Dispose()
+            Case eTouchButtonDarstellung.TextOnlyDALRETROButton
+                Dim MyBrush As SolidBrush
+                Select Case State
+                    Case eButtonState.UP
+                        vorder = Color.DarkGray
+                    Case eButtonState.DOWN
+                        vorder = Color.Gray
+                    Case eButtonState.Active
+                        vorder = Color.Gray
+                End Select
+                MyBrush = New SolidBrush(vorder)
+                Gr.FillRectangle(MyBrush, 0, 0, Previewsize.Width, Previewsize.Height)
+                MyBrush.Dispose()
+            Case eTouchButtonDarstellung.ButtonWithStyle
+                ' *********************************************************************************
+                ' Button mit Styleimage einrichten
+                ' *********************************************************************************
+
+                myFarbe.Hintergrund = Color.Transparent
+                ' The style image supplies the background, so these background colours are set
+                ' transparent on every preview of this kind.
+                myFarbePressed.Hintergrund = Color.Transparent
+                Dim Seite As clsSeite = Nothing
+
+                ' If there is no page parent, or on any other failure, the fill is skipped and the
+                ' bitmap stays transparent.
+                Try
+                    Seite = GetToplevelParent("clsSeite")
+
+                    Dim hbr As New SolidBrush(Seite.Hintergrundfarbe)
+
+                    Gr.FillRectangle(hbr, 0, 0, Previewsize.Width, Previewsize.Height)
+                    hbr.Dispose()
+                Catch ex As Exception
+
+                End Try
+                If SymbolischeTransparenz Then
+                    Dim hbr As New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.WideDownwardDiagonal, Color.LightBlue, Color.Transparent)
+
+                    Gr.FillRectangle(hbr, 0, 0, Previewsize.Width, Previewsize.Height)
+                    hbr.Dispose()
+                End If
+
+                Dim BildPfad As String = ""
+                Dim ButtonBackBitmap As Bitmap
+                Select Case State
+                    Case eButtonState.UP
+                        BildPfad = KonfigLokal.DatenBasisPfad & "\Styles\" & ButtonStyle & "\Button_up"
+                    Case eButtonState.DOWN
+                        BildPfad = KonfigLokal.DatenBasisPfad & "\Styles\" & ButtonStyle & "\Button_down"
+                    Case eButtonState.Active
+                        BildPfad = KonfigLokal.DatenBasisPfad & "\Styles\" & ButtonStyle & "\Button_active"
+                End Select
+                Try
+                    ' Copies the part of the page background image that lies under the button's
+                    ' bounds to the bitmap origin. If the page lookup failed, Seite is Nothing and
+                    ' this throws into the empty Catch, so the step is skipped.
+                    Dim r0 As RectangleF = CType(Parent.begrenzung.Bounds, Rectangle)
+                    Gr.DrawImage(Seite.HintergrundbildPreview, 0, 0, r0, GraphicsUnit.Pixel)
+                Catch ex As Exception
+                End Try
+
+                ' PNG is preferred over BMP, and only a PNG sets myUseSeitenhintergrund. Without
+                ' either file, notfound.bmp from the application folder is loaded. If that is
+                ' missing too, the Bitmap constructor throws and nothing here catches it.
+                If System.IO.File.Exists(BildPfad & ".PNG") Then
+                    ButtonBackBitmap = New Bitmap(BildPfad & ".PNG")
+                    myUseSeitenhintergrund = True
+                ElseIf System.IO.File.Exists(BildPfad & ".bmp") Then
+                    ButtonBackBitmap = New Bitmap(BildPfad & ".bmp")
+                Else
+                    ButtonBackBitmap = New Bitmap(KonfigLokal.Anwendungsverzeichnis & "\notfound.bmp")
+                End If
+                Gr.DrawImage(CreateStyleButton(ButtonBackBitmap, Previewsize), 0, 0)
+                ButtonBackBitmap.Dispose()
+
+        End Select
+
+        ' Text is drawn after the background and before the border, so the border paints over the
+        ' text edges.
+        Select Case myDarstellung
+            Case eTouchButtonDarstellung.TextOnlyDALRETROButton
+                myFormatRasterText.updateLook(Gr, Text, myFarbe.Text, 5)
+            Case eTouchButtonDarstellung.ButtonWithStyle
+                Select Case State
+                    Case eButtonState.UP
+                        myFormatText.updateLook(Gr, Text, myFarbe.Text, 0)
+                    Case eButtonState.DOWN
+                        myFormatText.updateLook(Gr, Text, myFarbePressed.Text, 0)
+                    Case eButtonState.Active
+                        myFormatText.updateLook(Gr, Text, myFarbePressed.Text, 0)
+                End Select
+            Case Else
+                myFormatRasterText.Parent = Me
+                myFormatRasterText.updateLook(Gr, Text, myFarbeSimpleButton.Text, myRahmen)
+        End Select
+
+        ' Jetzt den Rahmen noch übertünchen!!
+        Select Case Darstellung
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ohne_LibButton
+                If myRahmen > 0 Then
+                    ' The pen is centred on the outline, and the right and bottom edges lie at
+                    ' Width and Height, so only half the pen falls inside the bitmap. With
+                    ' myRahmen = 1 the pen is 2 wide and 1 pixel of border shows.
+                    Gr.DrawRectangle(New System.Drawing.Pen(myFarbeSimpleButton.Rahmen, 2 * myRahmen), 0, 0, Previewsize.Width, Previewsize.Height)
+                End If
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.TextOnlyDALRETROButton
+                If State = eButtonState.UP Then
+                    ' Raised for UP, sunken for DOWN and Active.
+                    System.Windows.Forms.ControlPaint.DrawBorder3D(Gr, 0, 0, Previewsize.Width, Previewsize.Height, Windows.Forms.Border3DStyle.Raised)
+                Else
+                    System.Windows.Forms.ControlPaint.DrawBorder3D(Gr, 0, 0, Previewsize.Width, Previewsize.Height, Windows.Forms.Border3DStyle.Sunken)
+                End If
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ImageMHIVirtButton
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ButtonWithStyle
+        End Select
+        Return PreviewBild
+    End Function
+
+    Public Overrides Function clone() As Object
+        Dim me2 As New clsDALRETROTouchButtonStyle
+        ' MemberwiseClone copies references only. The format objects are cloned afterwards so the
+        ' copy does not share colour and text formats with the original.
+        me2 = MemberwiseClone()
+        With me2
+            .ButtonFarbe = CType(CType(myFarbe, clsFormatFarbe).Clone(), clsFormatFarbeText)
+            .ButtonFarbePressed = CType(CType(myFarbePressed, clsFormatFarbe).Clone(), clsFormatFarbeText)
+            .ButtonFarbeSimple = CType(CType(myFarbeSimpleButton, clsFormatFarbe).Clone(), clsFormatFarbeSimpleButton)
+            .TextFormat = CType(myFormatText.Clone(), clsFormatText)
+            .TextFormatRaster = CType(myFormatRasterText.Clone(), clsFormatRasterText)
+        End With
+        Return me2
+    End Function
+
+
+    ''' <summary>
+    ''' Rebuilds the list of editable property names for the current Darstellung and also forces
+    ''' values. The border is capped at 1, set to exactly 1, or set to 0, and all simple colours
+    ''' become transparent for ImageMHIVirtButton. With no Geraet the list is left unchanged.
+    ''' </summary>
+    Public Overrides Sub FillVisiblePropsListe()
+
+        ' Same list object as myVisibleProps, so Clear empties the field itself.
+        Dim MeineProps As ArrayList = myVisibleProps
+
+
+        If Geraet Is Nothing Then Exit Sub
+
+        MeineProps.Clear()
+        Select Case myDarstellung
+            Case eTouchButtonDarstellung.ohne_LibButton
+                If myRahmen > 1 Then myRahmen = 1
+                CType(myFarbeSimpleButton, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.SimpleColor
+                MeineProps.Add("ButtonFarbeSimple")
+                MeineProps.Add("TextFormatRaster")
+            Case eTouchButtonDarstellung.TextOnlyDALRETROButton
+                myRahmen = 1
+                MeineProps.Add("TextFormatRaster")
+                MeineProps.Add("ButtonFarbe")
+                CType(myFarbe, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
+            Case eTouchButtonDarstellung.ButtonWithStyle
+                MeineProps.Add("TextFormat")
+                MeineProps.Add("ButtonStyle")
+                MeineProps.Add("ButtonFarbe")
+                MeineProps.Add("ButtonFarbePressed")
+                CType(myFarbe, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
+                CType(myFarbePressed, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
+            Case eTouchButtonDarstellung.ImageMHIVirtButton
+                ' Listet die Properties auf, das Rahmenattribut ist transparent!!!!
+                MeineProps.Add("TextFormatRaster")
+                MeineProps.Add("ButtonFarbeSimple")
+                myRahmen = 0
+                CType(myFarbeSimpleButton, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
+                myFarbeSimpleButton.Hintergrund = Color.Transparent
+                CType(myFarbeSimpleButton, clsFormatFarbe).Vordergrund = Color.Transparent
+                myFarbeSimpleButton.Invertierung = Color.Transparent
+        End Select
+    End Sub
+
+End Class

@@ -1,0 +1,54 @@
+Imports System.Xml.Serialization
+Imports ZalleRex
+
+Public Class clsDeviceSMSMC35
+  Inherits clsDeviceBaseSMSMC35
+	''' <summary>
+	''' Defaults are port 1, 19200 baud, no handshake and no data source. Multiple instances of this
+	''' device are not allowed.
+	''' </summary>
+	Public Sub New()
+    MyBase.New()
+    myBefehlsart = New clsBefehlsartSMS
+    myDatenquelle = Nothing
+    myComSettings = New clsComSettings(1, "19200", System.IO.Ports.Handshake.None)
+    Devicetyp = clsDevicelist.eDevicetype.SMSMC35
+		AllowMultiple = False
+  End Sub ' New()
+
+#Region "Funktionen, um Device in device.Items zu handhaben"
+	''' <summary>
+	''' Builds five labelled steps, each made of a text line and a macro carrying one AT batch
+	''' between asterisks. The Y positions step down by 10, from 230 to 190, so the steps are listed
+	''' top to bottom in the order they are built.
+	''' </summary>
+	Public Overrides Function CreateProjectStartSequence(ByRef Parameter As Object) As Object
+    Dim SMS_Init As String = ""
+    Dim SMS_MakroStart As String = ""
+    SMS_Init = "at" & Chr(13) & "p5" & Chr(13) & "at+cfun=1,1" & Chr(13) & "p5" & Chr(13) & "P5" & Chr(13)
+    SMS_MakroStart &= Chr(27) & "GP0,230;" & Chr(27) & "GTReset SMS-Modul" & Chr(4)
+    SMS_MakroStart &= Chr(27) & "GP160,230;" & Chr(27) & "VM0,,,,10,,,,*" & SMS_Init & "*"
+
+    SMS_Init = "at" & Chr(13) & "p5" & Chr(13) & "atE0" & Chr(13) & "p5" & Chr(13)
+    SMS_MakroStart &= Chr(27) & "GP0,220;" & Chr(27) & "GTStart SMS-Init" & Chr(4)
+    SMS_MakroStart &= Chr(27) & "GP160,220;" & Chr(27) & "VM0,,,,10,,,,*" & SMS_Init & "*"
+
+    ' The PIN is inserted as stored, without any check.
+    SMS_Init = "at+cpin=" & mySMSPIN & Chr(13)
+    SMS_Init &= "p15" & Chr(13)
+    SMS_MakroStart &= Chr(27) & "GP0,210;" & Chr(27) & "GTEinloggen...." & Chr(4)
+    SMS_MakroStart &= Chr(27) & "GP160,210;" & Chr(27) & "VM0,,,,10,,,,*" & SMS_Init & "*"
+
+    SMS_Init = "at+" & "cmgf=1" & Chr(13) & "p5" & Chr(13)
+    SMS_MakroStart &= Chr(27) & "GP0,200;" & Chr(27) & "GTKonfiguration" & Chr(4)
+    SMS_MakroStart &= Chr(27) & "GP160,200;" & Chr(27) & "VM0,,,,10,,,,*" & SMS_Init & "*"
+
+    SMS_Init = "at" & Chr(13) & "p5" & Chr(13) & "P5" & Chr(13)
+    SMS_MakroStart &= Chr(27) & "GP0,190;" & Chr(27) & "GTMoment bitte ..." & Chr(4)
+    SMS_MakroStart &= Chr(27) & "GP160,190;" & Chr(27) & "VM0,,,,10,,,,*" & SMS_Init & "*"
+
+    Return SMS_MakroStart
+  End Function ' CreateProjectStartSequence
+#End Region
+
+End Class ' clsDeviceSMSMC35

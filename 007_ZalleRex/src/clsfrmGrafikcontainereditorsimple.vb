@@ -1,0 +1,6 @@
+''' <summary>
+''' The designer part docks one container edit control across the form.
+''' </summary>
+Public Class clsfrmGrafikcontainereditorsimple
+
+End Class
