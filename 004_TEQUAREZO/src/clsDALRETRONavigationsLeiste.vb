@@ -22,7 +22,7 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
     End Set
   End Property
 
-  <UserLevel(UserLevelAttribute.eUserLevel.grundeinstellung)> _
+  <UserLevel(UserLevelAttribute.eUserLevel.advanced)> _
   Public Shadows Property Buttonliste() As clsTEObjektliste
     Get
       Return myButtonliste
@@ -140,7 +140,7 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
         Dim aktButton As clsDALRETRONavigationsbutton = CType(myButtonliste(buttonindex), clsDALRETRONavigationsbutton)
         With aktButton
           .Parent = Me
-          .QuelleButtondarstellung = eDALRETROQuelleButtonDarstellung.selber
+          .QuelleButtondarstellung = eDALRETROQuelleButtonDarstellung.individuell
           Dim status As clsDALRETROBaseTouchbutton.eButtonState = clsDALRETROBaseTouchbutton.eButtonState.inactive
           ' With "(auto)", the button whose target page matches the parent's name, ignoring case,
           ' is drawn active.
@@ -183,7 +183,7 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
     For Each aktButton In myButtonliste
       With aktButton
         .Parent = Me
-        .QuelleButtondarstellung = eDALRETROQuelleButtonDarstellung.selber
+        .QuelleButtondarstellung = eDALRETROQuelleButtonDarstellung.individuell
         ' Each button macro is named after the bar and the target page.
         .Bezeichnung = myBezeichnung & "_" & .Zielseite
         ' The flag is reset first so an earlier active state does not carry over.

@@ -221,8 +221,8 @@
 
 
             Select Case lBereich.Anzeigeart
-                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.numerisch, _
-                ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.numerisch_Exp
+                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl, _
+                ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl
                     lStr &= CreateNumerischesControl(lBereich, Geraet)
                     'seit 20.10.2009
                     'Einheit als T-Textbereich darstellen. 
@@ -248,13 +248,13 @@
                     lStr &= CreateBargraphControl(lBereich, Geraet)
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zeit
                     lStr &= CreateDatumUhrzeitControl(lBereich, Geraet)
-                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.TextTabelle
+                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Textauswahltabelle
                     lStr &= CreateTextLookupControl(lBereich, Geraet)
-                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.TextTabelle_Extron
+                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Textauswahltabelle
                     lStr &= CreateTextLookupExtronControl(lBereich, Geraet)
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Bild
                     lStr &= CreateSymbolControl(lBereich, Geraet)
-                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.invisible
+                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Nicht_Angezeigt
                     ' An invisible area draws nothing, so the next area's VO must not reuse a
                     ' background from it.
                     lControlOption = lControlOption And (Not eGALDEVIKControlOptions.UsePreviousBackground)
@@ -265,7 +265,7 @@
             ' area is built with interval 0 and myAutoUpdate False, so its request time is 0 and
             ' its request string gets the "$" prefix. Invisible areas do not trigger this switch.
             Select Case lBereich.Anzeigeart
-                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.invisible
+                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Nicht_Angezeigt
                     'do nothing
                 Case Else
                     'disable autoupdate- feature

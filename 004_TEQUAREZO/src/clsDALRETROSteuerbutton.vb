@@ -127,7 +127,7 @@ Public Class clsDALRETROSteuerbutton
 
     Public Overrides Function validate(ByRef aktlog As ZalleRex.clsLog) As GlobalKonstsVars.eValidateResult
         Dim anz As Integer
-        Dim myValidateRslt As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.valid
+        Dim myValidateRslt As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.OK
 
         myValidateRslt = MyBase.validate(aktlog)
 
@@ -139,7 +139,7 @@ Public Class clsDALRETROSteuerbutton
         ' A button with no commands at all is only a warning, not an error.
         If anz = 0 Then
             myLog.log("M_1041", ZalleRex.clsLog.eLogEintragsTyp.warningMsg, Me)
-            myValidateRslt = myValidateRslt Or GlobalKonstsVars.eValidateResult.warnings
+            myValidateRslt = myValidateRslt Or GlobalKonstsVars.eValidateResult.Warnung
         End If
 
 

@@ -50,7 +50,7 @@ Public Class clsDALRETROText
     Private myVariableNr As Integer = 5
     Private myTextquelle As eTextQuelle = eTextQuelle.direkt
 
-    <BE_Attribute.UserLevel(UserLevelAttribute.eUserLevel.Service), Category("Allgemein"), Description("ObjektID im Terminal")> _
+    <BE_Attribute.UserLevel(UserLevelAttribute.eUserLevel.advanced), Category("Allgemein"), Description("ObjektID im Terminal")> _
     Public Overrides Property TerminalID() As Integer
         Get
             Return myTerminalID
@@ -278,7 +278,7 @@ Public Class clsDALRETROText
                 .ObjSetBounds(New Rectangle(myBegrenzung.Bounds.Left, myBegrenzung.Bounds.Top, aktBild.Width, aktBild.Height), MetaDraw.CoordType.mdPixel)
                 myBegrenzung.Hoehe = aktBild.Height
                 myBegrenzung.Breite = aktBild.Width
-                myStatus = eStatus.simuliert
+                myStatus = eStatus.ischanged
                 .BackColor = Farbe_transparent
                 .BackStyle = MetaDraw.BackStyle.mdTransparent
                 myMDrawID = .Current
@@ -406,7 +406,7 @@ Public Class clsDALRETROText
                 ' Users above keineSpeziellen also get a quantized copy written into the
                 ' device's temp folder. Its name is built from the bitmap number and
                 ' Bezeichnung.
-                If aktUserlevel > UserLevelAttribute.eUserLevel.keineSpeziellen Then
+                If aktUserlevel > UserLevelAttribute.eUserLevel.user Then
                     Dim tempTBbitmap2 As Bitmap = q.Quantize(aktpic)
                     tempTBbitmap2.Save(Geraet.basispfad & "\temp\" & aktBildNr & "_" & myBezeichnung & "_q.bmp", Imaging.ImageFormat.Bmp)
                 End If

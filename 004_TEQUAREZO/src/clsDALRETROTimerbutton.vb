@@ -74,7 +74,7 @@ Imports ZalleRex
         'Check anzuzeigender Timer
         If myanzuzeigendeTimer.Count <> 1 Then
             myLog.log("M_1071", clsLog.eLogEintragsTyp.Fehler, Me)
-            aktvalidate = aktvalidate Or GlobalKonstsVars.eValidateResult.nOK
+            aktvalidate = aktvalidate Or GlobalKonstsVars.eValidateResult.Fehler
         End If
 
         ' This is kept apart from the count rule so that with two or more names the first one is
@@ -84,13 +84,13 @@ Imports ZalleRex
             Dim aktTimer As clsDALRETROTimer
             aktTimer = aktGALDEVIK.Timer.Find(CStr(myanzuzeigendeTimer.Item(0)))
 
-            If aktTimer Is Nothing Then myLog.log("Timer not found", clsLog.eLogEintragsTyp.Fehler, Me) : aktvalidate = aktvalidate Or GlobalKonstsVars.eValidateResult.nOK
+            If aktTimer Is Nothing Then myLog.log("Timer not found", clsLog.eLogEintragsTyp.Fehler, Me) : aktvalidate = aktvalidate Or GlobalKonstsVars.eValidateResult.Fehler
         End If
 
         ' This fails when the parent's parent has no timers at all, whichever timer is chosen.
         If myParent.parent.timer.count = 0 Then
             myLog.log("M_1048", clsLog.eLogEintragsTyp.Fehler, Me)
-            aktvalidate = aktvalidate Or GlobalKonstsVars.eValidateResult.nOK
+            aktvalidate = aktvalidate Or GlobalKonstsVars.eValidateResult.Fehler
         End If
         Return aktvalidate
     End Function

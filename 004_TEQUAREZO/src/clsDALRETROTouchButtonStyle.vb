@@ -29,7 +29,7 @@ Public Class clsDALRETROTouchButtonStyle
         sz = myFormatRasterText.GetTextsize(Text)
 
         Select Case myDarstellung
-            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ohne_LibButton, ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.TextOnlyDALRETROButton
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfache_Raster, ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfachesRaster_mini
                 If sz.Width > Previewsize.Width Then Previewsize.Width = sz.Width
                 If sz.Height > Previewsize.Height Then Previewsize.Height = sz.Height
         End Select
@@ -45,7 +45,7 @@ Public Class clsDALRETROTouchButtonStyle
         ' Reset on every call; only a PNG style image sets it again.
         myUseSeitenhintergrund = False
         Select Case Darstellung
-            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ohne_LibButton, ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ImageMHIVirtButton
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfache_Raster, ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfaches_Bloecke
 
                 Dim MyBrush As Drawing.Brush
                 Select Case State
@@ -72,7 +72,7 @@ Public Class clsDALRETROTouchButtonStyle
                     Gr.FillRectangle(MyBrush, 0, 0, Previewsize.Width, Previewsize.Height)
                 End If
                 MyBrush.Dispose()
-            Case eTouchButtonDarstellung.TextOnlyDALRETROButton
+            Case eTouchButtonDarstellung.einfachesRaster_mini
                 Dim MyBrush As SolidBrush
                 Select Case State
                     Case eButtonState.UP
@@ -85,7 +85,7 @@ Public Class clsDALRETROTouchButtonStyle
                 MyBrush = New SolidBrush(vorder)
                 Gr.FillRectangle(MyBrush, 0, 0, Previewsize.Width, Previewsize.Height)
                 MyBrush.Dispose()
-            Case eTouchButtonDarstellung.ButtonWithStyle
+            Case eTouchButtonDarstellung.grafiktasten
                 ' *********************************************************************************
                 ' Button mit Styleimage einrichten
                 ' *********************************************************************************
@@ -153,9 +153,9 @@ Public Class clsDALRETROTouchButtonStyle
         ' Text is drawn after the background and before the border, so the border paints over the
         ' text edges.
         Select Case myDarstellung
-            Case eTouchButtonDarstellung.TextOnlyDALRETROButton
+            Case eTouchButtonDarstellung.einfachesRaster_mini
                 myFormatRasterText.updateLook(Gr, Text, myFarbe.Text, 5)
-            Case eTouchButtonDarstellung.ButtonWithStyle
+            Case eTouchButtonDarstellung.grafiktasten
                 Select Case State
                     Case eButtonState.UP
                         myFormatText.updateLook(Gr, Text, myFarbe.Text, 0)
@@ -171,22 +171,22 @@ Public Class clsDALRETROTouchButtonStyle
 
         ' Jetzt den Rahmen noch übertünchen!!
         Select Case Darstellung
-            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ohne_LibButton
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfache_Raster
                 If myRahmen > 0 Then
                     ' The pen is centred on the outline, and the right and bottom edges lie at
                     ' Width and Height, so only half the pen falls inside the bitmap. With
                     ' myRahmen = 1 the pen is 2 wide and 1 pixel of border shows.
                     Gr.DrawRectangle(New System.Drawing.Pen(myFarbeSimpleButton.Rahmen, 2 * myRahmen), 0, 0, Previewsize.Width, Previewsize.Height)
                 End If
-            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.TextOnlyDALRETROButton
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfachesRaster_mini
                 If State = eButtonState.UP Then
                     ' Raised for UP, sunken for DOWN and Active.
                     System.Windows.Forms.ControlPaint.DrawBorder3D(Gr, 0, 0, Previewsize.Width, Previewsize.Height, Windows.Forms.Border3DStyle.Raised)
                 Else
                     System.Windows.Forms.ControlPaint.DrawBorder3D(Gr, 0, 0, Previewsize.Width, Previewsize.Height, Windows.Forms.Border3DStyle.Sunken)
                 End If
-            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ImageMHIVirtButton
-            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.ButtonWithStyle
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfaches_Bloecke
+            Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.grafiktasten
         End Select
         Return PreviewBild
     End Function
@@ -222,24 +222,24 @@ Public Class clsDALRETROTouchButtonStyle
 
         MeineProps.Clear()
         Select Case myDarstellung
-            Case eTouchButtonDarstellung.ohne_LibButton
+            Case eTouchButtonDarstellung.einfache_Raster
                 If myRahmen > 1 Then myRahmen = 1
                 CType(myFarbeSimpleButton, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.SimpleColor
                 MeineProps.Add("ButtonFarbeSimple")
                 MeineProps.Add("TextFormatRaster")
-            Case eTouchButtonDarstellung.TextOnlyDALRETROButton
+            Case eTouchButtonDarstellung.einfachesRaster_mini
                 myRahmen = 1
                 MeineProps.Add("TextFormatRaster")
                 MeineProps.Add("ButtonFarbe")
                 CType(myFarbe, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
-            Case eTouchButtonDarstellung.ButtonWithStyle
+            Case eTouchButtonDarstellung.grafiktasten
                 MeineProps.Add("TextFormat")
                 MeineProps.Add("ButtonStyle")
                 MeineProps.Add("ButtonFarbe")
                 MeineProps.Add("ButtonFarbePressed")
                 CType(myFarbe, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
                 CType(myFarbePressed, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
-            Case eTouchButtonDarstellung.ImageMHIVirtButton
+            Case eTouchButtonDarstellung.einfaches_Bloecke
                 ' Listet die Properties auf, das Rahmenattribut ist transparent!!!!
                 MeineProps.Add("TextFormatRaster")
                 MeineProps.Add("ButtonFarbeSimple")

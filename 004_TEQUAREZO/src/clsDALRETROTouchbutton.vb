@@ -86,9 +86,9 @@ Public Class clsDALRETROTouchbutton
         ObjektID += 1 ' ObjekttabIndex 0 wird im CFG nicht verwendet
 
         Select Case Me.Buttondarstellung.Darstellung
-            Case eTouchButtonDarstellung.tbeDesigner
+            Case eTouchButtonDarstellung.grafiktasten
                 Return DesignerButtontoGALDEVIKMakro(ObjektID, Geraet)
-            Case eTouchButtonDarstellung.tbeSimple, eTouchButtonDarstellung.tbeExtended, eTouchButtonDarstellung.tbeTransparent
+            Case eTouchButtonDarstellung.einfache_Raster, eTouchButtonDarstellung.einfaches_Bloecke, eTouchButtonDarstellung.Transparent
                 Return SimpleButtontoGALDEVIKMakro(ObjektID, Geraet)
             Case Else
                 Info.ShowInfo("Buttondarstellung nicht unterstützt/toGALDEVIKMacro : " & myParent.bezeichnung & "/" & myBezeichnung)
@@ -201,7 +201,7 @@ Public Class clsDALRETROTouchbutton
 
         Select Case Me.Buttondarstellung.Darstellung
 
-            Case eTouchButtonDarstellung.tbeSimple
+            Case eTouchButtonDarstellung.einfache_Raster
 
 
                 roUS = myParent.Palette.Paletteindex(CType(Buttondarstellung.ButtonFarbeSimple, clsFormatFarbeSimpleButton).Rahmen)
@@ -216,7 +216,7 @@ Public Class clsDALRETROTouchbutton
                 tmpMakro = Geraet.GALDEVIKColorAttribute.GetColorAttribut(roUS, gUS, bUS)
 
 
-            Case eTouchButtonDarstellung.tbeExtended
+            Case eTouchButtonDarstellung.einfaches_Bloecke
 
                 tmpMakro = Geraet.GALDEVIKColorAttribute.GetColorAttribut(255, 255, 255)
                 ' With a parent-supplied style this writes Rahmen = 1 into the shared object, so
@@ -230,7 +230,7 @@ Public Class clsDALRETROTouchbutton
             tmpMakro &= .XPos & "," & .YPos & "," & (.XPos + .Breite) & "," & (.YPos + .Hoehe)
         End With
 
-        If Buttondarstellung.Darstellung = eTouchButtonDarstellung.tbeTransparent Or isWhite Then
+        If Buttondarstellung.Darstellung = eTouchButtonDarstellung.Transparent Or isWhite Then
             tmpMakro &= ",3,"
         Else
             tmpMakro &= ",4,"
@@ -274,7 +274,7 @@ Public Class clsDALRETROTouchbutton
         ' ButtonFarbe.Text and the others take ButtonFarbeSimple.Text.
         If myBeschriftung <> "" Then
             Select Case Buttondarstellung.Darstellung
-                Case eTouchButtonDarstellung.tbeExtended
+                Case eTouchButtonDarstellung.einfaches_Bloecke
 
                     tmpMakro &= Geraet.GALDEVIKColorAttribute.GetColorAttribut(myParent.Palette.Paletteindex(Buttondarstellung.ButtonFarbe.Text), 255, )
 
@@ -312,7 +312,7 @@ Public Class clsDALRETROTouchbutton
             Dim lokDarstellung As clsDALRETROTouchButtonStyle
             ' With no parent this returns Nothing, and callers that dereference Buttondarstellung
             ' will throw.
-            If myQuelleButtondarstellung = eDALRETROQuelleButtonDarstellung.gqbdLoadFromParent Then
+            If myQuelleButtondarstellung = eDALRETROQuelleButtonDarstellung.Seitenstil Then
                 If Not myParent Is Nothing Then
                     lokDarstellung = myParent.Buttondarstellung
                 Else

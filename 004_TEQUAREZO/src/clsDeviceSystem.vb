@@ -22,7 +22,7 @@ Public Class clsDeviceSystem
     End Set
   End Property
 
-  <BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.Extended)> _
+  <BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.advanced)> _
   Public ReadOnly Property Displayformat() As eGALDEVIKDisplayformat
     Get
       Return myDisplayformat

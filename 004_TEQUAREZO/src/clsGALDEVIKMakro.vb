@@ -127,7 +127,7 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
 
         ' A negative ID means no macro has been chosen; this only warns.
         If myMakroTerminalID < 0 Then
-            Result = GlobalKonstsVars.eValidateResult.warning
+            Result = GlobalKonstsVars.eValidateResult.Warnung
             'Makro muß übergeben sein
             aktlog.log("M_1127", clsLog.eLogEintragsTyp.warning, Me)
         Else
@@ -151,14 +151,14 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
                             If makroID > 0 Then
                                 'Makroeinfügefehler mit Namen und TerminalID
                                 aktlog.log(dafArr, "M_1131", clsLog.eLogEintragsTyp.warning, Me)
-                                Result = GlobalKonstsVars.eValidateResult.warning
+                                Result = GlobalKonstsVars.eValidateResult.Warnung
                             Else
                                 ' When no macro with the same data exists, the macro is added
                                 ' again under its cached name and text.
                                 makro = dalretro.UserMakros.Add(myMakroName)
                                 makro.Data = myMakrotext
                                 If myMakroTerminalID <> makro.TerminalID Then
-                                    Result = GlobalKonstsVars.eValidateResult.warning
+                                    Result = GlobalKonstsVars.eValidateResult.Warnung
                                     'Makroeinfügefehler mit Namen und TerminalID
                                     aktlog.log(dafArr, "M_1131", clsLog.eLogEintragsTyp.warning, Me)
                                 End If

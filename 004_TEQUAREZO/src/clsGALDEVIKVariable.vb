@@ -446,7 +446,7 @@ Public Class clsGALDEVIKVariable
     ''' </summary>
     Public Overrides Function validate(ByRef aktlog As clsLog) As GlobalKonstsVars.eValidateResult
 
-        Dim retval As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.noerror
+        Dim retval As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.OK
 
         Select Case myAktion
             Case eVariableAktion.vergleichen

@@ -85,7 +85,7 @@ Public Class clsLCNStatusbereich
 
 
     <System.Xml.Serialization.XmlIgnore()> _
-    <BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.Experte)> _
+    <BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.advanced)> _
     Public Overrides ReadOnly Property Formatstring() As String
         Get
             ' The base field is rebuilt on every read, so the result always follows the current
@@ -243,7 +243,7 @@ Public Class clsLCNStatusbereich
 
         myAktion = New ZalleRex.clsDALRETROSteuerbefehlCollection
         myAktion.Parent = Me
-        myAktion.Tastenereignis = ZalleRex.GlobalKonstsVars.eSTBTastenereignis.Ohne_Ereignis
+        myAktion.Tastenereignis = ZalleRex.GlobalKonstsVars.eSTBTastenereignis.ohne
 
         myAnzeigeArtlist = aktAnzeigeArtlist
         ' The first entry of the list sets the initial kind. The list must not be empty, and that
@@ -265,7 +265,7 @@ Public Class clsLCNStatusbereich
 
         myAktion = New ZalleRex.clsDALRETROSteuerbefehlCollection
         myAktion.Parent = Me
-        myAktion.Tastenereignis = ZalleRex.GlobalKonstsVars.eSTBTastenereignis.Ohne_Ereignis
+        myAktion.Tastenereignis = ZalleRex.GlobalKonstsVars.eSTBTastenereignis.ohne
 
         FillVisiblePropsListe()
     End Sub
@@ -334,7 +334,7 @@ Public Class clsLCNStatusbereich
         End With
         ' Outside Package_Inaktiv every call resets these per-kind defaults, overwriting values
         ' entered earlier.
-        If Me.Status <> ZalleRex.GlobalKonstsVars.eStatus.Package_Inaktiv Then
+        If Me.Status <> ZalleRex.GlobalKonstsVars.eStatus.loading Then
             Select Case Me.myAnzeigeArt
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Nicht_Angezeigt
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog
@@ -587,7 +587,7 @@ Public Class clsLCNStatusbereich
 
         Catch ex As Exception
             ' Drawing errors are shown only above Experte level, otherwise they are dropped.
-            If ZalleRex.GlobalKonstsVars.aktUserlevel > ZalleRex.BE_Attribute.UserLevelAttribute.eUserLevel.Experte Then
+            If ZalleRex.GlobalKonstsVars.aktUserlevel > ZalleRex.BE_Attribute.UserLevelAttribute.eUserLevel.advanced Then
                 ZalleRex.GlobalKonstsVars.Info.ShowFehler(ex)
             End If
         End Try
@@ -638,7 +638,7 @@ Public Class clsLCNStatusbereich
             .myVisibleProps = CType(Me.myVisibleProps.Clone, System.Collections.ArrayList)
         End With
         ' The copy is marked as new, whatever the status of the original.
-        aktStat.Status = ZalleRex.GlobalKonstsVars.eStatus.Neu
+        aktStat.Status = ZalleRex.GlobalKonstsVars.eStatus.isnew
         Return aktStat
     End Function
 #End Region
@@ -671,7 +671,7 @@ Public Class clsLCNStatusbereich
             Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Bild
                 If Me.myBild = "" Then
                     aktlog.log("M_1064", ZalleRex.clsLog.eLogEintragsTyp.Warnung, Me) 'Bei Bild muss ein Bild angegeben werden
-                    res = res Or ZalleRex.GlobalKonstsVars.eValidateResult.nichtOK
+                    res = res Or ZalleRex.GlobalKonstsVars.eValidateResult.Fehler
                 End If
             Case Else
                 'nix
@@ -684,11 +684,11 @@ Public Class clsLCNStatusbereich
             ' remainder 2 and a warning, while 15 passes. Deltas of 1 or less skip this check.
             If Me.myUntergrenze Mod minImp <> 0 Then
                 aktlog.log(Me.myUntergrenze, "M_1120", ZalleRex.clsLog.eLogEintragsTyp.Warnung, Me)
-                res = res Or ZalleRex.GlobalKonstsVars.eValidateResult.nichtOK
+                res = res Or ZalleRex.GlobalKonstsVars.eValidateResult.Fehler
             End If
             If Me.myObergrenze Mod minImp <> 0 Then
                 aktlog.log(Me.myObergrenze, "M_1120", ZalleRex.clsLog.eLogEintragsTyp.Warnung, Me)
-                res = res Or ZalleRex.GlobalKonstsVars.eValidateResult.nichtOK
+                res = res Or ZalleRex.GlobalKonstsVars.eValidateResult.Fehler
             End If
         End If
         '*********

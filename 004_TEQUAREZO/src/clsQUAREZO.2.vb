@@ -57,16 +57,16 @@ Partial Public Class clsQUAREZO
             myLog.log("Start Generierung <" & myBezeichnung & ">", Nothing)
             myLog.log("TE Version : " & Application.ProductVersion & " / " & Lizenz.UserName, Nothing)
 
-            myTerminalStrings = New clsTerminalElementList(eTerminalElementListType.cTerminalStrings)
+            myTerminalStrings = New clsTerminalElementList(eTerminalElementListType.Strings)
             myTerminalStrings.nextTerminalID = 1100 ' IDs ab 1100
-            myUsedTerminalRasterFonts = New clsTerminalElementList(eTerminalElementListType.cTerminalRasterfonts)
+            myUsedTerminalRasterFonts = New clsTerminalElementList(eTerminalElementListType.FONTS)
             myUsedTerminalRasterFonts.nextTerminalID = 10 ' IDs für UserRasterfonts ab 10, 0,4,9 sind fix
-            myTerminalBitmaps = New clsTerminalElementList(eTerminalElementListType.cTerminalBitmaps)
+            myTerminalBitmaps = New clsTerminalElementList(eTerminalElementListType.BITMAPS)
             myTerminalMedia = New clsTerminalElementList(eTerminalElementListType.cTerminalMedia)
             myTerminalSounds = New clsTerminalElementList(eTerminalElementListType.cTerminalSounds)
-            myTerminalMakros = New clsTerminalElementList(eTerminalElementListType.cTerminalUserMakros)
+            myTerminalMakros = New clsTerminalElementList(eTerminalElementListType.MMACROS)
             myTerminalMakros.nextTerminalID = 2000 ' Ids für Mainscreens ab 2000
-            Navigationsziele = New clsTerminalElementList((eTerminalElementListType.cTerminalStrings))
+            Navigationsziele = New clsTerminalElementList((eTerminalElementListType.Strings))
 
             ' In mode all, every user macro is marked as used. In mode usedOnly the counters are
             ' cleared, so only uses counted during this run remain.
@@ -141,7 +141,7 @@ Partial Public Class clsQUAREZO
                         ctlL.Inc(L.bezeichnung)
                         L.TerminalID = ID
                         L.Parent = Me
-                        L.Status = eStatus.cGeaendert
+                        L.Status = eStatus.ischanged
                         L.Save()
                         mySeitenliste.Item(L.Bezeichnung).TerminalID = ID
                         Reloadnecessary = True
@@ -291,7 +291,7 @@ Partial Public Class clsQUAREZO
         If Not System.IO.Directory.Exists(Basispfad & "\UserFonts") Then System.IO.Directory.CreateDirectory(Basispfad & "\UserFonts")
         Dim sFile As String = ""
         Dim di As System.IO.DirectoryInfo
-        Dim Start As Divers.SubDirEintrag = SubDirs(eObjektListTyp.cFonts)
+        Dim Start As Divers.SubDirEintrag = SubDirs(eObjektListTyp.FONT)
         Dim FontDir As String = Start.SubDir
         Dim se As clsTerminalElement
         For Each se In CType(myUsedTerminalRasterFonts, ArrayList)

@@ -69,7 +69,7 @@ Partial Public Class clsQUAREZO
                 End If
 
             Case eTerminalElementListType.FONTS
-                myEntry = SubDirs.Item(eObjektListTyp.Fonts)
+                myEntry = SubDirs.Item(eObjektListTyp.FONT)
                 Zieldir = myEntry.SubDir
 
                 For Each Elem In Elementliste
@@ -450,7 +450,7 @@ Partial Public Class clsQUAREZO
         mySeite.Dateiname = IO.Path.GetFileName(myDatei)
         mySeite.Bezeichnung = System.IO.Path.GetFileNameWithoutExtension(myDatei)
         ' The page is marked unchanged so that loading alone does not count as an edit.
-        mySeite.Status = eStatus.csNotChanged
+        mySeite.Status = eStatus.issaved
         mySeite.Resumelayout()
         Return mySeite
 
@@ -756,7 +756,7 @@ Partial Public Class clsQUAREZO
                     ' with destdir only combined.
                     Result = Result And SaveFile2CF(IO.Path.Combine(srcdir, fl.Name), "\" & IO.Path.Combine(destdir, fl.Name), Nothing)
                 Catch ex As Exception
-                    If aktUserlevel = eUserLevel.col4 Then
+                    If aktUserlevel = eUserLevel.admin Then
                         Info.ShowFehler(ex)
                     End If
                     dateiOK = False

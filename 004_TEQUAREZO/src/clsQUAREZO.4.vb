@@ -99,12 +99,12 @@ Partial Public Class clsQUAREZO
                 ' step above.
                 Case 1.1F
                     styleNode = Quelle.SelectSingleNode("DALRETROStyle")
-                    myButtondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.DALRETROStyle
+                    myButtondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.grafiktasten
                     If styleNode IsNot Nothing Then
                         myButtondarstellung.ButtonStyle = styleNode.InnerText
                     End If
                     myVersion = 1.2F
-                    myStatus = ZalleRex.GlobalKonstsVars.eStatus.geaendert
+                    myStatus = ZalleRex.GlobalKonstsVars.eStatus.ischanged
                 Case Is < aktVersion
                     myVersion = aktVersion
             End Select
@@ -159,7 +159,7 @@ Partial Public Class clsQUAREZO
             If Not Directory.Exists(Me.Basispfad & "\Dateien") Then
                 Directory.CreateDirectory(Me.Basispfad & "\Dateien")
             End If
-            myButtondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.Standard
+            myButtondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfache_Raster
             ' Rows(0) needs at least one project row, as Rows(0) on the Version table does;
             ' otherwise the outer Catch reports the error.
             If Not tabelle.Rows(0).IsNull("Beschreibung") Then
@@ -201,7 +201,7 @@ Partial Public Class clsQUAREZO
                     myLog.log(exMakro.ToString, ZalleRex.clsLog.eLogEintragsTyp.Fehler, Me)
                 End Try
             Next
-            myStatus = ZalleRex.GlobalKonstsVars.eStatus.geaendert
+            myStatus = ZalleRex.GlobalKonstsVars.eStatus.ischanged
         Catch exImport As Exception
             ZalleRex.GlobalKonstsVars.Info.ShowFehler(exImport, "Fehler bei Import")
         Finally

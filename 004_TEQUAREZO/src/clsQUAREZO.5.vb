@@ -26,7 +26,7 @@ Partial Public Class clsQUAREZO
                 End If
 
                 .Parent = Me
-                .Buttondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.Blockicon
+                .Buttondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfaches_Bloecke
                 .Bezeichnung = sourceRow("Bezeichnung")
                 ' Key feedback mapping: sound only gives Ton, invert only gives Blink, both give
                 ' Ton_Blink. With neither flag, the page default is kept.
@@ -292,8 +292,8 @@ Partial Public Class clsQUAREZO
                 nav.SetNewBezeichnung()
                 myLog.log("Button umbenannt zu" & nav.Bezeichnung, clsLog.eLogEintragsTyp.Import_ok, nav)
             End If
-            nav.QuelleButtondarstellung = ZalleRex.GlobalKonstsVars.eDALRETROQuelleButtonDarstellung.Schaltflaeche
-            nav.Buttondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.Blockicon
+            nav.QuelleButtondarstellung = ZalleRex.GlobalKonstsVars.eDALRETROQuelleButtonDarstellung.individuell
+            nav.Buttondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfaches_Bloecke
             nav.Begrenzung.Bounds = Seite.MDraw.ObjGetBounds()
 
 
@@ -324,7 +324,7 @@ Partial Public Class clsQUAREZO
                 ' A framed button whose frame and fill are both transparent is shown as Vollfarbe.
                 ' Without a frame, frame and fill are forced transparent.
                 If Objektdaten("Forecolorindex") = 255 And Objektdaten("Backcolorindex") = 255 Then
-                    nav.Buttondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.Vollfarbe
+                    nav.Buttondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfaches_Bloecke
                 Else
                     nav.Buttondarstellung.Rahmen = 1
                 End If

@@ -167,9 +167,9 @@ Partial Public Class clsQUAREZO
                 myButton.SetNewBezeichnung()
                 Call myLog.log("Button umbenannt zu" & myButton.Bezeichnung, clsLog.eLogEintragsTyp.Trace, myButton)
             End If
-            myButton.QuelleButtondarstellung = GlobalKonstsVars.eDALRETROQuelleButtonDarstellung.explizit
+            myButton.QuelleButtondarstellung = GlobalKonstsVars.eDALRETROQuelleButtonDarstellung.individuell
 
-            myButton.Buttondarstellung.Darstellung = GlobalKonstsVars.eTouchButtonDarstellung.rechteck
+            myButton.Buttondarstellung.Darstellung = GlobalKonstsVars.eTouchButtonDarstellung.einfache_Raster
             myButton.Begrenzung.Bounds = .MDraw.ObjGetBounds
 
             ' Colour indices point into Seite.Palette, and 255 means transparent. Forecolorindex
@@ -278,9 +278,9 @@ Partial Public Class clsQUAREZO
             End If
 
 
-            myButton.QuelleButtondarstellung = GlobalKonstsVars.eDALRETROQuelleButtonDarstellung.explizit
+            myButton.QuelleButtondarstellung = GlobalKonstsVars.eDALRETROQuelleButtonDarstellung.individuell
 
-            myButton.Buttondarstellung.Darstellung = GlobalKonstsVars.eTouchButtonDarstellung.rechteck
+            myButton.Buttondarstellung.Darstellung = GlobalKonstsVars.eTouchButtonDarstellung.einfache_Raster
             myButton.Begrenzung.Bounds = .MDraw.ObjGetBounds
 
             If Objektdaten("Forecolorindex") = 255 Then

@@ -90,14 +90,14 @@ Partial Public Class clsQUAREZO
             sta.AnzeigeQuelle = quelle
 
             statusbereich = New clsLCNStatusbereich
-            statusbereich.Status = ZalleRex.GlobalKonstsVars.eStatus.Neu
+            statusbereich.Status = ZalleRex.GlobalKonstsVars.eStatus.isnew
             statusbereich.Parent = sta
 
             ' Format is read again here to build the ranges. Format 6 therefore gets both the
             ' system source above and a time range below.
             If CInt(.Item("Format")) = 0 Then 'Zahlenanzeige
 
-                statusbereich.Anzeigeart = ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahlenanzeige
+                statusbereich.Anzeigeart = ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl
                 ' Anzeigestellen is Laenge plus KommaPos, and the decimals are KommaPos negated.
                 ' For example, Laenge 5 and KommaPos -2 give 3 display places with 2 decimals.
                 statusbereich.Anzeigestellen = .Item("Laenge") + .Item("kommapos")
@@ -129,7 +129,7 @@ Partial Public Class clsQUAREZO
 
             ElseIf CInt(.Item("Format")) = 1 Then 'zweizustandsanzeige
 
-                statusbereich.Anzeigeart = ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zweizustandsanzeige
+                statusbereich.Anzeigeart = ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zustand
 
 
                 statusbereich.Format = ImportTE2Textformat(.Item("Objekt_ID"), con)
@@ -167,7 +167,7 @@ Partial Public Class clsQUAREZO
 
 
             ElseIf CInt(.Item("Format")) = 2 Then 'balkenanzeige
-                statusbereich.Anzeigeart = ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Balkenanzeige
+                statusbereich.Anzeigeart = ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Bargraph
 
                 ' The bar's own Min and Max are kept separate from Untergrenze and Obergrenze,
                 ' which set the value range this entry applies to.
@@ -299,7 +299,7 @@ Partial Public Class clsQUAREZO
 
             ElseIf CInt(.Item("Format")) = 5 Then 'Bitmapanzeige
                 statusbereich = New clsLCNStatusbereich
-                statusbereich.Anzeigeart = ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Bildanzeige
+                statusbereich.Anzeigeart = ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Bild
 
                 If Objektdaten("Forecolorindex") = 255 Then
                     statusbereich.Farbe.Text = Color.Transparent

@@ -308,7 +308,7 @@ Public Class clsDALRETROBild
 #End Region
 
     <TypeConverter(GetType(ZalleRex.clsTC_Custom))> _
-    <Category("Format"), BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.Element)> _
+    <Category("Format"), BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.advanced)> _
     Public Overrides Property Bildformat() As clsFormatImage
         Get
             Return myFormatImage
@@ -396,7 +396,7 @@ Public Class clsDALRETROBild
 
         ' Above service level, the quantized image is also written to basispfad\temp as
         ' "<id>_<Bezeichnung>_q.bmp".
-        If aktUserlevel > eUserLevel.Service Then
+        If aktUserlevel > eUserLevel.advanced Then
             'Debug
             Dim dbmp As System.Drawing.Bitmap = PaletteQuantize.Quantize(bmp)
             dbmp.Save(Geraet.basispfad & "\temp\" & curID & "_" & myBezeichnung & "_q.bmp", System.Drawing.Imaging.ImageFormat.Bmp)
@@ -473,7 +473,7 @@ Public Class clsDALRETRONavigationsbutton
 
 
     Public Overrides Function validate(ByRef aktlog As clsLog) As GlobalKonstsVars.eValidateResult
-        Validate = eValidateResult.kein_Fehler
+        Validate = eValidateResult.OK
         Validate = MyBase.validate(aktlog)
         ' The base result and the page change result are combined with Or, so a result from either
         ' one is kept.

@@ -45,7 +45,7 @@ Partial Public Class clsQUAREZO
     <XmlIgnore()> Public GALDEVIKColorAttribute As clsQUAREZO.clsGALDEVIKColorAttribute
     <XmlIgnore()> Public Reloadnecessary As Boolean = False
 
-    <XmlIgnore(), BE_Attribute.UserLevel((BE_Attribute.UserLevelAttribute.eUserLevel.Entwicklungsmodus))> Public Shadows ReadOnly Property Hardware() As clsDeviceSystem
+    <XmlIgnore(), BE_Attribute.UserLevel((BE_Attribute.UserLevelAttribute.eUserLevel.admin))> Public Shadows ReadOnly Property Hardware() As clsDeviceSystem
         Get
             ' CType throws if the base hardware is not a clsDeviceSystem.
             Return CType(MyBase.Hardware, clsDeviceSystem)
@@ -97,7 +97,7 @@ Partial Public Class clsQUAREZO
         myCreateOptions = New clsCreateOptions
 
         myUserMakros = New clsTerminalElementList
-        myUserMakros.EntryType = GlobalKonstsVars.eTerminalElementListType.UserMakro
+        myUserMakros.EntryType = GlobalKonstsVars.eTerminalElementListType.MMACROS
         ' User macros are numbered from 5000, above the starts of page macros (1100) and
         ' control macros (2000).
         myUserMakros.nextTerminalID = STARTUSERMAKROS
@@ -111,14 +111,14 @@ Partial Public Class clsQUAREZO
         MyBase.SetSubDirs()
 
         SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Bilder, New ZalleRex.Divers.SubDirEintrag("Bilder"))
-        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Icons, New ZalleRex.Divers.SubDirEintrag("Icons"))
+        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Icon, New ZalleRex.Divers.SubDirEintrag("Icons"))
 
         SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.vorlagentemplates, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad))
         SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Animgrafiken, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad))
         SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Scrollbargrafiken, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad))
         SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Timergrafik, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad))
 
-        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.RasterFonts, New ZalleRex.Divers.SubDirEintrag(KonfigLokal.FontBasisPfad & "\" & myObjekttyp, False))
+        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.FONT, New ZalleRex.Divers.SubDirEintrag(KonfigLokal.FontBasisPfad & "\" & myObjekttyp, False))
     End Sub
 
     Private myUsedTerminalRasterFonts As clsTerminalElementList
@@ -145,7 +145,7 @@ Partial Public Class clsQUAREZO
             ' A list assigned from outside is forced to the UserMakro entry type. Its
             ' nextTerminalID is left as it is, so only the constructor's list starts numbering
             ' at STARTUSERMAKROS.
-            myUserMakros.EntryType = GlobalKonstsVars.eTerminalElementListType.UserMakro
+            myUserMakros.EntryType = GlobalKonstsVars.eTerminalElementListType.MMACROS
         End Set
     End Property
 
@@ -161,7 +161,7 @@ Partial Public Class clsQUAREZO
         End Set
     End Property
 
-    <BE_Attribute.UserLevel((BE_Attribute.UserLevelAttribute.eUserLevel.Debug))> Public Shadows Property CreateOptions() As clsCreateOptions
+    <BE_Attribute.UserLevel((BE_Attribute.UserLevelAttribute.eUserLevel.admin))> Public Shadows Property CreateOptions() As clsCreateOptions
         Get
             ' As with Buttondarstellung, the parent is attached on read and not in the setter.
             myCreateOptions.parent = Me
@@ -172,7 +172,7 @@ Partial Public Class clsQUAREZO
         End Set
     End Property
 
-    <BE_Attribute.UserLevel((BE_Attribute.UserLevelAttribute.eUserLevel.GeraeteAdmin))> Public Shadows Property TransmitOptions() As clsTransmitOptions
+    <BE_Attribute.UserLevel((BE_Attribute.UserLevelAttribute.eUserLevel.admin))> Public Shadows Property TransmitOptions() As clsTransmitOptions
         Get
             Return CType(myTransmitOptions, clsTransmitOptions)
         End Get
@@ -250,7 +250,7 @@ Partial Public Class clsQUAREZO
     End Function
     Public Overrides Sub Layoutladen(ByVal aktLayoutfile As String)
         ' frmAdvanced is only created and shown for user levels above Anwender.
-        If aktUserlevel > eUserLevel.Anwender Then
+        If aktUserlevel > eUserLevel.user Then
             frmAdvanced = New clsfrmAdvanced
             AddForm2Main(frmAdvanced, eAddFormMode.modal)
         End If
@@ -281,12 +281,12 @@ Partial Public Class clsQUAREZO
         FillFontliste()
 
         ' The user strings come from Basispfad\UserString.xml.
-        GeraeteStrings = CType(LoadObjectfromFile(GetType(clsTerminalElementList), Me.Basispfad & "\" & eTerminalElementListType.UserString.ToString & ".xml"), clsTerminalElementList)
+        GeraeteStrings = CType(LoadObjectfromFile(GetType(clsTerminalElementList), Me.Basispfad & "\" & eTerminalElementListType.Strings.ToString & ".xml"), clsTerminalElementList)
 
         ' If loading yields Nothing, an empty UserString list is used, so GeraeteStrings is
         ' never Nothing after Init.
         If GeraeteStrings Is Nothing Then
-            GeraeteStrings = New clsTerminalElementList(eTerminalElementListType.UserString)
+            GeraeteStrings = New clsTerminalElementList(eTerminalElementListType.Strings)
         End If
 
         ' DateiPfad is set in both cases, so the strings are always stored under Basispfad.
@@ -300,7 +300,7 @@ Partial Public Class clsQUAREZO
         ' The file name follows the new designation, so it must be set after
         ' SetNewBezeichnung.
         aktUserform.mySeite.Dateiname = aktUserform.mySeite.Bezeichnung
-        aktUserform.mySeite.status = eStatus.invisible
+        aktUserform.mySeite.status = eStatus.isnew
         aktUserform.mySeite.TerminalID = -1 'wçrde bedeuten dass die Seite bei der Abarbeitung übersprungen wird
 
         ' Dependent files are copied into Basispfad\Dateien before renameObjects and Save, so
@@ -336,7 +336,7 @@ Partial Public Class clsQUAREZO
 
             ' The fixed page targets are added as localised names in angle brackets, which
             ' sets them apart from real page files.
-            aktpfad = ensum.ToLocalString(eDALRETROSeitenziele.Hauptmenü, True)
+            aktpfad = ensum.ToLocalString(eDALRETROSeitenziele.Startseite, True)
             .Add("<" & aktpfad & ">")
 
             aktpfad = ensum.ToLocalString(eDALRETROSeitenziele.Backlight, True)
@@ -345,7 +345,7 @@ Partial Public Class clsQUAREZO
             aktpfad = ensum.ToLocalString(eDALRETROSeitenziele.UserMenüStart, True)
             .Add("<" & aktpfad & ">")
             ' The user settings target is only offered to user levels above Monteur.
-            If aktUserlevel > eUserLevel.Monteur Then aktpfad = ensum.ToLocalString(eDALRETROSeitenziele.Benutzenreinstellung, True) : .Add("<" & aktpfad & ">")
+            If aktUserlevel > eUserLevel.advanced Then aktpfad = ensum.ToLocalString(eDALRETROSeitenziele.Benutzenreinstellung, True) : .Add("<" & aktpfad & ">")
 
             .Resumelayout()
         End With

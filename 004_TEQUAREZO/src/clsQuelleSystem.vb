@@ -177,16 +177,16 @@ Public Class clsQuelleSystem
         With myAnzeigeartList
             Select Case mySystemquelle
                 Case eQuelleSystem.Datum_Zeit
-                    .Add(eSTAAnzeigeart.Datumzeit)
+                    .Add(eSTAAnzeigeart.Zeit)
                 Case eQuelleSystem.Variable, eQuelleSystem.IOPort
                     .Add(eSTAAnzeigeart.Liner)
                     .Add(eSTAAnzeigeart.Punkt)
-                    .Add(eSTAAnzeigeart.Balken)
+                    .Add(eSTAAnzeigeart.Bargraph)
                     .Add(eSTAAnzeigeart.Zustand)
                 Case eQuelleSystem.direkt
                     .Add(eSTAAnzeigeart.Liner)
                     .Add(eSTAAnzeigeart.Punkt)
-                    .Add(eSTAAnzeigeart.Balken)
+                    .Add(eSTAAnzeigeart.Bargraph)
                     .Add(eSTAAnzeigeart.Zustand)
                 ' Debug ends up here and only offers Liner and Punkt.
                 Case Else

@@ -68,7 +68,7 @@ Public Class clsSeite
         End Set
     End Property
 
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.userlevelFortgeschritten)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.advanced)> _
    Public Shadows Property TEObjekte() As clsTEObjektliste
         Get
             Return myTEObjekte
@@ -93,7 +93,7 @@ Public Class clsSeite
         End Set
     End Property
 
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.userlevelReparatur)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
    Public Overrides Property Buslastoptimieren() As ZalleRex.GlobalKonstsVars.eJaNein
         Get
             ' Always reads as False; the setter still stores the value used during generation.
@@ -103,7 +103,7 @@ Public Class clsSeite
             myBuslastoptimieren = Value
         End Set
     End Property
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.userlevelFortgeschritten)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.advanced)> _
     Public Overrides Property TerminalID() As Integer
         Get
             Return myTerminalID
@@ -209,7 +209,7 @@ Public Class clsSeite
             .myPalette = CType(myPalette.Clone, ZalleRex.clsPalette)
         End With
         ' The copy counts as new regardless of the source's status.
-        t.Status = ZalleRex.GlobalKonstsVars.eStatus.neu
+        t.Status = ZalleRex.GlobalKonstsVars.eStatus.isnew
         Return (t)
     End Function
 
@@ -257,7 +257,7 @@ Public Class clsSeite
         ' automatic ID.
         If myTerminalID > 0 And myTerminalID < 1100 Then
             aktlog.log("TerminalID must be higher then " & 1100 & vbCrLf & "Use '-1' to apply automatic ID", clsLog.eLogEintragsTyp.Fehler, Me)
-            aktErgebnis = aktErgebnis Or eValidateResult.HardError
+            aktErgebnis = aktErgebnis Or eValidateResult.Fehler
         End If
         Dim hatQuittung As Boolean = False
         Dim hatNonQuittung As Boolean = False
@@ -275,9 +275,9 @@ Public Class clsSeite
                             ' Hidden and SensorKeyless count as buttons without acknowledgement
                             ' and Custom as with it. Both flags can be set, so both warnings below
                             ' may be logged.
-                            Case eTouchButtonDarstellung.Hidden, eTouchButtonDarstellung.SensorKeyless
+                            Case eTouchButtonDarstellung.Transparent, eTouchButtonDarstellung.Transparent
                                 hatNonQuittung = True
-                            Case eTouchButtonDarstellung.Custom
+                            Case eTouchButtonDarstellung.grafiktasten
                                 hatQuittung = True
                             Case Else
                                 'Im design kommt das nicht vor.
@@ -428,7 +428,7 @@ Public Class clsSeite
                 ' The previous-page target needs no stored id and uses 1005 directly. The second
                 ' Select skips it for that reason.
                 Case eDALRETROSeitenziele.VorherigeSeite : aktString &= Chr(&H1B) & "#S" & myBacklightsaver & "," & 1005 & ";"
-                Case eDALRETROSeitenziele.Zielseite
+                Case eDALRETROSeitenziele.User
                     idint = Parent.Seitenliste.TerminalIDOf(myBacklightZielseite)
             End Select
 
@@ -505,7 +505,7 @@ Public Class clsSeite
         myParent.Terminalmakros.add(myMakro)
 
         ' Only a changed page marks the device for reload and saves itself.
-        If myStatus = eStatus.geaendert Then
+        If myStatus = eStatus.ischanged Then
             aktGeraet.Reloadnecessary = True
             Save()
         End If
@@ -525,7 +525,7 @@ Public Class clsSeite
             Try
                 akttasteobj.Parent = Me
                 Select Case CType(akttasteobj.Buttondarstellung.darstellung, eTouchButtonDarstellung)
-                    Case eTouchButtonDarstellung.Custom
+                    Case eTouchButtonDarstellung.grafiktasten
 
                         akttaste = CType(akttasteobj.Buttondarstellung, clsDALRETROTouchButtonStyle)
                         ' Colour reduction is switched off while the preview is taken, so the
@@ -564,7 +564,7 @@ Public Class clsSeite
 
                 aktSTA.ReduceColors = False
                 For Each aktTextbereich As clsLCNStatusbereich In aktSTA.Bereiche
-                    If aktTextbereich.Anzeigeart = eSTAAnzeigeart.Schriftst Then aktQuant.Quantize(aktTextbereich.Preview)
+                    If aktTextbereich.Anzeigeart = eSTAAnzeigeart.Text Then aktQuant.Quantize(aktTextbereich.Preview)
                 Next
                 aktSTA.ReduceColors = True
             Catch mi As System.MissingMemberException

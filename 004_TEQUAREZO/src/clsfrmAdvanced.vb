@@ -25,7 +25,7 @@ Public Class clsfrmAdvanced
     Public Sub ActivateForm()
         ' Operator level hides the Test tab; other levels re-add it only if it is missing, so it
         ' never appears twice.
-        If aktUserlevel = eUserLevel.Bediener Then
+        If aktUserlevel = eUserLevel.user Then
             ctlRegister.TabPages.Remove(Test)
         Else
             If Not ctlRegister.TabPages.Contains(Test) Then ctlRegister.TabPages.Add(Test)

@@ -35,14 +35,14 @@ Module startup
 			OEMURL = "www.vendor.example"
 			'aktUserlevel festsetzen
 			If KonfigLokal.Expertenmodus = TriStateTrue Then
-				aktUserlevel = eUserLevel.uleAdvanced
+				aktUserlevel = eUserLevel.advanced
 			Else
-				aktUserlevel = eUserLevel.uleStandard
+				aktUserlevel = eUserLevel.user
 			End If
-			If Environment.CommandLine.IndexOf("advanced") > 0 Then aktUserlevel = eUserLevel.uleAdvanced
+			If Environment.CommandLine.IndexOf("advanced") > 0 Then aktUserlevel = eUserLevel.advanced
 			' Checked after advanced, so admin wins when both words appear; IndexOf > 0 ignores a
 			' match at position 0.
-			If Environment.CommandLine.IndexOf("admin") > 0 Then aktUserlevel = eUserLevel.uleAdmin
+			If Environment.CommandLine.IndexOf("admin") > 0 Then aktUserlevel = eUserLevel.admin
 			Info = New clsInfo
 			'Falls Anwendung bereits gestartet abbrechen 
 			createdNew = False

@@ -550,7 +550,7 @@ Public Module Divers
 
         Catch ex As Exception
             ' On any failure "" is returned. The error is shown only above normal user level.
-            If aktUserlevel > eUserLevel.normal Then Info.ShowFehler(ex)
+            If aktUserlevel > eUserLevel.user Then Info.ShowFehler(ex)
             Return ""
         Finally
 
@@ -663,7 +663,7 @@ Public Module Divers
                 If newtext <> text Then
                     ' The notice appears only when something changed and the user level is above
                     ' service.
-                    If aktUserlevel > eUserLevel.service Then
+                    If aktUserlevel > eUserLevel.advanced Then
                         Info.ShowInfo("M_1017", clsInfo.eMsgBoxFontsizes.standard, True, clsSound.eSounds.Hinweis)
                     End If
 

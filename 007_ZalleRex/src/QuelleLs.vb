@@ -41,13 +41,13 @@ Imports BE_Attribute
         End Set
     End Property
 
-    <System.ComponentModel.Browsable(False), Xml.Serialization.XmlIgnore(), UserLevelAttribute(UserLevelAttribute.eUserLevel.invisible)> _
+    <System.ComponentModel.Browsable(False), Xml.Serialization.XmlIgnore(), UserLevelAttribute(UserLevelAttribute.eUserLevel.admin)> _
         Overridable ReadOnly Property InputMin() As Object
         Get
             Return myInputMin
         End Get
     End Property
-    <System.ComponentModel.Browsable(False), Xml.Serialization.XmlIgnore(), UserLevelAttribute(UserLevelAttribute.eUserLevel.invisible)> _
+    <System.ComponentModel.Browsable(False), Xml.Serialization.XmlIgnore(), UserLevelAttribute(UserLevelAttribute.eUserLevel.admin)> _
         Overridable ReadOnly Property InputMax() As Object
         Get
             Return myInputMax
@@ -79,7 +79,7 @@ Imports BE_Attribute
             myOffset = Value
         End Set
     End Property
-    <Xml.Serialization.XmlIgnore(), System.ComponentModel.Browsable(False), UserLevelAttribute(UserLevelAttribute.eUserLevel.invisible)> _
+    <Xml.Serialization.XmlIgnore(), System.ComponentModel.Browsable(False), UserLevelAttribute(UserLevelAttribute.eUserLevel.admin)> _
     Property VisibleProps() As ArrayList
         Get
             Return myVisibleProps
@@ -376,7 +376,7 @@ Imports BE_Attribute
 
 
 #Region "Eigenschaften"
-    <Category("Allgemein"), UserLevelAttribute(UserLevelAttribute.eUserLevel.invisible), System.ComponentModel.Description("Objektversion")> _
+    <Category("Allgemein"), UserLevelAttribute(UserLevelAttribute.eUserLevel.admin), System.ComponentModel.Description("Objektversion")> _
     Property Version() As Single Implements Interfaces.IBEupdateable.Version
         Get
             ' The version comes from the VersionAttribute on the concrete type, including
@@ -590,7 +590,7 @@ End Class
                 ' up to 9 ranges shown as a number or bargraph.
                 Case eExtronQuellsignalart.Video, eExtronQuellsignalart.Audio
 
-                    .Add(GlobalKonstsVars.eSTAAnzeigeart.TextlookupExtron)
+                    .Add(GlobalKonstsVars.eSTAAnzeigeart.Textauswahltabelle)
                     minBereiche = 1
                     maxBereiche = 1
 

@@ -34,7 +34,7 @@ Public MustInherit Class clsBefehlsart
     Devicetyp = clsDevicelist.eDevicetype.System
   End Sub
   <Browsable(False)> _
-  <UserLevelAttribute(UserLevelAttribute.eUserLevel.entwickler)> _
+  <UserLevelAttribute(UserLevelAttribute.eUserLevel.admin)> _
   <XmlIgnore()> _
   Public Property VisibleProps() As ArrayList
     Get

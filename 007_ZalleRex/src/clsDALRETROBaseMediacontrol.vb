@@ -3,7 +3,7 @@ Imports System.Drawing.Drawing2D
 Imports ImageManipulation
 Imports System.ComponentModel.TypeConverter
 Imports System.ComponentModel
-Imports ZalleRex.Interfaces.IBEConvertToGTMCEXML
+Imports ZalleRex.Interfaces
 Imports System.IO
 Imports System.Xml
 Imports System.Windows.Forms

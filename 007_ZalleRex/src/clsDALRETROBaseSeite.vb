@@ -693,8 +693,8 @@ Partial Public Class clsDALRETROBaseSeite
         End If
 
         Select Case Me.Status
-            Case eStatus.undefined
-            Case eStatus.neu
+            Case eStatus.loading
+            Case eStatus.isnew
                 If IO.File.Exists(Geraet.Basispfad & "\Seiten\" & savebez) Then
                     If Info.ask(Me.myBezeichnung, "M_1014", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Return False
                 End If
@@ -727,7 +727,7 @@ Partial Public Class clsDALRETROBaseSeite
         ' Only new or changed pages record the file name, export the preview picture and reach the
         ' base save. A page already saved writes its file again but keeps its status.
         Select Case myStatus
-            Case eStatus.neu, eStatus.ischanged
+            Case eStatus.isnew, eStatus.ischanged
                 myDateiname = savebez
                 Me.UpdateLook(False)
                 If Not MDraw Is Nothing Then
@@ -970,7 +970,7 @@ Partial Public Class clsDALRETROBaseSeite
             If Me.myVersion <= 1.0 Then
                 Dim el As System.Xml.XmlElement = Quelle.SelectSingleNode("PageStyle")
                 If Not myButtondarstellung Is Nothing Then
-                    myButtondarstellung.Darstellung = eTouchButtonDarstellung.Designer
+                    myButtondarstellung.Darstellung = eTouchButtonDarstellung.grafiktasten
                     If Not el Is Nothing Then myButtondarstellung.ButtonStyle = el.InnerText
                 End If
                 Me.myVersion = 1.1

@@ -88,7 +88,7 @@ Public Class clsDALRETROBaseShape
 
     <Description("Objekttyp")> _
     <Category("Allgemein")> _
-    <UserLevelAttribute(UserLevelAttribute.eUserLevel.viewer)> _
+    <UserLevelAttribute(UserLevelAttribute.eUserLevel.user)> _
     Public Overrides ReadOnly Property Objekttyp() As String
         Get
             Dim myConv As New clsTC_Enum(GetType(eShapeTypen))

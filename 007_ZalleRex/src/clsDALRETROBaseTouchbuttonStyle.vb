@@ -8,7 +8,7 @@ Imports System.Drawing.Design
 ''' </summary>
 <Editor(GetType(clsDALRETROBaseTouchbuttonStyleEditor), GetType(UITypeEditor)), TypeConverter(GetType(clsTC_Custom))> Public MustInherit Class clsDALRETROBaseTouchbuttonStyle
     Implements ICloneable, Interfaces.iBEvalidateable, Interfaces.IBEhierarchical
-    Protected Friend myDarstellung As GlobalKonstsVars.eTouchButtonDarstellung = GlobalKonstsVars.eTouchButtonDarstellung.einfach
+    Protected Friend myDarstellung As GlobalKonstsVars.eTouchButtonDarstellung = GlobalKonstsVars.eTouchButtonDarstellung.einfache_Raster
     Protected Friend myFarbe As New clsFormatFarbeText
     Protected Friend myFarbePressed As New clsFormatFarbeText
     Protected Friend myFormatText As clsFormatText
@@ -148,7 +148,7 @@ Imports System.Drawing.Design
             FillVisiblePropsListe()
         End Set
     End Property
-    <Browsable(False), BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.hyperadmin), System.Xml.Serialization.XmlIgnore()> Public Property VisibleProps() As ArrayList
+    <Browsable(False), BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin), System.Xml.Serialization.XmlIgnore()> Public Property VisibleProps() As ArrayList
         Get
             Return myVisibleProps
         End Get
@@ -157,7 +157,7 @@ Imports System.Drawing.Design
         End Set
     End Property
 
-    <System.Xml.Serialization.XmlIgnore(), Browsable(False), BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.hyperadmin)> Public ReadOnly Property Geraet() As clsDALRETROGeraet
+    <System.Xml.Serialization.XmlIgnore(), Browsable(False), BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> Public ReadOnly Property Geraet() As clsDALRETROGeraet
         Get
             Return myGeraet
         End Get
@@ -290,7 +290,7 @@ Imports System.Drawing.Design
         End Set
     End Property
 
-    <BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.hyperadmin), System.Xml.Serialization.XmlIgnore()> Public Overridable Property Parent() As Object Implements Interfaces.IBEhierarchical.Parent
+    <BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin), System.Xml.Serialization.XmlIgnore()> Public Overridable Property Parent() As Object Implements Interfaces.IBEhierarchical.Parent
         Get
             Return myParent
         End Get

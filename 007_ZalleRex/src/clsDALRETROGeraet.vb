@@ -371,7 +371,7 @@ Imports BE_Attribute
     End Function
     Public Overrides Sub Fillseitenliste()
         Dim replayMd As New WELRONEX.MetaDraw.MetaDraw
-        Me.mySeitenliste = New clsTerminalElementList(Me.Basispfad & "\Seiten", eDALRETROVorlagentyp.Seite)
+        Me.mySeitenliste = New clsTerminalElementList(Me.Basispfad & "\Seiten", eDALRETROVorlagentyp.Seiten)
         With Me.mySeitenliste
             Dim SeitenzielString As String
             .SuspendLayout()
@@ -381,9 +381,9 @@ Imports BE_Attribute
             ' Built-in targets are wrapped in angle brackets so they stand apart from page names.
             ' Quit is offered only to admin users.
             .Add("<" & SeitenzielString & ">")
-            SeitenzielString = DALRETRO_Lang.ToLocalString(eDALRETROSeitenziele.SetTime, True)
+            SeitenzielString = DALRETRO_Lang.ToLocalString(eDALRETROSeitenziele.Timersetup, True)
             .Add("<" & SeitenzielString & ">")
-            SeitenzielString = DALRETRO_Lang.ToLocalString(eDALRETROSeitenziele.vorigeSeite, True)
+            SeitenzielString = DALRETRO_Lang.ToLocalString(eDALRETROSeitenziele.VorherigeSeite, True)
             .Add("<" & SeitenzielString & ">")
             If aktUserlevel = eUserLevel.admin Then
                 SeitenzielString = DALRETRO_Lang.ToLocalString(eDALRETROSeitenziele.Quit, True)

@@ -24,11 +24,11 @@ Imports System.ComponentModel
 				' Records the target on the device so the navigation targets can be collected.
 				GetToplevelParent().Navigationsziele.add(myZielseite)
 			Case GlobalKonstsVars.eDALRETROSeitenziele.neueSeiteOeffnen : VT52 = "Q:"
-			Case GlobalKonstsVars.eDALRETROSeitenziele.Menu : With CType(GetToplevelParent(), clsDALRETROGeraet) : VT52 = "P:" & .Seitenliste.item(.Startseite).TerminalID : End With
+			Case GlobalKonstsVars.eDALRETROSeitenziele.Startseite : With CType(GetToplevelParent(), clsDALRETROGeraet) : VT52 = "P:" & .Seitenliste.item(.Startseite).TerminalID : End With
 			Case GlobalKonstsVars.eDALRETROSeitenziele.Timersetup : VT52 = "C:"
 			Case GlobalKonstsVars.eDALRETROSeitenziele.TabletopSeite : VT52 = "V:"
 			Case GlobalKonstsVars.eDALRETROSeitenziele.SeitenTab : VT52 = "T:Timer Setup"
-			Case GlobalKonstsVars.eDALRETROSeitenziele.letzteSeite : VT52 = "P:-1"
+			Case GlobalKonstsVars.eDALRETROSeitenziele.VorherigeSeite : VT52 = "P:-1"
 		End Select
 		' The PIN is appended to every target type, including "P:-1". Example: page 3 with PIN
 		' "12" gives "P:3:0012".
@@ -164,11 +164,11 @@ Imports System.ComponentModel
 				If aktSeite < 0 Then aktSeite = Terminalgeraet.Seitenliste(Terminalgeraet.Startseite).TerminalID
 				VT52 = VT52 & Chr(27) & "SCM" & aktSeite & ";"
 				Terminalgeraet.Navigationsziele.add(myZielseite)
-			Case GlobalKonstsVars.eDALRETROSeitenziele.Menu : VT52 = Chr(27) & "SCM" & Terminalgeraet.Seitenliste(Terminalgeraet.Startseite).TerminalID & ";"
+			Case GlobalKonstsVars.eDALRETROSeitenziele.Startseite : VT52 = Chr(27) & "SCM" & Terminalgeraet.Seitenliste(Terminalgeraet.Startseite).TerminalID & ";"
 			Case GlobalKonstsVars.eDALRETROSeitenziele.Timersetup : VT52 = Chr(27) & "SCM" & Terminalgeraet.UHRSETUPMAKRONR & ";"
 			' This reads back the variable written in the User case. Nothing is stored for it
 			' unless a User switch ran on a page first.
-			Case GlobalKonstsVars.eDALRETROSeitenziele.letzteSeite : VT52 = Chr(27) & "SCM" & Terminalgeraet.MTCOVAR_LETZTESEITE & "v;"
+			Case GlobalKonstsVars.eDALRETROSeitenziele.VorherigeSeite : VT52 = Chr(27) & "SCM" & Terminalgeraet.MTCOVAR_LETZTESEITE & "v;"
 			' VT52 is still "" here, so &= acts as a plain assignment.
 			Case GlobalKonstsVars.eDALRETROSeitenziele.TabletopKlappe : VT52 &= Chr(27) & "R"
 		End Select

@@ -134,7 +134,7 @@ Imports System.Drawing.Design
                 End Select
             ' Example: variable 5 on port 2 gives ESC "v%5,2,**", because the prompt between the
             ' two "*" is empty.
-            Case GlobalKonstsVars.eKommandoZiel.variable
+            Case GlobalKonstsVars.eKommandoZiel.ausVariable
                 Dim prom As String = ""
                 Dim promendzeichen As String = "*"
                 ret = Chr(27) & "v" & "%" & CStr(myVariableNr) & "," & CType(Parent.device, clsDeviceSerial).ComSettings.Port.ToString
@@ -162,7 +162,7 @@ Imports System.Drawing.Design
         myVisibleProps.Clear()
         Select Case myKommandoziel
             Case GlobalKonstsVars.eKommandoZiel.direkt
-            Case GlobalKonstsVars.eKommandoZiel.variable
+            Case GlobalKonstsVars.eKommandoZiel.ausVariable
                 myVisibleProps.Add("Variable")
         End Select
     End Sub

@@ -130,7 +130,7 @@ Public Class clsDALRETROSteuerbefehlCollection
     ' Add(value) always adds.
     MAXBefehlsziele = maxSteuerbefehlziele
     Select Case GlobalKonstsVars.aktUserlevel
-      Case GlobalKonstsVars.eUserLevel.zugang2
+      Case GlobalKonstsVars.eUserLevel.admin
         MAXBefehlsziele *= 2
       Case GlobalKonstsVars.eUserLevel.admin
         MAXBefehlsziele = 99

@@ -135,7 +135,7 @@ Public Class clsDevice
     ''' here), and returns 0 unless exactly one is found. The setter writes myversion, which the
     ''' getter does not read.
     ''' </summary>
-    <System.ComponentModel.Description("Objektversion"), System.ComponentModel.Category("Allgemein"), UserLevel(UserLevelAttribute.eUserLevel.list)> _
+    <System.ComponentModel.Description("Objektversion"), System.ComponentModel.Category("Allgemein"), UserLevel(UserLevelAttribute.eUserLevel.user)> _
     Overridable Property Version() As Single Implements Interfaces.IBEupdateable.Version
         Get
             Dim Attribute As VersionAttribute() = Me.GetType.GetCustomAttributes(GetType(VersionAttribute), True)

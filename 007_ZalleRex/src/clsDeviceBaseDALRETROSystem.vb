@@ -23,7 +23,7 @@ Public Class clsDeviceBaseDALRETROSystem
     End Enum
 
 
-    <UserLevel(UserLevelAttribute.eUserLevel.list, UserLevelAttribute.eUserLevel.edit), System.ComponentModel.Description("Auflösung des Display horizontal")> _
+    <UserLevel(UserLevelAttribute.eUserLevel.user, UserLevelAttribute.eUserLevel.advanced), System.ComponentModel.Description("Auflösung des Display horizontal")> _
     Property DPI_X() As Integer
         Get
             Return myDPI_X
@@ -33,7 +33,7 @@ Public Class clsDeviceBaseDALRETROSystem
         End Set
     End Property
 
-    <UserLevel(UserLevelAttribute.eUserLevel.list, UserLevelAttribute.eUserLevel.edit), System.ComponentModel.Description("Auflösung des Display vertikal")> _
+    <UserLevel(UserLevelAttribute.eUserLevel.user, UserLevelAttribute.eUserLevel.advanced), System.ComponentModel.Description("Auflösung des Display vertikal")> _
     Property DPI_Y() As Integer
         Get
             Return myDPI_Y
@@ -46,7 +46,7 @@ Public Class clsDeviceBaseDALRETROSystem
     ''' <summary>
     ''' Read-only here. Subclasses set it through myFarbanzahl.
     ''' </summary>
-    <UserLevel(UserLevelAttribute.eUserLevel.list, UserLevelAttribute.eUserLevel.admin), System.ComponentModel.Description("Farbanzahl für das Display")> _
+    <UserLevel(UserLevelAttribute.eUserLevel.user, UserLevelAttribute.eUserLevel.admin), System.ComponentModel.Description("Farbanzahl für das Display")> _
     ReadOnly Property FarbAnzahl() As Integer
         Get
             Return myFarbanzahl

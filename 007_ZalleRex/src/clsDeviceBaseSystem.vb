@@ -53,7 +53,7 @@ Public Class clsDeviceBaseSystem
     ''' Wird als Member serialisiert
     ''' </summary>
     ''' <remarks></remarks>
-    <BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.system), _
+    <BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin), _
     Description("Auflösung des Display")> Public Property Display() As Size
         Get
             Return myDisplay

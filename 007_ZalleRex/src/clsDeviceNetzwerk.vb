@@ -151,7 +151,7 @@ Public Class clsDeviceNetzwerk
     End Sub
     <System.Xml.Serialization.XmlIgnore()> _
         <System.ComponentModel.Browsable(False)> _
-        <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.Debug)> _
+        <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
         Public Overloads Property VisibleProps() As ArrayList
         Get
             Return myVisibleProps

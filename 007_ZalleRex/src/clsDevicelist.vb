@@ -105,7 +105,7 @@ Public Class clsDevicelist
         Next
         For i = 0 To PropColl.Count - 1
             akt = PropColl(i)
-            If aktUserlevel > GlobalKonstsVars.eUserlevel.Standardanwender Then
+            If aktUserlevel > GlobalKonstsVars.eUserLevel.user Then
                 If akt.Name = "Filter" Then aktPDC.Add(akt)
             End If
         Next

@@ -28,7 +28,7 @@ Imports ZalleRex.Interfaces
 
     Protected Friend myValign As eVerticalAlign = eVerticalAlign.center
     Protected Friend myHalign As eHorizontalalign = eHorizontalalign.center
-    <XmlIgnore()> <UserLevel(UserLevelAttribute.eUserLevel.Service_Konfiguration)> Public Property VisibleProps() As ArrayList
+    <XmlIgnore()> <UserLevel(UserLevelAttribute.eUserLevel.admin)> Public Property VisibleProps() As ArrayList
         Get
             Return myVisibleProps
         End Get

@@ -71,7 +71,7 @@ Public Class clsGeraet
 #Region "Property"
   ''' <inheritdoc />
   <ComponentModel.Description("Dateiname des Objektes "), _
-  UserLevel(Global.BE_Attribute.UserLevelAttribute.eUserLevel.system)> _
+  UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
   Public Overrides Property Dateiname() As String
     Get
       Return myDateiname
@@ -93,7 +93,7 @@ Public Class clsGeraet
   End Property
 
   ''' <inheritdoc />
-  <UserLevel(Global.BE_Attribute.UserLevelAttribute.eUserLevel.system)> _
+  <UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     Public Overrides Property Bezeichnung() As String
     Get
       Return myBezeichnung
@@ -103,7 +103,7 @@ Public Class clsGeraet
     End Set
   End Property
 
-  <UserLevel(Global.BE_Attribute.UserLevelAttribute.eUserLevel.admin + 1, Global.BE_Attribute.UserLevelAttribute.eUserLevel.sysconfig)> _
+  <UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin + 1, BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
   Overridable Property MaxStatusbereiche() As Integer
     Get
       Return myMaxStatusbereiche
@@ -113,7 +113,7 @@ Public Class clsGeraet
     End Set
   End Property
 
-  <UserLevel(Global.BE_Attribute.UserLevelAttribute.eUserLevel.admin + 1, Global.BE_Attribute.UserLevelAttribute.eUserLevel.sysconfig)> _
+  <UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin + 1, BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
   Overridable Property MaxSteuerbefehlziele() As Integer
     Get
       Return myMaxSteuerbefehlziele
@@ -128,7 +128,7 @@ Public Class clsGeraet
   ''' für syntaxcheck der Seiten, die auf dem Terminal gespeichert sind
   ''' </summary>
   ''' <remarks></remarks>
-  <UserLevel(Global.BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
+  <UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
   Property MinFirmwareVersion() As String
     Get
       Return myMinFirmwareVersion
@@ -149,7 +149,7 @@ Public Class clsGeraet
   ''' des terminals oder bei der Konfiguration zur Auswahl der DOckableObjekte, die exportiert werden sollen
   ''' </summary>
   ''' <remarks></remarks>
-  <UserLevel(Global.BE_Attribute.UserLevelAttribute.eUserLevel.admin), xml.serialization.xmlignore()> _
+  <UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin), xml.serialization.xmlignore()> _
   Property AktFirmwareVersion() As String
     Get
       Return myaktFirmwareversion
@@ -331,7 +331,7 @@ Public Class clsGeraet
       myCreateOptions = value
     End Set
   End Property
-  <ComponentModel.Description("Basispfad für untergeordnete Elemente"), UserLevel(Global.BE_Attribute.UserLevelAttribute.eUserLevel.system)> _
+  <ComponentModel.Description("Basispfad für untergeordnete Elemente"), UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     Public ReadOnly Property Projektausgabepfad() As String
     Get
       ' Example: Basispfad "C:\Proj\Anlage1" with the default folder name gives

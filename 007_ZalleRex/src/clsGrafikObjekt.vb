@@ -52,9 +52,9 @@ Public Class clsGrafikObjekt
 
 #Region "Properties"
     <XmlIgnore()> _
-    <ComponentModel.Category("Allgemein")> _
-    <UserLevel(eUserLevel.Sterngucker)> _
-    <ComponentModel.Description("Darstellungsebene")> _
+    <System.ComponentModel.Category("Allgemein")> _
+    <UserLevel(eUserLevel.admin)> _
+    <System.ComponentModel.Description("Darstellungsebene")> _
     Public Property Ebene() As eEbenen
         Get
             Return myEbene
@@ -65,7 +65,7 @@ Public Class clsGrafikObjekt
     End Property
 
     <XmlIgnore()> _
-    <UserLevel(eUserLevel.Sterngucker)> _
+    <UserLevel(eUserLevel.admin)> _
     Public Overridable ReadOnly Property MDraw() As MetaDraw
         Get
             Return myMDraw
@@ -73,9 +73,9 @@ Public Class clsGrafikObjekt
     End Property
 
     <XmlIgnore()> _
-    <ComponentModel.Category("Allgemein")> _
-    <ComponentModel.Description("ObjektID innerhalb der Seite")> _
-    <UserLevel(eUserLevel.Sterngucker)> _
+    <System.ComponentModel.Category("Allgemein")> _
+    <System.ComponentModel.Description("ObjektID innerhalb der Seite")> _
+    <UserLevel(eUserLevel.admin)> _
     Public Property MDrawID() As Long
         Get
             Return myMDrawID
@@ -85,9 +85,9 @@ Public Class clsGrafikObjekt
         End Set
     End Property
 
-    <ComponentModel.Category("Allgemein")> _
-    <UserLevel(eUserLevel.Sterngucker)> _
-    <ComponentModel.Description("gibt an ob ein Objekt in der Größe änderbar ist")> _
+    <System.ComponentModel.Category("Allgemein")> _
+    <UserLevel(eUserLevel.admin)> _
+    <System.ComponentModel.Description("gibt an ob ein Objekt in der Größe änderbar ist")> _
     Public Overridable Property resizeable() As Boolean
         Get
             Return myresizeable
@@ -97,9 +97,9 @@ Public Class clsGrafikObjekt
         End Set
     End Property
 
-    <ComponentModel.Category("Allgemein")> _
-    <UserLevel(eUserLevel.Sterngucker)> _
-    <ComponentModel.Description("gibt an ob ein Objekt löschbar ist")> _
+    <System.ComponentModel.Category("Allgemein")> _
+    <UserLevel(eUserLevel.admin)> _
+    <System.ComponentModel.Description("gibt an ob ein Objekt löschbar ist")> _
     Public Overridable Property deletable() As Boolean
         Get
             Return mydeletable
@@ -109,8 +109,8 @@ Public Class clsGrafikObjekt
         End Set
     End Property
 
-    <ComponentModel.Category("Allgemein")> _
-    <ComponentModel.Description("Äussere Begrenzung des Objekts")> _
+    <System.ComponentModel.Category("Allgemein")> _
+    <System.ComponentModel.Description("Äussere Begrenzung des Objekts")> _
     Public Overridable Property Begrenzung() As clsObjektBegrenzung
         Get
             Return myBegrenzung
@@ -120,9 +120,9 @@ Public Class clsGrafikObjekt
         End Set
     End Property
 
-    <ComponentModel.Category("Allgemein")> _
-    <UserLevel(eUserLevel.Sterngucker)> _
-    <ComponentModel.Description("gibt an ob ein Objekt verschiebbar ist")> _
+    <System.ComponentModel.Category("Allgemein")> _
+    <UserLevel(eUserLevel.admin)> _
+    <System.ComponentModel.Description("gibt an ob ein Objekt verschiebbar ist")> _
     Public Overridable Property moveable() As Boolean
         Get
             Return mymoveable
@@ -133,7 +133,7 @@ Public Class clsGrafikObjekt
     End Property
 
 
-    <UserLevel(eUserLevel.Sterngucker)> _
+    <UserLevel(eUserLevel.admin)> _
     Public ReadOnly Property Objektraster() As Size
         Get
             Return myObjektraster
@@ -281,7 +281,7 @@ Public Class clsGrafikObjekt
     End Sub
 
 #Region "Overrides"
-    <ComponentModel.Browsable(False)> _
+    <System.ComponentModel.Browsable(False)> _
     <XmlIgnore()> _
     Public Overrides Property Parent() As Object
         Get

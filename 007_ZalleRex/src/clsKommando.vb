@@ -27,7 +27,7 @@ Public MustInherit Class clsKommando
     ''' <summary>
     ''' In dieser Liste stehen die Propertynamen drin, die auch angezeigt werden sollen
     ''' </summary>
-    <BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.rechtemanager)> _
+    <BE_Attribute.UserLevel(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     <System.ComponentModel.Browsable(False)> _
     <System.Xml.Serialization.XmlIgnore()> Public Property VisibleProps() As ArrayList
         Get

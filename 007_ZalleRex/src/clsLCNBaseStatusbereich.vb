@@ -407,7 +407,7 @@ Public Class clsLCNBaseStatusbereich
             myAktion.Parent = Me
             ' Any key event already set on the passed collection is overwritten with a short
             ' press.
-            myAktion.Tastenereignis = eSTBTastenereignis.kurz
+            myAktion.Tastenereignis = eSTBTastenereignis.eKurz
         End Set
     End Property
 

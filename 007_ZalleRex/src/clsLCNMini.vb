@@ -77,7 +77,7 @@ Public Class clsLCNMini
 #Region "Kapselung InterfaceZugriff"
     Protected Friend myVisibleProps As New ArrayList
     <System.ComponentModel.Browsable(False)> _
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.Debug)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     Public Property VisibleProps() As ArrayList
         Get
             Return myVisibleProps

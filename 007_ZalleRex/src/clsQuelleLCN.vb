@@ -42,7 +42,7 @@
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Text)
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Symbol)
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Bargraph)
-                list.Add(GlobalKonstsVars.eSTAAnzeigeart.unsichtbar)
+                list.Add(GlobalKonstsVars.eSTAAnzeigeart.Nicht_Angezeigt)
                 minBereiche = 1
                 maxBereiche = 9
             Case eSTAQuelle.Relais, eSTAQuelle.BinaerSensor
@@ -50,7 +50,7 @@
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Symbol)
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Zahl)
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Bargraph)
-                list.Add(GlobalKonstsVars.eSTAAnzeigeart.unsichtbar)
+                list.Add(GlobalKonstsVars.eSTAAnzeigeart.Nicht_Angezeigt)
                 minBereiche = 1
                 maxBereiche = 2
             Case eSTAQuelle.TVariable, eSTAQuelle.ReglerIst, eSTAQuelle.ReglerSoll, eSTAQuelle.ReglerIst16
@@ -59,7 +59,7 @@
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Text)
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Symbol)
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Bargraph)
-                list.Add(GlobalKonstsVars.eSTAAnzeigeart.unsichtbar)
+                list.Add(GlobalKonstsVars.eSTAAnzeigeart.Nicht_Angezeigt)
                 minBereiche = 1
                 maxBereiche = 9
             Case eSTAQuelle.Schwellwert
@@ -68,7 +68,7 @@
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Text)
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Symbol)
                 list.Add(GlobalKonstsVars.eSTAAnzeigeart.Bargraph)
-                list.Add(GlobalKonstsVars.eSTAAnzeigeart.unsichtbar)
+                list.Add(GlobalKonstsVars.eSTAAnzeigeart.Nicht_Angezeigt)
                 minBereiche = 1
                 maxBereiche = 9
         End Select

@@ -156,11 +156,11 @@ Public Class clsQuelleNiles
             isBoolean = False
             Select Case mySignalart
                 Case eNilesQuellsignalart.Zone
-                    .Add(eSTAAnzeigeart.TextlookupNiles)
+                    .Add(eSTAAnzeigeart.Textauswahltabelle)
                     minBereiche = 1
                     maxBereiche = 1
                 Case eNilesQuellsignalart.activeZone
-                    .Add(eSTAAnzeigeart.TextlookupNiles)
+                    .Add(eSTAAnzeigeart.Textauswahltabelle)
                     .Add(eSTAAnzeigeart.Zahl)
                     minBereiche = 1
                     ' activeZone can be shown as text or number, so it allows up to 3 ranges

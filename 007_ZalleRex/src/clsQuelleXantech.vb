@@ -156,7 +156,7 @@ Public Class clsQuelleXantech
             MyBase.isBoolean = False
             Select Case mySignalart
                 Case eXantechQuellsignalart.Zone
-                    .Add(eSTAAnzeigeart.TextlookupXantech)
+                    .Add(eSTAAnzeigeart.Textauswahltabelle)
                     MyBase.minBereiche = 1
                     MyBase.maxBereiche = 1
                 ' Volume and Mute share display types and allow 1..9 ranges.

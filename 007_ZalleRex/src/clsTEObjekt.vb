@@ -46,7 +46,7 @@ Public Class clsTEObjekt
     Protected Friend myVisibleProps As New ArrayList
 
     <System.ComponentModel.Category("Allgemein")> _
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.konstrukteur)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
 Public Overridable ReadOnly Property Objekttyp() As String
         Get
             Return myObjekttyp
@@ -54,7 +54,7 @@ Public Overridable ReadOnly Property Objekttyp() As String
     End Property
 
     <System.ComponentModel.Category("Allgemein")> _
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.konstrukteur)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     Public Property Objektvariante() As String
         Get
             Return myObjektvariante
@@ -65,7 +65,7 @@ Public Overridable ReadOnly Property Objekttyp() As String
     End Property
 
     <System.ComponentModel.Description("Basispfad für untergeordnete Elemente")> _
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.konstrukteur)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     Public ReadOnly Property Basispfad() As String
         Get
             Dim SlashPos As Integer
@@ -76,7 +76,7 @@ Public Overridable ReadOnly Property Objekttyp() As String
         End Get
     End Property
 
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.konstrukteur)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     <System.ComponentModel.Description("Dateiname des Objektes ")> _
         Public Overridable Property Dateiname() As String
         Get
@@ -91,7 +91,7 @@ Public Overridable ReadOnly Property Objekttyp() As String
         End Set
     End Property
 
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.konstrukteur)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     <System.ComponentModel.Description("ObjektID im Terminal")> _
     <System.ComponentModel.Category("Allgemein")> Public Overridable Property TerminalID() As Int32
         Get
@@ -135,7 +135,7 @@ Public Overridable ReadOnly Property Objekttyp() As String
         End Set
     End Property
 
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.konstrukteur)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     <System.Xml.Serialization.XmlIgnore()> _
     <System.ComponentModel.Browsable(False)> _
     Public Property VisibleProps() As ArrayList
@@ -226,7 +226,7 @@ Public Overridable ReadOnly Property Objekttyp() As String
     '------------------------
     ' Versionierung der Objekte
     '------------------------
-    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.konstrukteur)> _
+    <BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     <System.ComponentModel.Description("Objektversion")> _
     <System.ComponentModel.Category("Allgemein")> _
     Public Property Version() As Single Implements Interfaces.IBEupdateable.Version
@@ -279,7 +279,7 @@ Public Overridable ReadOnly Property Objekttyp() As String
         End Set
     End Property
 
-    <Xml.Serialization.XmlIgnore(), BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.konstrukteur)> _
+    <Xml.Serialization.XmlIgnore(), BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.admin)> _
     Public Overridable Property Parent() As Object Implements Interfaces.IBEhierarchical.Parent
         Get
             Return myParent

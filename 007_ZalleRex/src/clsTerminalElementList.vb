@@ -392,7 +392,7 @@ Public Class clsTerminalElementList : Inherits ArrayList : Implements Interfaces
                 Select Case myEntryType
                     Case GlobalKonstsVars.eTerminalElementListType.Timers
                         MsgBox("clsTerminalelementlist.toXMl should not be called for Timers")
-                    Case GlobalKonstsVars.eTerminalElementListType.Bitmaps
+                    Case GlobalKonstsVars.eTerminalElementListType.BITMAPS
                         With doc
                             neuerKnoten = .CreateElement(elementName)
                             Divers.AddAttribute2XMLNode(neuerKnoten, "ID", CStr(element.TerminalID))

@@ -270,7 +270,7 @@ Public Class clsfrmMain
       ShowStatusinfo(2, aktUserlevel.ToString())
       ' Creates a new instance on each load. AddForm2Main finds an existing admin document by
       ' caption and then only activates it.
-      If aktUserlevel > eUserlevel.Editscript Then
+      If aktUserlevel > eUserLevel.advanced Then
         AddForm2Main(New clsfrmAdmin, eAddFormMode.asDocumentWindow)
       End If
       With Me

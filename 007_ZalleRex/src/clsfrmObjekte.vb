@@ -112,7 +112,7 @@ Public Class clsfrmObjekte
 				Select Case GlobalKonstsVars.aktUserlevel
 					Case GlobalKonstsVars.eUserLevel.user
 						Select Case CtlObjektliste.ObjektListtyp
-							Case GlobalKonstsVars.eObjektListTyp.Icons
+							Case GlobalKonstsVars.eObjektListTyp.Icon
 								If Not IO.Directory.Exists(System.IO.Path.Combine(CType(GlobalKonstsVars.KonfigLokal, clsKonfigLokal).VorlagenBasisPfad, "Icons")) Then 
 									IO.Directory.CreateDirectory(System.IO.Path.Combine(CType(GlobalKonstsVars.KonfigLokal, clsKonfigLokal).VorlagenBasisPfad, "Icons"))
 								End If

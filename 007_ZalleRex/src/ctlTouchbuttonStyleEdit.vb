@@ -77,7 +77,7 @@ Public Class ctlTouchbuttonStyleEdit
 
         lblRahmen.Text = localizedProperties("Rahmen").DisplayName
         lblButtondarstellung.Text = localizedProperties("Darstellung").DisplayName
-        If aktUserlevel > eUserLevels.normal Then
+        If aktUserlevel > eUserLevel.user Then
             cmdSaveButtonStyle.Visible = True
         Else
             cmdSaveButtonStyle.Visible = False
@@ -171,7 +171,7 @@ Public Class ctlTouchbuttonStyleEdit
         cmdSaveButtonStyle.Enabled = False
         ' Visibility depends on the user level, but save and restore are enabled only for
         ' grafiktasten.
-        If aktUserlevel > eUserLevels.normal Then
+        If aktUserlevel > eUserLevel.user Then
             cmdRestoreButtonStyle.Visible = True
             cmdSaveButtonStyle.Visible = True
         Else
