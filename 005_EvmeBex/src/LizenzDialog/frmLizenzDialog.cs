@@ -4,6 +4,7 @@ using System.ComponentModel;
 using System.Windows.Forms;
 using System.Runtime.InteropServices;
 using System.Text;
+using System.IO;
 using EvmeBex;
 
 namespace LizenzDialog
@@ -31,11 +32,64 @@ namespace LizenzDialog
 		private System.ComponentModel.IContainer components = null;
         private System.Windows.Forms.ToolTip toolTip;
 
-        [DllImport("kernel32", SetLastError=true)]
-        private static extern int WritePrivateProfileString(string section, string key, string value, string fileName);
+        // kernel32's INI calls don't exist off Windows: managed ones with the same names and results, on the
+        // same file format ([SECTION] / KEY=value lines, names without regard to case, ANSI, CRLF).
+        static readonly Encoding IniEncoding = Encoding.GetEncoding(1252);
 
-        [DllImport("kernel32")]
-        private static extern int GetPrivateProfileString(string section, string key, string defaultValue, StringBuilder result, int size, string fileName);
+        private static int WritePrivateProfileString(string section, string key, string value, string fileName)
+        {
+            try
+            {
+                var lines = new System.Collections.Generic.List<string>(File.Exists(fileName) ? File.ReadAllLines(fileName, IniEncoding) : new string[0]);
+                int head, line, end;
+                FindIniKey(lines, section, key, out head, out line, out end);
+                if (line >= 0) lines[line] = key + "=" + value;
+                else if (head >= 0) lines.Insert(end, key + "=" + value);
+                else { lines.Add("[" + section + "]"); lines.Add(key + "=" + value); }
+                File.WriteAllText(fileName, string.Join("\r\n", lines) + "\r\n", IniEncoding);
+                return 1;
+            }
+            catch (Exception e) when (e is IOException || e is UnauthorizedAccessException) { return 0; }
+        }
+
+        private static int GetPrivateProfileString(string section, string key, string defaultValue, StringBuilder result, int size, string fileName)
+        {
+            string value = defaultValue ?? "";
+            try
+            {
+                var lines = new System.Collections.Generic.List<string>(File.ReadAllLines(fileName, IniEncoding));
+                int head, line, end;
+                FindIniKey(lines, section, key, out head, out line, out end);
+                if (line >= 0) value = lines[line].Substring(lines[line].IndexOf('=') + 1).Trim();
+            }
+            catch (Exception e) when (e is IOException || e is UnauthorizedAccessException) { }
+            if (value.Length > size - 1) value = value.Substring(0, Math.Max(size - 1, 0));
+            result.Length = 0;
+            result.Append(value);
+            return value.Length;
+        }
+
+        // The section's header line, the key's line in it (-1 if none) and where a new key goes (after its last line).
+        private static void FindIniKey(System.Collections.Generic.List<string> lines, string section, string key, out int head, out int line, out int end)
+        {
+            head = line = end = -1;
+            for (int i = 0; i < lines.Count; i++)
+            {
+                string s = lines[i].Trim();
+                int eq = s.IndexOf('=');
+                if (s.StartsWith("["))
+                {
+                    if (head >= 0) break;
+                    if (s.IndexOf(']') > 0 && string.Equals(s.Substring(1, s.IndexOf(']') - 1).Trim(), section, StringComparison.OrdinalIgnoreCase)) head = end = i;
+                }
+                else if (head >= 0 && s.Length > 0)
+                {
+                    end = i;
+                    if (line < 0 && eq > 0 && string.Equals(s.Substring(0, eq).Trim(), key, StringComparison.OrdinalIgnoreCase)) line = i;
+                }
+            }
+            end++;
+        }
 
         bool bLizenzOK=false;
 
