@@ -138,7 +138,7 @@ Public Class clsDALRETROSteuerbutton
 
         ' A button with no commands at all is only a warning, not an error.
         If anz = 0 Then
-            myLog.log("M_1041", ZalleRex.clsLog.eLogEintragsTyp.warningMsg, Me)
+            myLog.log("M_1041", ZalleRex.clsLog.eLogEintragsTyp.Warnung, Me)
             myValidateRslt = myValidateRslt Or GlobalKonstsVars.eValidateResult.Warnung
         End If
 

@@ -106,7 +106,7 @@ Public Class clsDALRETROText
         End Set
     End Property
     <Browsable(False), XmlIgnore()> _
-    Public ReadOnly Property Variablenliste() As clsSimpleTerminalelementList Implements IBEConvertToGALDEVIKMacro.Variablenliste
+    Public ReadOnly Property Variablenliste() As clsSimpleTerminalelementList
         Get
             ' Only reading Hardware.VariablenListe sits inside the Try, so a device without
             ' hardware yields an empty list. A missing top-level parent is not caught.
@@ -272,15 +272,15 @@ Public Class clsDALRETROText
             MyBase.UpdateLook()
             Dim aktBild As Bitmap = PreviewEX(Farbe_transparent)
             With myMDraw
-                .LoadPicture(aktBild, MetaDraw.PictureSource.mdFromObject)
+                .LoadPicture(aktBild, MetaDraw.PictureSource.Picture)
                 ' The bounds and Hoehe/Breite are taken from the rendered bitmap, so a changed
                 ' label or font resizes the element.
-                .ObjSetBounds(New Rectangle(myBegrenzung.Bounds.Left, myBegrenzung.Bounds.Top, aktBild.Width, aktBild.Height), MetaDraw.CoordType.mdPixel)
+                .ObjSetBounds(New Rectangle(myBegrenzung.Bounds.Left, myBegrenzung.Bounds.Top, aktBild.Width, aktBild.Height), MetaDraw.CoordType.Pixels)
                 myBegrenzung.Hoehe = aktBild.Height
                 myBegrenzung.Breite = aktBild.Width
                 myStatus = eStatus.ischanged
                 .BackColor = Farbe_transparent
-                .BackStyle = MetaDraw.BackStyle.mdTransparent
+                .BackStyle = MetaDraw.BackStyle.Transparent
                 myMDrawID = .Current
             End With
         End If

@@ -300,7 +300,7 @@ Public Class clsDALRETROTouchbutton
         If Not myMDraw Is Nothing Then
             With myMDraw
                 .BackColor = Farbe_transparent
-                .BackStyle = WELRONEX.MetaDraw.BackStyle.mdTransparent
+                .BackStyle = WELRONEX.MetaDraw.BackStyle.Transparent
             End With
         End If
 

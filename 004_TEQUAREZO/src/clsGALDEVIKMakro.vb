@@ -129,7 +129,7 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
         If myMakroTerminalID < 0 Then
             Result = GlobalKonstsVars.eValidateResult.Warnung
             'Makro muß übergeben sein
-            aktlog.log("M_1127", clsLog.eLogEintragsTyp.warning, Me)
+            aktlog.log("M_1127", clsLog.eLogEintragsTyp.Warnung, Me)
         Else
             Select Case myExecuteMode
                 ' Direct mode sends the text itself and needs no lookup.
@@ -150,7 +150,7 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
                             myMakroTerminalID = makroID
                             If makroID > 0 Then
                                 'Makroeinfügefehler mit Namen und TerminalID
-                                aktlog.log(dafArr, "M_1131", clsLog.eLogEintragsTyp.warning, Me)
+                                aktlog.log(dafArr, "M_1131", clsLog.eLogEintragsTyp.Warnung, Me)
                                 Result = GlobalKonstsVars.eValidateResult.Warnung
                             Else
                                 ' When no macro with the same data exists, the macro is added
@@ -160,7 +160,7 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
                                 If myMakroTerminalID <> makro.TerminalID Then
                                     Result = GlobalKonstsVars.eValidateResult.Warnung
                                     'Makroeinfügefehler mit Namen und TerminalID
-                                    aktlog.log(dafArr, "M_1131", clsLog.eLogEintragsTyp.warning, Me)
+                                    aktlog.log(dafArr, "M_1131", clsLog.eLogEintragsTyp.Warnung, Me)
                                 End If
                             End If
                             myMakroTerminalID = makroID

@@ -341,7 +341,7 @@ Public Class clsLCNStatusbereich
                     myAnzeigestellen = 6
                     myNachkommastellen = 0
                     myRahmen = 0
-                    Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.rechtsbuendig
+                    Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.right
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
                     myAnzeigestellen = 5
                     myNachkommastellen = 1
@@ -393,14 +393,14 @@ Public Class clsLCNStatusbereich
                 myBitmap = Me.GetPreviewbitmap(Me.myFormatText.GetTextsize(Me.Vorschau, ZalleRex.clsFormatRasterText.eRastertextsizeMode.Standard))
                 GraphicsObj = Graphics.FromImage(myBitmap)
                 ' Numeric kinds are always drawn right-aligned, matching what validate enforces.
-                Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.rechtsbuendig
+                Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.right
                 GraphicsObj.DrawImageUnscaled(myFormatText.toBitmap(Me.Vorschau, Me.myFarbeText.Text), 0, 0)
 
             Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Text, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zeit, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Textauswahltabelle, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.LCNVar
                 Me.myFormatText.Parent = Me
                 myBitmap = Me.GetPreviewbitmap(Me.myFormatText.GetTextsize(Me.Vorschau, ZalleRex.clsFormatRasterText.eRastertextsizeMode.Standard))
                 GraphicsObj = Graphics.FromImage(myBitmap)
-                Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.linksbuendig
+                Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.left
                 GraphicsObj.DrawImageUnscaled(myFormatText.toBitmap(Me.Vorschau, Me.myFarbeText.Text), 0, 0)
 
             Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Bild
@@ -556,9 +556,9 @@ Public Class clsLCNStatusbereich
                 .Current = CInt(Me.Parent.MDrawID)
 
                 aktBitmap = Preview(aktRectangle.Size)
-                .LoadPicture(aktBitmap, WELRONEX.MetaDraw.PictureSource.Bitmap)
+                .LoadPicture(aktBitmap, WELRONEX.MetaDraw.PictureSource.Picture)
                 ' The object takes the bitmap's size, so text kinds resize to their rendered text.
-                .ObjSetBounds(New Rectangle(CType(Me.myParent.Begrenzung.bounds.location, System.Drawing.Point), aktBitmap.Size), WELRONEX.MetaDraw.CoordType.Metaworld)
+                .ObjSetBounds(New Rectangle(CType(Me.myParent.Begrenzung.bounds.location, System.Drawing.Point), aktBitmap.Size), WELRONEX.MetaDraw.CoordType.Logic)
                 Select Case myAnzeigeArt
                     Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, _
                         ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital, _
@@ -577,7 +577,7 @@ Public Class clsLCNStatusbereich
                     .BackStyle = WELRONEX.MetaDraw.BackStyle.Transparent
                 Else
                     .BackColor = Me.myFarbeText.Hintergrund
-                    .BackStyle = WELRONEX.MetaDraw.BackStyle.Solid
+                    .BackStyle = WELRONEX.MetaDraw.BackStyle.Opaque
                 End If
                 ' The id MetaDraw reports after loading is stored back on the parent.
                 Me.myParent.MDrawID = .Current
@@ -655,9 +655,9 @@ Public Class clsLCNStatusbereich
         Select Case Me.myAnzeigeArt
 
             Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
-                If Me.myFormatText.hAusrichtung <> ZalleRex.clsFormat.eHorizontalalign.rechtsbuendig Then
+                If Me.myFormatText.hAusrichtung <> ZalleRex.clsFormat.eHorizontalalign.right Then
                     aktlog.log("Derzeit nur rechtsbündige Ausrichtung unterstützt - wurde umgestellt", ZalleRex.clsLog.eLogEintragsTyp.Info, Me)
-                    Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.rechtsbuendig
+                    Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.right
                     res = res Or ZalleRex.GlobalKonstsVars.eValidateResult.Bearbeitet
                 End If
             Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Text

@@ -238,7 +238,7 @@ Partial Public Class clsQUAREZO
                 For Each se In CType(mySeitenliste, ArrayList)
                     If Left(se.Text, 1) = "<" Then Continue For
                     If Navigationsziele.Contains(se.Text) Then Continue For
-                    myLog.log(se.Text, "M_1045", clsLog.eLogEintragsTyp.cWarnung, Me)
+                    myLog.log(se.Text, "M_1045", clsLog.eLogEintragsTyp.Warnung, Me)
                 Next
 
                 ' Cleanup has to run before myUsedTerminalRasterFonts is set to Nothing, because

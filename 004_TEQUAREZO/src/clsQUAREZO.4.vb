@@ -154,7 +154,7 @@ Partial Public Class clsQUAREZO
             tabelle.Clear()
             adapter.Fill(tabelle)
             ZalleRex.GlobalKonstsVars.Info.ProgressInit("Projekt importieren", False)
-            myLog.log("Import Projekt " & System.IO.Path.GetFileNameWithoutExtension(DBname), ZalleRex.clsLog.eLogEintragsTyp.Ueberschrift)
+            myLog.log("Import Projekt " & System.IO.Path.GetFileNameWithoutExtension(DBname), ZalleRex.clsLog.eLogEintragsTyp.Header)
             myLog.log("TE Version : " & Application.ProductVersion & " / " & ZalleRex.GlobalKonstsVars.Lizenz.UserName, Nothing)
             If Not Directory.Exists(Me.Basispfad & "\Dateien") Then
                 Directory.CreateDirectory(Me.Basispfad & "\Dateien")

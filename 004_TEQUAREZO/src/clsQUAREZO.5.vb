@@ -21,7 +21,7 @@ Partial Public Class clsQUAREZO
 
                 'Suchen und Prüfen der Seitendaten
                 If Not System.IO.File.Exists(Path.GetDirectoryName(con.DataSource) & "\" & sourceRow("filename")) Then
-                    myLog.log("Seitendatei nicht gefunden : " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Import_Fehler, Me)
+                    myLog.log("Seitendatei nicht gefunden : " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Fehler, Me)
                     Exit Sub
                 End If
 
@@ -88,17 +88,17 @@ Partial Public Class clsQUAREZO
                                     ' overwriting an existing file of the same name.
                                     System.IO.File.Copy(sourceFile, targetFile, True)
                                 Else
-                                    myLog.log(.Hintergrundbild, "E_1003", clsLog.eLogEintragsTyp.Import_Fehler, S)
+                                    myLog.log(.Hintergrundbild, "E_1003", clsLog.eLogEintragsTyp.Fehler, S)
                                 End If
                             Else
-                                myLog.log("Bildbaustein nicht in DB gefunden " & id_bausteine, clsLog.eLogEintragsTyp.Import_Fehler, S)
+                                myLog.log("Bildbaustein nicht in DB gefunden " & id_bausteine, clsLog.eLogEintragsTyp.Fehler, S)
                             End If
                             dt_bausteine = Nothing
 
                             da.Dispose()
                         End If
                     Else
-                        myLog.log("Hintergrundbild nicht in DB gefunden " & sourceRow("Hintergrundbild_ID"), clsLog.eLogEintragsTyp.Import_Fehler, S)
+                        myLog.log("Hintergrundbild nicht in DB gefunden " & sourceRow("Hintergrundbild_ID"), clsLog.eLogEintragsTyp.Fehler, S)
                     End If
                 End If
 
@@ -109,7 +109,7 @@ Partial Public Class clsQUAREZO
                 dt.Clear()
                 da.Fill(dt)
                 ' The progress maximum is the number of drawing objects on the page.
-                Dim pi As ZalleRex.ctlProgressinfo = ZalleRex.GlobalKonstsVars.Info.GetProgressinfo("", .MDraw.ObjCount(WELRONEX.MetaDraw.ObjHandle.Object_1), False)
+                Dim pi As ZalleRex.ctlProgressinfo = ZalleRex.GlobalKonstsVars.Info.GetProgressinfo("", .MDraw.ObjCount(WELRONEX.MetaDraw.ObjHandle.Container), False)
 
                 Dim Trenner() As Char = {"/"}
 
@@ -117,7 +117,7 @@ Partial Public Class clsQUAREZO
                 'Alle Objekte ausser Writer behandeln
 
                 Dim eobjekttyp As eTE2Objekttypen
-                .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.LastObject)
+                .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.Last)
                 ' The drawing is walked from the last object backwards, and handles of 10 or below
                 ' are never visited. DoEvents keeps the form responsive and lets a cancel request
                 ' stop the loop.
@@ -134,7 +134,7 @@ Partial Public Class clsQUAREZO
                             ' objects, the type part is used only for the log message.
                             If dt.Select("ID=" & .MDraw.ObjTag.Split(Trenner, 2)(0)).Length = 0 Then
                                 eobjekttyp = [Enum].Parse(GetType(eTE2Objekttypen), .MDraw.ObjTag.Split(Trenner, 2)(1))
-                                myLog.log("Objekt nicht gefunden für " & eobjekttyp.ToString(), clsLog.eLogEintragsTyp.Import_unbekannt, S)
+                                myLog.log("Objekt nicht gefunden für " & eobjekttyp.ToString(), clsLog.eLogEintragsTyp.Warnung, S)
                             Else
                                 sourceRow = dt.Select("ID=" & .MDraw.ObjTag.Split(Trenner, 2)(0))(0)
                                 eobjekttyp = [Enum].Parse(GetType(eTE2Objekttypen), sourceRow("Objekttyp"))
@@ -142,59 +142,59 @@ Partial Public Class clsQUAREZO
 
                                 Select Case eobjekttyp
                                     Case eTE2Objekttypen.Navigationsbutton
-                                        myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Import_Ok, S)
+                                        myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Info, S)
                                         ImportTE2NavButton(sourceRow, S, con)
                                     Case eTE2Objekttypen.Steuerbutton
-                                        myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Import_Ok, S)
+                                        myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Info, S)
                                         ImportTE2SteuerButton(sourceRow, S, con)
                                     Case eTE2Objekttypen.Timerbutton
-                                        myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Import_Ok, S)
+                                        myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Info, S)
                                         ImportTE2TimerButton(sourceRow, S, con)
                                     Case eTE2Objekttypen.Statusanzeige
-                                        myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Import_Ok, S)
+                                        myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Info, S)
                                         ImportTE2Statuscontrol(sourceRow, S, con)
                                     ' Text labels are skipped in the first pass on purpose; they
                                     ' are handled in the second pass below.
                                     Case eTE2Objekttypen.Textfeld
                                     Case eTE2Objekttypen.Bild_Icon
-                                        myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Import_Ok, S)
+                                        myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Info, S)
                                         ImportTE2Bild(sourceRow, S, con)
                                     Case Else
-                                        myLog.log("Import fehlt für " & eobjekttyp.ToString(), clsLog.eLogEintragsTyp.Import_unbekannt, S)
+                                        myLog.log("Import fehlt für " & eobjekttyp.ToString(), clsLog.eLogEintragsTyp.Warnung, S)
                                 End Select
                             End If
                         Catch ex As Exception
                             ' A failing object is logged and the walk moves on to the next one.
-                            myLog.log("Fehlerbei Import: " & ex.ToString, clsLog.eLogEintragsTyp.Import_Fehler, S)
+                            myLog.log("Fehlerbei Import: " & ex.ToString, clsLog.eLogEintragsTyp.Fehler, S)
                         End Try
                     Else
                         ' Untagged objects are plain drawing elements. Lines and (rounded)
                         ' rectangles become shapes, and types 11 and 0 are skipped without a log
                         ' entry.
-                        myLog.log("Import " & .MDraw.ObjType.ToString, clsLog.eLogEintragsTyp.Import_ok, S)
+                        myLog.log("Import " & .MDraw.ObjType.ToString, clsLog.eLogEintragsTyp.Info, S)
                         Select Case .MDraw.ObjType
-                            Case WELRONEX.MetaDraw.ObjectTypes.ObjGline
+                            Case WELRONEX.MetaDraw.ObjectTypes.Line
                                 ImportTE2Shape(S)
                                 'Shape
-                            Case WELRONEX.MetaDraw.ObjectTypes.ObjGrect, WELRONEX.MetaDraw.ObjectTypes.ObjGrectRound
+                            Case WELRONEX.MetaDraw.ObjectTypes.Rectangle, WELRONEX.MetaDraw.ObjectTypes.RoundRect
                                 ImportTE2Shape(S)
                             Case 11 'möglicherweise Hitliste-Kopfdaten
                             Case 0
                             Case Else
-                                myLog.log("Import fehlt für" & .MDraw.ObjType.ToString, clsLog.eLogEintragsTyp.Import_unbekannt, S)
+                                myLog.log("Import fehlt für" & .MDraw.ObjType.ToString, clsLog.eLogEintragsTyp.Warnung, S)
                         End Select
                     End If
                     ' PrevObject is called in both the normal and the error path; otherwise a
                     ' failing object would be revisited forever.
-                    .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.PrevObject)
+                    .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.Prev)
                     Catch ex As Exception
                     ZalleRex.GlobalKonstsVars.Info.ShowFehler(ex, "Fehler bei Import")
-                    .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.PrevObject)
+                    .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.Prev)
                     End Try
                 End While
 
                 'Variante 1 --------------------------------------------------------------------------------
-                .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.LastObject)
+                .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.Last)
                 ' This second pass imports text labels only after every button has run its caption
                 ' search. A label used as a caption has its tag cleared there, so it fails the tag
                 ' test here and is not imported a second time as a standalone label.
@@ -208,14 +208,14 @@ Partial Public Class clsQUAREZO
 
                     Select Case eobjekttyp
                         Case eTE2Objekttypen.Textfeld
-                            myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Import_Ok, S)
+                            myLog.log("Import " & eobjekttyp.ToString & " " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Info, S)
                             t2 = ImportTE2Systext(sourceRow, S, con)
                             ' Labels imported as captions are never added to the page; only labels
                             ' reached here are.
                             .TEObjekte.Add(t2)
                     End Select
                     End If
-                    .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.PrevObject)
+                    .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.Prev)
                 End While
 
                 ' Saving comes after both passes, so the saved page holds the captions and the
@@ -244,30 +244,30 @@ Partial Public Class clsQUAREZO
             ' Start and end points are derived from the bounds, so the bounds must be set first.
             Shape.SetStartEndpunktLinie()
             Select Case .ObjType
-                Case WELRONEX.MetaDraw.ObjectTypes.ObjGrectRound
+                Case WELRONEX.MetaDraw.ObjectTypes.RoundRect
                     If .FillStyle = WELRONEX.MetaDraw.FillStyle.Transparent Then
                         Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.RechteckR_Hohl
                     Else
                         Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.RechteckR_Voll
                     End If
-                Case WELRONEX.MetaDraw.ObjectTypes.ObjGrect
+                Case WELRONEX.MetaDraw.ObjectTypes.Rectangle
                     If .FillStyle = WELRONEX.MetaDraw.FillStyle.Transparent Then
                         Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.Rechteck_Hohl
                     Else
                         Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.Rechteck_Voll
                     End If
-                Case WELRONEX.MetaDraw.ObjectTypes.ObjGline
+                Case WELRONEX.MetaDraw.ObjectTypes.Line
                     Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.Linie
             End Select
 
             Select Case .ObjType
                 ' Rectangles get a 1 px frame in the line colour and are filled with the fill
                 ' colour; lines get no frame.
-                Case WELRONEX.MetaDraw.ObjectTypes.ObjGrectRound, WELRONEX.MetaDraw.ObjectTypes.ObjGrect
+                Case WELRONEX.MetaDraw.ObjectTypes.RoundRect, WELRONEX.MetaDraw.ObjectTypes.Rectangle
                     Shape.Vordergrund = .FillColor
                     Shape.Rahmenfarbe = .LineColor
                     Shape.Rahmen = 1
-                Case WELRONEX.MetaDraw.ObjectTypes.ObjGline
+                Case WELRONEX.MetaDraw.ObjectTypes.Line
                     Shape.Linienfarbe = .LineColor
                     Shape.Rahmen = 0
             End Select
@@ -290,7 +290,7 @@ Partial Public Class clsQUAREZO
             ' Names containing "Kopie" are replaced by a newly generated name.
             If InStr(nav.Bezeichnung, "Kopie") > 0 Then
                 nav.SetNewBezeichnung()
-                myLog.log("Button umbenannt zu" & nav.Bezeichnung, clsLog.eLogEintragsTyp.Import_ok, nav)
+                myLog.log("Button umbenannt zu" & nav.Bezeichnung, clsLog.eLogEintragsTyp.Info, nav)
             End If
             nav.QuelleButtondarstellung = ZalleRex.GlobalKonstsVars.eDALRETROQuelleButtonDarstellung.individuell
             nav.Buttondarstellung.Darstellung = ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfaches_Bloecke
@@ -349,7 +349,7 @@ Partial Public Class clsQUAREZO
                     If dt.Rows.Count > 0 Then
                         nav.Zielseite = dt.Rows(0)("Bezeichnung")
                     Else
-                        myLog.log("Zielseite nicht gefunden ID:" & Zielseite_ID, clsLog.eLogEintragsTyp.Import_warnung, nav)
+                        myLog.log("Zielseite nicht gefunden ID:" & Zielseite_ID, clsLog.eLogEintragsTyp.Warnung, nav)
                     End If
                 Case -1
                     nav.Zielseite = 0
@@ -373,13 +373,13 @@ Partial Public Class clsQUAREZO
 
             ' The overlap result is read back through the selection (LastSelected/PrevSelected),
             ' so all selections are cleared first and earlier selections cannot pass for overlaps.
-            .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.FirstObject)
+            .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.First)
             While (.MDraw.Current > 10)
                 .MDraw.ObjSelected = False
-                .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.PrevObject)
+                .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.Prev)
             End While
             .MDraw.Current = Ursprung
-            Dim t As Integer = .MDraw.ObjectsOverlappedBy(WELRONEX.MetaDraw.ObjHandle.Object_5, CType(WELRONEX.MetaDraw.OverlappedFlags.OverlappedCenter Or WELRONEX.MetaDraw.OverlappedFlags.OverlappedBy, WELRONEX.MetaDraw.OverlappedFlags))
+            Dim t As Integer = .MDraw.ObjectsOverlappedBy(WELRONEX.MetaDraw.ObjHandle.Current, CType(WELRONEX.MetaDraw.OverlappedFlags.Partly Or WELRONEX.MetaDraw.OverlappedFlags.Select, WELRONEX.MetaDraw.OverlappedFlags))
             If t > 0 Then
 
                 .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.LastSelected)
@@ -413,7 +413,7 @@ Partial Public Class clsQUAREZO
                         .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.PrevSelected)
                     End While
                 Catch ex As Exception
-                    myLog.log(ex.ToString, clsLog.eLogEintragsTyp.Import_Fehler, b)
+                    myLog.log(ex.ToString, clsLog.eLogEintragsTyp.Fehler, b)
                 End Try
 
                 dt = Nothing

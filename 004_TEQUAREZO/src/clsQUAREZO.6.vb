@@ -165,7 +165,7 @@ Partial Public Class clsQUAREZO
             ' only traced.
             If InStr(myButton.Bezeichnung, "Kopie") > 0 Then
                 myButton.SetNewBezeichnung()
-                Call myLog.log("Button umbenannt zu" & myButton.Bezeichnung, clsLog.eLogEintragsTyp.Trace, myButton)
+                Call myLog.log("Button umbenannt zu" & myButton.Bezeichnung, clsLog.eLogEintragsTyp.Info, myButton)
             End If
             myButton.QuelleButtondarstellung = GlobalKonstsVars.eDALRETROQuelleButtonDarstellung.individuell
 
@@ -274,7 +274,7 @@ Partial Public Class clsQUAREZO
             myButton.Bezeichnung = Objektdaten("Bezeichnung")
             If InStr(myButton.Bezeichnung, "Kopie") > 0 Then
                 myButton.SetNewBezeichnung()
-                Call myLog.log("Button umbenannt zu" & myButton.Bezeichnung, clsLog.eLogEintragsTyp.Trace, myButton)
+                Call myLog.log("Button umbenannt zu" & myButton.Bezeichnung, clsLog.eLogEintragsTyp.Info, myButton)
             End If
 
 

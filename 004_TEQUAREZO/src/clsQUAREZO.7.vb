@@ -45,7 +45,7 @@ Partial Public Class clsQUAREZO
 
         sta.MDraw = Seite.MDraw
         ' Bounds come from the page's MetaDraw object in device coordinates.
-        sta.Begrenzung.Bounds = Seite.MDraw.ObjGetBounds(WELRONEX.MetaDraw.CoordType.co_Device)
+        sta.Begrenzung.Bounds = Seite.MDraw.ObjGetBounds(WELRONEX.MetaDraw.CoordType.Pixels)
 
 
         ' Reset so that unsupported formats leave AnzeigeQuelle at Nothing. The Pollrate step
@@ -416,7 +416,7 @@ Partial Public Class clsQUAREZO
             End If
 
 
-            sta.Begrenzung.Bounds = Seite.MDraw.ObjGetBounds(WELRONEX.MetaDraw.CoordType.co_Device)
+            sta.Begrenzung.Bounds = Seite.MDraw.ObjGetBounds(WELRONEX.MetaDraw.CoordType.Pixels)
 
         End With
 

@@ -560,7 +560,7 @@ Public Class clsDALRETRONavigationsbutton
 
     '''<summary>aktuelle Seitenliste aus dem Parent übernehmen</summary>
     <System.ComponentModel.Browsable(False), XmlIgnore()> _
-    Public ReadOnly Property Seitenliste() As ArrayList Implements ZalleRex.Interfaces.iBENavigationsbutton.Seitenliste
+    Public ReadOnly Property Seitenliste() As ArrayList
         Get
             If Not myParent Is Nothing Then
                 Return CType(myParent.Seitenliste, ArrayList)
@@ -574,7 +574,7 @@ Public Class clsDALRETRONavigationsbutton
     '''<remarks>Dieser Wert wird nur für einen möglichen Export benötigt.
     ''' Er ist identisch mit dem Seitenwechsel als Kommando.</remarks>
     <System.ComponentModel.Browsable(False)> _
-    Public Property InternalStb() As clsDALRETROSeitenwechsel Implements ZalleRex.Interfaces.iBENavigationsbutton.InternalStb
+    Public Property InternalStb() As clsDALRETROSeitenwechsel
         Get
             Return myStB
         End Get

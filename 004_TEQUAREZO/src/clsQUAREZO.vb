@@ -39,7 +39,6 @@ Partial Public Class clsQUAREZO
 
 #End Region
 
-    <XmlIgnore()> Public SerialCom As clsSerialCom
 
     <XmlIgnore()> Public GALDEVIKRasterfontAttribute As clsQUAREZO.clsGALDEVIKRasterfontAttribute
     <XmlIgnore()> Public GALDEVIKColorAttribute As clsQUAREZO.clsGALDEVIKColorAttribute

@@ -175,7 +175,7 @@ Public Class clsSeite
 
         CreateSeitenPalette()
         Dim aktObjekt As clsGrafikObjekt
-        MDraw.RemoveObject(WELRONEX.MetaDraw.ObjHandle.Background)
+        MDraw.RemoveObject(WELRONEX.MetaDraw.ObjHandle.MainContainer)
         myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.alle
         For Each aktObjekt In myTEObjekte
             With aktObjekt
@@ -190,7 +190,7 @@ Public Class clsSeite
 
         Next
 
-        If MDraw.ObjCount(WELRONEX.MetaDraw.ObjHandle.Selection) > 0 Then
+        If MDraw.ObjCount(WELRONEX.MetaDraw.ObjHandle.Selected) > 0 Then
             MDraw.ObjSelected = False
         End If
 

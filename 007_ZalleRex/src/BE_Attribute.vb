@@ -191,7 +191,7 @@ Public Module BE_Attribute
         End Property
 
 
-        Public ReadOnly Property Collection(ByVal instance As Object) As System.Collections.ICollection
+        Default Public ReadOnly Property Collection(ByVal instance As Object) As System.Collections.ICollection
             Get
                 Dim myPropertyInstance As Object
                 Try

@@ -1235,7 +1235,7 @@ Public Module Divers
         ExtractZip = True
         ' This sets the code page for entry names in SharpZipLib for the whole process, so it also
         ' applies to all later zip operations.
-        ZipConstants.DefaultCodePage = 850
+        ZipStrings.CodePage = 850
         Try
             fcz.ExtractZip(zipfile, DestPath, "")
         Catch ex As UnauthorizedAccessException

@@ -6,6 +6,10 @@ Imports BE_Attribute
 
 <Serializable(), TypeConverter(GetType(clsTC_Custom)), VersionAttribute(1)>Public Class clsBaseGrafikObjektContainer
     Inherits clsGrafikObjekt
+
+    Public Sub New(ByVal Typname As String)
+        MyBase.New(Typname)
+    End Sub
     Protected Friend myBackcolor As clsColorlight
     Protected Friend myHintergrundbild As Object
     Protected Friend myPalette As clsPalette
@@ -502,11 +506,11 @@ Imports BE_Attribute
                 PreviewCreatemode = ePreviewCreatemode.Designer
                 ' The preview is loaded into MetaDraw first. The new item then becomes Current, so
                 ' bounds and colours apply to it and its id is kept as this container's.
-                myMDraw.LoadPicture(Me.Preview(), WELRONEX.MetaDraw.PictureSource.mdpicFromThis, WELRONEX.MetaDraw.PictureType.mdpicImageEx)
-                .ObjSetBounds(myBegrenzung.Bounds, WELRONEX.MetaDraw.CoordType.mdDesignerCoords)
+                myMDraw.LoadPicture(Me.Preview(), WELRONEX.MetaDraw.PictureSource.Picture, WELRONEX.MetaDraw.PictureType.Bitmap)
+                .ObjSetBounds(myBegrenzung.Bounds, WELRONEX.MetaDraw.CoordType.Logic)
                 myMDrawID = .Current
                 .BackColor = Farbe_transparent
-                .BackStyle = WELRONEX.MetaDraw.BackStyle.mdNormal
+                .BackStyle = WELRONEX.MetaDraw.BackStyle.Opaque
             End With
         End If
     End Sub

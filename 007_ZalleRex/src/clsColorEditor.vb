@@ -52,7 +52,7 @@ Public Class clsColorEditor
         ElseIf allowTrans.allowtransparentProperty = "" Then
             uc.allowTransparent = allowTrans.allowtransparent
         Else
-            uc.allowTransparent = allowTrans(context.Instance)
+            uc.allowTransparent = allowTrans.allowtransparent(context.Instance)
         End If
 
         'Hier: Palette kopieren

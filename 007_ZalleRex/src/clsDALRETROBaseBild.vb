@@ -194,18 +194,18 @@ Public Class clsDALRETROBaseBild
 
             MyBase.UpdateLook()
 
-            myPreviewCreatemode = clsGrafikObjekt.ePreviewCreatemode.Designer
+            PreviewCreatemode = clsGrafikObjekt.ePreviewCreatemode.Designer
 
             With myDrawingSurface
                 .LoadPicture(Preview(New Size(myBegrenzung.Breite, _
                                               myBegrenzung.Hoehe)), _
-                             WELRONEX.MetaDraw.PictureSource.mdPicFromImage, _
-                             WELRONEX.MetaDraw.PictureType.mdBMP)
+                             WELRONEX.MetaDraw.PictureSource.Picture, _
+                             WELRONEX.MetaDraw.PictureType.Bitmap)
                 .ObjSetBounds(myBegrenzung.Bounds)
                 ' Keeps the MetaDraw id of the picture just loaded.
                 myMDrawID = .Current
                 .BackColor = GlobalKonstsVars.Farbe_transparent
-                .BackStyle = WELRONEX.MetaDraw.BackStyle.mdTransparent
+                .BackStyle = WELRONEX.MetaDraw.BackStyle.Transparent
 
             End With
 
@@ -265,7 +265,7 @@ Public Class clsDALRETROBaseBild
                 Else
                     myLog.log(myDateiname, _
                               "E_1003", _
-                              clsLog.eLogEintragsTyp.Validierung, _
+                              clsLog.eLogEintragsTyp.Warnung, _
                               Me)
                 End If
             End If
@@ -284,7 +284,7 @@ Public Class clsDALRETROBaseBild
         If Not System.IO.File.Exists(ImagePath) Then
             aktlog.log(myDateiname, _
                        "E_1003", _
-                       clsLog.eLogEintragsTyp.Validierung, _
+                       clsLog.eLogEintragsTyp.Warnung, _
                        Me)
         End If
 

@@ -226,13 +226,12 @@ Public Class clsDALRETROBaseMediacontrol
                     pic = CType(myPalettequantizer, Quantizer).Quantize(pic)
                     myPalettequantizer = Nothing
                 End If
-                .LoadPicture(pic, PictureSource.Bitmap_Memory, PictureType.Bitmap) 'BILD
+                .LoadPicture(pic, PictureSource.Picture, PictureType.Bitmap) 'BILD
                 ' The size comes from the bitmap, which Preview always builds at myBegrenzung
                 ' size.
-                .ObjSetBounds(New System.Drawing.Rectangle(myBegrenzung.Bounds.Left, myBegrenzung.Bounds.Top, pic.Width, pic.Height), WELRONEX.MetaDraw.CoordType.Pixel)
+                .ObjSetBounds(New System.Drawing.Rectangle(myBegrenzung.Bounds.Left, myBegrenzung.Bounds.Top, pic.Width, pic.Height), WELRONEX.MetaDraw.CoordType.Pixels)
                 MDrawID = CInt(.Current)
             End With
-            isDirty = False
         End If
         pic.Dispose()
 

@@ -123,7 +123,7 @@ Public Class clsDALRETROBaseNavigationsLeiste
             With myMDraw
                 MyBase.UpdateLook()
                 hbmp = Me.Preview(bounds.Size)
-                .LoadPicture(CObj(hbmp), WELRONEX.MetaDraw.PictureSource.Bitmap)
+                .LoadPicture(CObj(hbmp), WELRONEX.MetaDraw.PictureSource.Picture)
                 .BackColor = Farbe_transparent
                 .BackStyle = WELRONEX.MetaDraw.BackStyle.Transparent
                 .ObjSetBounds(Me.myBegrenzung.Bounds)

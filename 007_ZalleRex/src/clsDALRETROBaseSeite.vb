@@ -18,6 +18,10 @@ Imports GlobalKonstsVars
 Partial Public Class clsDALRETROBaseSeite
     Inherits clsTEObjekt
 
+    Public Sub New(ByVal Typname As String)
+        MyBase.New(Typname)
+    End Sub
+
 #Region "Deklarationen / Properties allgemein"
 
 #Region "altes zeug"
@@ -814,7 +818,7 @@ Partial Public Class clsDALRETROBaseSeite
                             If refBTN.AutoUpdate Then
                                 If compBTN.AutoUpdate Then
                                     compBTN.AutoUpdate = False
-                                    aktlog.log("Autoupdate entfernt für " & compBTN.Bezeichnung & "/" & compBTN.AnzeigeQuelle.ToString, clsLog.eLogEintragsTyp.Information, compBTN)
+                                    aktlog.log("Autoupdate entfernt für " & compBTN.Bezeichnung & "/" & compBTN.AnzeigeQuelle.ToString, clsLog.eLogEintragsTyp.Info, compBTN)
                                 End If
 
                             End If
@@ -824,10 +828,10 @@ Partial Public Class clsDALRETROBaseSeite
                             If refBTN.AnzeigeQuelle.Intervall > 0 And compBTN.AnzeigeQuelle.Intervall > 0 Then
                                 If refBTN.AnzeigeQuelle.Intervall > compBTN.AnzeigeQuelle.Intervall Then
                                     refBTN.AnzeigeQuelle.Intervall = 0
-                                    aktlog.log("Intervallanfrage entfernt für " & refBTN.Bezeichnung & "/" & refBTN.AnzeigeQuelle.ToString, clsLog.eLogEintragsTyp.Information, refBTN)
+                                    aktlog.log("Intervallanfrage entfernt für " & refBTN.Bezeichnung & "/" & refBTN.AnzeigeQuelle.ToString, clsLog.eLogEintragsTyp.Info, refBTN)
                                 Else
                                     compBTN.AnzeigeQuelle.Intervall = 0
-                                    aktlog.log("Intervallanfrage entfernt für " & compBTN.Bezeichnung & "/" & compBTN.AnzeigeQuelle.ToString, clsLog.eLogEintragsTyp.Information, compBTN)
+                                    aktlog.log("Intervallanfrage entfernt für " & compBTN.Bezeichnung & "/" & compBTN.AnzeigeQuelle.ToString, clsLog.eLogEintragsTyp.Info, compBTN)
                                 End If
                             End If
                         End If

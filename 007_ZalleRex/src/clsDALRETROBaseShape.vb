@@ -349,13 +349,13 @@ Public Class clsDALRETROBaseShape
             With myMDraw
                 ' Any exception is swallowed, leaving whatever points were already assigned.
                 Try
-                    shapeleft = .ObjGetParams(0, 0, CoordType.mdPxDev)
+                    shapeleft = .ObjGetParams(0, 0, CoordType.Pixels)
 
                     ' Only acts when the first parameter of the current MetaDraw element is 2.
                     ' Points are read in device pixels.
                     If shapeleft = 2 Then
-                        shapetop = .ObjGetParams(0, 1, CoordType.mdPxDev)(0)
-                        shapebottom = .ObjGetParams(1, 1, CoordType.mdPxDev)(0)
+                        shapetop = .ObjGetParams(0, 1, CoordType.Pixels)(0)
+                        shapebottom = .ObjGetParams(1, 1, CoordType.Pixels)(0)
 
                         ' Orders the points so the start is the left one. When X is equal,
                         ' MetaDraw's order is kept.

@@ -179,7 +179,7 @@ Public Class clsDALRETROBaseShortTimerList
         ' Too many timers only logs warning M_1013 and does not change the result. With maxTimer
         ' 5, six timers warn and five do not.
         If Me.Count > maxTimer Then
-            aktlog.log("M_1013", clsLog.eLogEintragsTyp.WARNING, Parent)
+            aktlog.log("M_1013", clsLog.eLogEintragsTyp.Warnung, Parent)
         End If
         Dim myTimer As clsDALRETROShortTimer
         For Each myTimer In Me

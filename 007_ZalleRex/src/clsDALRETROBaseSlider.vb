@@ -50,8 +50,8 @@ Public Class clsDALRETROBaseSlider
                 myBegrenzung.Breite = myBoundsreal.Width
                 ' The preview bitmap is loaded from memory and disposed at the end of this method.
                 ' Bounds use its size, placed at the current left and top in device pixels.
-                .LoadPicture(graphicsObj, WELRONEX.MetaDraw.PictureSource.mdPicMem)
-                .ObjSetBounds(New Rectangle(myBegrenzung.Bounds.Left, myBegrenzung.Bounds.Top, graphicsObj.Width, graphicsObj.Height), WELRONEX.MetaDraw.CoordType.mdPxDev)
+                .LoadPicture(graphicsObj, WELRONEX.MetaDraw.PictureSource.Picture)
+                .ObjSetBounds(New Rectangle(myBegrenzung.Bounds.Left, myBegrenzung.Bounds.Top, graphicsObj.Width, graphicsObj.Height), WELRONEX.MetaDraw.CoordType.Pixels)
                 Me.MDrawID = .Current
             End With
         End If

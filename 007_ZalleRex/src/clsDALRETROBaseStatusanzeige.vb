@@ -106,10 +106,10 @@ Public Class clsDALRETROBaseStatusanzeige
 			' Current must point at this object before LoadPicture so the picture goes to it.
 			.Current = CType(myMDrawID, WELRONEX.MetaDraw.ObjHandle)
 			Bild = Preview()
-			.LoadPicture(Bild, WELRONEX.MetaDraw.PictureSource.misPalette)
+			.LoadPicture(Bild, WELRONEX.MetaDraw.PictureSource.Picture)
 			' The object keeps its location but takes the size of the bitmap, so the preview
 			' size sets the drawn size.
-			.ObjSetBounds(New Rectangle(myBegrenzung.Bounds.Location, Bild.Size), WELRONEX.MetaDraw.CoordType.RestrictedMWT)
+			.ObjSetBounds(New Rectangle(myBegrenzung.Bounds.Location, Bild.Size), WELRONEX.MetaDraw.CoordType.Logic)
 			MDrawID = CInt(.Current)
 		End With
 		MyBase.UpdateLook()
@@ -326,7 +326,7 @@ Public Class clsDALRETROBaseStatusanzeige
 	<Category("Darstellung")> _
 	Public ReadOnly Property Beispielwertskaliert() As String
 		Get
-			Return CType(myAnzeigeQuelle.GetAktValue, String)
+			Return CType(myAnzeigeQuelle.BeispielwertSkaliert(), String)
 		End Get
 	End Property
 #End Region

@@ -119,14 +119,14 @@ Public Class clsDALRETROBaseTouchbutton
             End If
 
 
-            aktMDraw.LoadPicture(normalPreview, PictureSource.lpsGraphicObject)
+            aktMDraw.LoadPicture(normalPreview, PictureSource.Picture)
 
             ' The canvas bounds keep the stored position but take the size of the final, possibly
             ' quantized, bitmap.
             aktMDraw.ObjSetBounds(New Rectangle( _
                                     myBegrenzung.Bounds.Left, myBegrenzung.Bounds.Top, _
                                     normalPreview.Width, normalPreview.Height _
-                                    ), CoordType.mdCoordVisible)
+                                    ), CoordType.Pixels)
             Me.MDrawID = CInt(aktMDraw.Current)
             aktMDraw = Nothing
         End If

@@ -61,7 +61,7 @@ Imports System.ComponentModel
 			' A missing top-level parent and a non-device parent are both reported as errors. The
 			' file check needs the device's Basispfad.
 			If oGeraet Is Nothing Then
-				aktlog.log("kein Zugriff auf Geraeteinstanz", clsLog.eLogEintragsTyp.Error_Renamed, Me)
+				aktlog.log("kein Zugriff auf Geraeteinstanz", clsLog.eLogEintragsTyp.Fehler, Me)
 				validate = validate Or eValidateResult.Fehler
 			ElseIf TypeOf (oGeraet) Is clsGeraet Then
 				Dim Audiofile As String = oGeraet.Basispfad & "\Dateien\" & myMediendatei
@@ -69,15 +69,15 @@ Imports System.ComponentModel
 					Dim filedetail As New System.IO.FileInfo(Audiofile)
 					' The limit is 5,000,000 bytes, which is a little under 5 MiB (5,242,880).
 					If filedetail.Length > 5000000 Then
-						aktlog.log("5 MB", "M_1061", clsLog.eLogEintragsTyp.Error_Renamed, Me)
+						aktlog.log("5 MB", "M_1061", clsLog.eLogEintragsTyp.Fehler, Me)
 						validate = validate Or eValidateResult.Fehler
 					End If
 				Else
-					aktlog.log(Audiofile, "E_1003", clsLog.eLogEintragsTyp.Error_Renamed, Me)
+					aktlog.log(Audiofile, "E_1003", clsLog.eLogEintragsTyp.Fehler, Me)
 					validate = validate Or eValidateResult.Fehler
 				End If
 			Else
-				aktlog.log("kein Zugriff auf Geraeteinstanz", clsLog.eLogEintragsTyp.Error_Renamed, Me)
+				aktlog.log("kein Zugriff auf Geraeteinstanz", clsLog.eLogEintragsTyp.Fehler, Me)
 				validate = validate Or eValidateResult.Fehler
 			End If
 		End If
@@ -115,7 +115,7 @@ Imports System.ComponentModel
 			' sind wir schon ganz oben
 			If Geraet IsNot Nothing Then
 				If Geraet.myLog IsNot Nothing Then
-					Geraet.myLog.log(myMediendatei, "E_1003", clsLog.eLogEintragsTyp.Error_Renamed, Me)
+					Geraet.myLog.log(myMediendatei, "E_1003", clsLog.eLogEintragsTyp.Fehler, Me)
 				End If
 			End If
 		End If

@@ -134,7 +134,7 @@ Imports System.ComponentModel
 			End If
 		End If
 		' An empty PIN gives Val 0, which passes the check.
-		intPin = Val(myPagePin) : If intPin < 0 Or intPin > 9999 Then aktlog.log("M_1065", clsLog.eLogEintragsTyp.Error_Renamed, Me) : validate = eValidateResult.Fehler
+		intPin = Val(myPagePin) : If intPin < 0 Or intPin > 9999 Then aktlog.log("M_1065", clsLog.eLogEintragsTyp.Fehler, Me) : validate = eValidateResult.Fehler
 	End Function
 
 	Public Overrides Function toXMLDoc(ByRef XMLDoc As Xml.XmlDocument, ByRef Knoten As Xml.XmlNode) As Xml.XmlNode

@@ -167,7 +167,7 @@ Public Class clsDALRETROShortTimer
         ' Exactly one command is expected: none is only a warning, more than one is an error.
         Select Case myBefehle.Count
             Case 0
-                aktlog.log("M_1041", clsLog.eLogEintragsTyp.Information, Me)
+                aktlog.log("M_1041", clsLog.eLogEintragsTyp.Info, Me)
                 ' Results are combined with Or, so each warning or error flag is kept.
                 result = result Or GlobalKonstsVars.eValidateResult.Warnung
             Case 1

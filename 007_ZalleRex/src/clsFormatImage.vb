@@ -216,7 +216,7 @@ Imports System.Drawing.Drawing2D
     ''' <param name="aktRahmen">Dicke des äußeren Rahmens</param>
     ''' <param name="aktPalette">Die für die Darstellung verwendete Palette (nur für Darstellungsmodus 'Raster' angehalten)</param>
     ''' <remarks></remarks>
-    Public Sub updateLook(ByVal client As System.Drawing.Graphics, ByVal Bild As System.Drawing.Image, ByVal aktRahmen As Integer, ByVal symbolischeTransparenz As Boolean, aktPalette As clsPalette)
+    Public Sub updateLook(ByVal client As System.Drawing.Graphics, ByVal Bild As System.Drawing.Image, ByVal aktRahmen As Integer, ByVal symbolischeTransparenz As Boolean, Optional aktPalette As clsPalette = Nothing)
         Dim newBackcolor As System.Drawing.Brush
         Dim clientbounds As System.Drawing.Rectangle = System.Drawing.Rectangle.Round(client.VisibleClipBounds)
         Dim Backcolor As System.Drawing.Color = System.Drawing.Color.Transparent

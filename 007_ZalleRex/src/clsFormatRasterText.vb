@@ -160,6 +160,36 @@ Partial Public Class clsFormatRasterText
         LoadRasterfontImagefromFNT()
     End Sub
 
+    ''' <summary>
+    ''' Reads the raster font file (.fnt) of Fontname from the device's font list: 256 characters
+    ''' one after another, each made of rows of (width + 7) \ 8 bytes, highest bit leftmost, as the
+    ''' font routines in Divers write them. The file holds no size: a name such as "Font 16x24"
+    ''' gives the width, otherwise a character is 8 pixels wide, and the height follows from the
+    ''' file length. The image holds the characters side by side, black on white.
+    ''' </summary>
+    Private Sub LoadRasterfontImagefromFNT()
+        Dim Datei As String = ""
+        For Each Eintrag As clsTerminalElement In RasterFontliste
+            If Eintrag.Text = myFontname Then Datei = Eintrag.Data
+        Next
+        Dim Daten() As Byte = IO.File.ReadAllBytes(Datei)
+        Dim Breite As Integer = 8
+        Dim Groesse As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(myFontname, "(\d+) *x *\d+")
+        If Groesse.Success Then Breite = CInt(Groesse.Groups(1).Value)
+        Dim BytesProZeile As Integer = (Breite + 7) \ 8
+        Dim Hoehe As Integer = Daten.Length \ (256 * BytesProZeile)
+        myRasterFontSize = New Size(Breite, Hoehe)
+        myRasterFontImage = New Bitmap(256 * Breite, Hoehe)
+        For Zeichen As Integer = 0 To 255
+            For Zeile As Integer = 0 To Hoehe - 1
+                For Spalte As Integer = 0 To Breite - 1
+                    Dim Wert As Byte = Daten((Zeichen * Hoehe + Zeile) * BytesProZeile + Spalte \ 8)
+                    myRasterFontImage.SetPixel(Zeichen * Breite + Spalte, Zeile, If((Wert And (&H80 >> (Spalte Mod 8))) <> 0, Color.Black, Color.White))
+                Next
+            Next
+        Next
+    End Sub
+
     Public Function CreateRCRasterFontbitmap() As String
         Dim aResult As String
         Dim aStartchar As String = " "
@@ -281,11 +311,11 @@ Partial Public Class clsFormatRasterText
             For aSpalte As Integer = 1 To Len(akttextzeilen(aZeile))
                 Dim aChar As String = Mid(akttextzeilen(aZeile), aSpalte, 1)
                 Select Case Me.myHalign
-                    Case eHorizontalalign.Links
+                    Case eHorizontalalign.left
                         aStart = 0
-                    Case eHorizontalalign.Rechts
+                    Case eHorizontalalign.right
                         aStart = (Begrenzung - Len(akttextzeilen(aZeile))) * myRasterFontSize.Width * Me.myZoomX
-                    Case eHorizontalalign.Zentriert
+                    Case eHorizontalalign.center
                         aStart = CInt(Int(CDbl(Begrenzung - Len(akttextzeilen(aZeile))) / 2) * myRasterFontSize.Width * Me.myZoomX)
                 End Select
 
@@ -366,14 +396,14 @@ Partial Public Class clsFormatRasterText
             For aSpalte As Integer = 1 To Len(akttextzeilen(aZeile))
                 Dim aChar As String = Mid(akttextzeilen(aZeile), aSpalte, 1)
                 Select Case Me.myHalign
-                    Case eHorizontalalign.Links
+                    Case eHorizontalalign.left
                         aStart = 0
-                    Case eHorizontalalign.Rechts
+                    Case eHorizontalalign.right
                         ' Lines are aligned against the longest line. With a longest line of 10, a
                         ' line of 7 and glyph width 6, right gives 18 and centered gives Int(1.5)
                         ' * 6 = 6.
                         aStart = CInt((Begrenzung - Len(akttextzeilen(aZeile))) * myRasterFontSize.Width)
-                    Case eHorizontalalign.Zentriert
+                    Case eHorizontalalign.center
                         aStart = CInt(Int(CDbl(Begrenzung - Len(akttextzeilen(aZeile))) / 2) * myRasterFontSize.Width)
                 End Select
 
@@ -421,12 +451,12 @@ Partial Public Class clsFormatRasterText
     Public Overrides Function GetNewObjectPosition(ByVal Bounds As RectangleF, ByVal Objectsize As Size, ByVal Rahmen As Integer) As PointF
         Dim ReturnX As Integer
         Select Case Me.myHalign
-            Case eHorizontalalign.Links
+            Case eHorizontalalign.left
                 ReturnX = Rahmen
-            Case eHorizontalalign.Zentriert
+            Case eHorizontalalign.center
                 ' CInt rounds halves to even, so (100 - 41) / 2 = 29.5 gives 30.
                 ReturnX = CInt((Bounds.Width - Objectsize.Width) / 2)
-            Case eHorizontalalign.Rechts
+            Case eHorizontalalign.right
                 ReturnX = CInt(Bounds.Width - Objectsize.Width - Rahmen)
         End Select
 
@@ -434,7 +464,7 @@ Partial Public Class clsFormatRasterText
         Select Case Me.myValign
             Case eVerticalAlign.Top
                 ReturnY = Rahmen
-            Case eVerticalAlign.Middle
+            Case eVerticalAlign.center
                 ReturnY = CInt((Bounds.Height - Objectsize.Height) / 2)
             Case eVerticalAlign.Bottom
                 ReturnY = CInt(Bounds.Height - Objectsize.Height - Rahmen)
@@ -534,7 +564,7 @@ Partial Public Class clsFormatRasterText
                 aYPos = Rahmen + aTextsize
             Case eVerticalAlign.Top
                 aYPos = Bounds.Hoehe - Rahmen
-            Case eVerticalAlign.Middle
+            Case eVerticalAlign.center
                 ' With Hoehe 50 and two 8-pixel lines, aTextsize is 16, aYPos starts at 33, and
                 ' the lines are placed at 25 and 17.
                 aYPos = CInt(Int((Bounds.Hoehe - aTextsize) / 2) + aTextsize)
@@ -544,13 +574,13 @@ Partial Public Class clsFormatRasterText
             aYPos -= Me.myRasterFontSize.Height * Me.myZoomY
 
             Select Case Me.myHalign
-                Case eHorizontalalign.Links
+                Case eHorizontalalign.left
                     aXPos = Rahmen
-                Case eHorizontalalign.Rechts
+                Case eHorizontalalign.right
                     ' Each line is aligned against the frame on its own, not against the longest
                     ' line as in toBitmap.
                     aXPos = Bounds.Breite - Rahmen - Len(akttextzeilen(aZeile)) * Me.myRasterFontSize.Width * Me.myZoomX
-                Case eHorizontalalign.Zentriert
+                Case eHorizontalalign.center
                     aXPos = CInt(Int((Bounds.Breite - (Len(akttextzeilen(aZeile)) * Me.myRasterFontSize.Width * Me.myZoomX)) / 2))
             End Select
 

@@ -268,12 +268,12 @@ Imports System.Drawing.Design
                 ' X is the centre of the bounds, and Center alignment centres the text on that
                 ' point.
                 aktStringalignment.Alignment = StringAlignment.Center
-            Case eHorizontalalign.leftAlign
+            Case eHorizontalalign.left
                 aktStringalignment.Alignment = StringAlignment.Near
                 ' This shifts the text left by half a space width to offset the leading space
                 ' spacing that GDI+ adds.
                 aktPosition.X = aktPosition.X - SpaceWidth(client) / 2.0F
-            Case eHorizontalalign.rightAlign
+            Case eHorizontalalign.right
                 ' Far alignment makes the text end at X, which is the right edge minus Rahmen.
                 aktStringalignment.Alignment = StringAlignment.Far
                 aktPosition.X = aktPosition.X + SpaceWidth(client) / 2.0F
@@ -296,23 +296,23 @@ Imports System.Drawing.Design
     Public Overloads Overrides Function GetNewObjectPosition(ByVal Bounds As RectangleF, ByVal Objectsize As Size, ByVal Rahmen As Integer) As PointF
         Dim X As Integer, Y As Integer
         Select Case myHalign
-            Case eHorizontalalign.leftAlign
+            Case eHorizontalalign.left
                 X = Rahmen
             Case eHorizontalalign.center
                 ' X is the anchor that StringFormat aligns to, so the object width is not used. Y
                 ' is the top edge of the text.
                 X = CInt((Bounds.Width / 2.0F))
-            Case eHorizontalalign.rightAlign
+            Case eHorizontalalign.right
                 X = CInt((Bounds.Width - Rahmen))
         End Select
 
         Select Case myValign
-            Case eVerticalAlign.oberkante
+            Case eVerticalAlign.top
                 Y = Rahmen
             Case eVerticalAlign.center
                 ' For example, a height of 40 and text 16 high give Y = 12.
                 Y = CInt(((Bounds.Height - Objectsize.Height) / 2.0F))
-            Case eVerticalAlign.unterkante
+            Case eVerticalAlign.bottom
                 Y = CInt(Bounds.Height - Objectsize.Height - Rahmen)
         End Select
         GetNewObjectPosition = New PointF(X, Y)

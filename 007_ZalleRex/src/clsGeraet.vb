@@ -527,7 +527,7 @@ Public Class clsGeraet
     If Not Directory.Exists(Path.GetDirectoryName(Ziel)) Then Directory.CreateDirectory(Path.GetDirectoryName(Ziel))
     ' This is a static SharpZipLib setting, so it applies to every zip operation in the process
     ' from here on.
-    ICSharpCode.SharpZipLib.Zip.ZipConstants.DefaultCodePage = 850
+    ICSharpCode.SharpZipLib.Zip.ZipStrings.CodePage = 850
 
     ' At most one backup per name and day is kept; a second run on the same day replaces the
     ' earlier file.

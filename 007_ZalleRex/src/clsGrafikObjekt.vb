@@ -35,6 +35,10 @@ Public Class clsGrafikObjekt
     Protected Friend myPreview As Bitmap
     Protected Friend myPalettequantizer As ImageManipulation.PaletteQuantizer
 
+    Public Sub New(ByVal Typname As String)
+        MyBase.New(Typname)
+    End Sub
+
     ''' <summary>
     ''' Fields marked XmlIgnore are left out when the object is serialized with XmlSerializer.
     ''' </summary>
@@ -66,10 +70,13 @@ Public Class clsGrafikObjekt
 
     <XmlIgnore()> _
     <UserLevel(eUserLevel.admin)> _
-    Public Overridable ReadOnly Property MDraw() As MetaDraw
+    Public Overridable Property MDraw() As MetaDraw
         Get
             Return myMDraw
         End Get
+        Set(ByVal value As MetaDraw)
+            myMDraw = value
+        End Set
     End Property
 
     <XmlIgnore()> _
@@ -273,7 +280,7 @@ Public Class clsGrafikObjekt
         ' MDraw must not be Nothing here.
         Dim newBitmap As New Bitmap(KonfigLokal.Anwendungsverzeichnis & "notfound.bmp")
         With Me.MDraw
-            .LoadPicture(CObj(newBitmap), plSourceObject)
+            .LoadPicture(CObj(newBitmap), Picture)
             ' The ID now points at the placeholder picture just loaded.
             myMDrawID = .Current
         End With

@@ -267,7 +267,7 @@ Public Class clsInfo
 
                 Select Case myLocalizer.showmode
 
-                    Case clsLocalizer.eMessageShowmode.show
+                    Case clsLocalizer.eMessageShowmode.always
 
                         .ctlShowMessageagain.Visible = False
                         ' The sound is played asynchronously before ShowDialog, because ShowDialog
@@ -275,7 +275,7 @@ Public Class clsInfo
                         Play(infotyp)
                         .ShowDialog()
 
-                    Case clsLocalizer.eMessageShowmode.showwithoptions
+                    Case clsLocalizer.eMessageShowmode.UserSelectable
 
                         ' Meldung als Text übergeben und Messagebox anzeigen
                         .ctlShowMessageagain.Visible = True

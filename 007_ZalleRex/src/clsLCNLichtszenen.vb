@@ -152,7 +152,7 @@ Public Class clsLCNLichtszenen
                 aFehlervars = Array.CreateInstance(GetType(String), 2)
                 aFehlervars(0) = strHelp
                 aFehlervars(1) = myAusgang.ToString
-                aktlog.log(aFehlervars, "M_1138", clsLog.eLogEintragsTyp.logFeld, Me)
+                aktlog.log(aFehlervars, "M_1138", clsLog.eLogEintragsTyp.Fehler, Me)
             Catch exp As Exception
 
             End Try

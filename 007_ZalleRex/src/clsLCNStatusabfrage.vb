@@ -31,7 +31,7 @@
             Case clsQuelleLCN.eSTAQuelle.A3
                 s &= Chr(&H28) & Chr(&H8) & Chr(&H1)
 
-            Case clsQuelleLCN.eSTAQuelle.Regler
+            Case clsQuelleLCN.eSTAQuelle.ReglerIst
                 ' Same first two bytes as A3. The third byte is 2 for Regler 1 and 4 for Regler 2,
                 ' which matches the 1..2 range in validate.
                 s &= Chr(40) & Chr(8) & Chr(2 * myRegler)
@@ -49,7 +49,7 @@
                 Case clsQuelleLCN.eSTAQuelle.A3
                 Case clsQuelleLCN.eSTAQuelle.A1, clsQuelleLCN.eSTAQuelle.A2
                 Case clsQuelleLCN.eSTAQuelle.A4, clsQuelleLCN.eSTAQuelle.A5
-                Case clsQuelleLCN.eSTAQuelle.Regler
+                Case clsQuelleLCN.eSTAQuelle.ReglerIst
                     .Add("Regler")
 
             End Select

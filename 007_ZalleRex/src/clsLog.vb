@@ -166,7 +166,7 @@ Public Class clsLog
     ''' Quelle may hold an eLogEintragsTyp instead of a source. In that case it sets the entry type
     ''' and no source is recorded. Any other value is logged as Info.
     ''' </summary>
-    Public Sub log(ByVal Message As String, ByRef Quelle As Object)
+    Public Sub log(ByVal Message As String, Optional ByRef Quelle As Object = Nothing)
         If Not Quelle Is Nothing Then
             If Quelle.GetType Is GetType(eLogEintragsTyp) Then
                 log(Nothing, Message, CType(Quelle, eLogEintragsTyp), Nothing)

@@ -8,6 +8,13 @@ Partial Public Class clsObjektBegrenzung
     ''' height of 0, the bottom-based conversion gives wrong values.
     ''' </summary>
     <System.Xml.Serialization.XmlIgnore()> Public myDisplaySize As Size
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal DisplaySize As Size)
+        myDisplaySize = DisplaySize
+    End Sub
     Dim myXPos, myYPos As Integer
 
     <System.ComponentModel.Browsable(False), System.Xml.Serialization.XmlIgnore()> _

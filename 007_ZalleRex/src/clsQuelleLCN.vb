@@ -157,6 +157,8 @@
         ReglerSoll = 6
         A3 = 8
         Schwellwert
+        A4
+        A5
     End Enum
     <System.ComponentModel.TypeConverter(GetType(clsTC_Enum)), System.ComponentModel.Editor(GetType(clsEnumEditor), GetType(System.Drawing.Design.UITypeEditor))> Public Enum eSkalierungsOption
         Prozent

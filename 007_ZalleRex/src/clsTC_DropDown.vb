@@ -24,7 +24,7 @@ Public Class clsTC_DropDown
     If SourceAttribute Is Nothing Then Return New TypeConverter.StandardValuesCollection(New String() {"no source"})
     ' The attribute returns the collection for the edited instance. Each entry is listed by its
     ' ToString.
-    Dim vals As ICollection = SourceAttribute.Item(context.Instance)
+    Dim vals As ICollection = SourceAttribute.Collection(context.Instance)
     Dim productCollection As New ArrayList
     For Each item As Object In vals
       productCollection.Add(item.ToString)

@@ -54,6 +54,33 @@ Public Class clsTerminalBitmap : Inherits clsTerminalElement
 
 #End Region
 
+#Region "new"
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Bild aus einer Datei; Text und Data halten den Dateinamen.
+    ''' </summary>
+    Public Sub New(ByVal Dateiname As String, ByVal Bildgroesse As Size, ByVal Typ As eBildTyp, ByVal Transparenz As Color)
+        MyBase.New(Dateiname, Dateiname)
+        Size = Bildgroesse
+        SrcTyp = Typ
+        DestTyp = Typ
+        Transparenzfarbe = Transparenz
+    End Sub
+
+    ''' <summary>
+    ''' Bild aus Rohdaten ohne Header (Palettenindizes).
+    ''' </summary>
+    Public Sub New(ByVal Rohdaten As Byte(), ByVal Name As String, ByVal Typ As eBildTyp, ByVal Transparenz As Color)
+        MyBase.New(Name, "")
+        RawBMPData = Rohdaten
+        SrcTyp = Typ
+        DestTyp = Typ
+        Transparenzfarbe = Transparenz
+    End Sub
+#End Region
+
 #Region "Functions"
     ''' <summary>
     ''' Geraet is late bound and must provide Basispfad, Createoptions.usegroupeddirs and myLog.

@@ -284,7 +284,7 @@ Public Class clsfrmAllgemein
                     ' path with that backslash at 35, 35 characters remain. If no backslash is
                     ' found, Kuerzen is 0 and the whole path is kept.
                     Dim Kuerzen As Integer = InStrRev(.Basispfad, "\", Len(.Basispfad) - 30)
-                    .myLog.log(Right(.Basispfad, Len(.Basispfad) - Kuerzen) & "\Log.xml", "M_1103", clsLog.eLogEintragsTyp.Info, Me)
+                    .myLog.log(Strings.Right(.Basispfad, Len(.Basispfad) - Kuerzen) & "\Log.xml", "M_1103", clsLog.eLogEintragsTyp.Info, Me)
                     .myLog.Show()
                 End With
                 Info.ProgressStop(pI, False)
@@ -576,7 +576,7 @@ Public Class clsfrmAllgemein
                             ' backslash lies at least 30 characters before the end, the title
                             ' always keeps at least the last 30 characters.
                             verzeichniszaehler = InStrRev(.Basispfad, "\", Len(.Basispfad) - 30)
-                            .myLog.log(Right(.Basispfad, Len(.Basispfad) - verzeichniszaehler) & "\Log.xml", "M_1103", clsLog.eLogEintragsTyp.Info, Me)
+                            .myLog.log(Strings.Right(.Basispfad, Len(.Basispfad) - verzeichniszaehler) & "\Log.xml", "M_1103", clsLog.eLogEintragsTyp.Info, Me)
                             .myLog.Show()
                         End With
 

@@ -14,6 +14,11 @@ Public Class clsfrmDetailinfo
     Public LastProgress As ctlProgressinfo
     Event Canceled()
 
+    Public Sub New(ByVal Titel As String)
+        InitializeComponent()
+        Text = Titel
+    End Sub
+
     Public Property AllowCancel() As Boolean
         Get
             Return cmdCancel.Visible

@@ -396,7 +396,7 @@ Partial Class clsfrmMain
     dockPaneStripToolWindowGradient1.InactiveTabGradient = tabGradient7
     dockPaneStripSkin1.ToolWindowGradient = dockPaneStripToolWindowGradient1
     dockPanelSkin1.DockPaneStripSkin = dockPaneStripSkin1
-    Me.ctlDockPanel.Skin = dockPanelSkin1
+    Me.ctlDockPanel.Theme = New DockPanelTheme.PlainTheme(dockPanelSkin1)
     Me.ctlDockPanel.TabIndex = 4
     '
     'clsfrmMain

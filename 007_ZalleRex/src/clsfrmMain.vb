@@ -161,6 +161,18 @@ Public Class clsfrmMain
   Public Sub ActivateForm(ByVal DstFormName As String)
   End Sub
 
+  ''' <summary>
+  ''' Gives the device the main window's functions, in the order its InitDelegaten reads them:
+  ''' status info, add form, load layout, remove forms, activate form.
+  ''' </summary>
+  Public Sub InitDelegaten(ByVal Geraet As clsGeraet)
+    Geraet.InitDelegaten(New Object() {New Divers.dShowStatusinfo(AddressOf ShowStatusinfo), _
+      New Divers.dAddForm2Main(AddressOf AddForm2Main), _
+      New Divers.dStringparameterDelegate(AddressOf ProgLayoutladen), _
+      New Divers.dStringparameterDelegate(AddressOf RemoveDocumentForms), _
+      New Divers.dStringparameterDelegate(AddressOf ActivateForm)})
+  End Sub
+
   Private Sub RemoveDockForms()
     Dim Pane As WeifenLuo.WinFormsUI.Docking.DockPane
     Dim i As Integer, j As Integer

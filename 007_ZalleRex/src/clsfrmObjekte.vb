@@ -73,7 +73,7 @@ Public Class clsfrmObjekte
 				with ctlObjektvorschau
 					' The picture is scaled to fit the fixed preview box, so no scroll bars
 					' are needed.
-					.AutoScale = WELRONEX.MetaDraw.AutoScaleMode.Image
+					.AutoScale = WELRONEX.MetaDraw.AutoScaleMode.FitToWindow
 					.ScrollBars = WELRONEX.MetaDraw.ScrollBarStyle.None 
 				end with 
 		End Select
@@ -176,7 +176,7 @@ Public Class clsfrmObjekte
 				Case 4
 					CtlAudioPreview.Visible = true
 					ctlObjektvorschau.Visible = false
-					CtlAudioPreview.Sound = e.SelectedObjectPath
+					CtlAudioPreview.Soundfile(False) = e.SelectedObjectPath
 				' List type values 0 and 5 leave both previews unchanged.
 				Case 0, 5
 				Case Else

@@ -53,7 +53,7 @@ Partial Class clsfrmSeiten
         Me.ctlSeitenvorschau.Name = "ctlSeitenvorschau"
         Me.ctlSeitenvorschau.Size = New System.Drawing.Size(136, 88)
         Me.ctlSeitenvorschau.TabIndex = 2
-        Me.ctlSeitenvorschau.TextVAlign = WELRONEX.MetaDraw.TextVAlign.mdCenter
+        Me.ctlSeitenvorschau.TextVAlign = WELRONEX.MetaDraw.TextVAlign.Center
         Me.ctlSeitenvorschau.WarningForUnsupportedOperatingSystem = False
         '
         'cmdAddSeite

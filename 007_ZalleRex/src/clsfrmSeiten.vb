@@ -43,9 +43,8 @@ Public Class clsfrmSeiten
     Private Sub clsfrmSeiten_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SetControlsBeschriftung(Me, Nothing, "")
         With ctlSeitenvorschau
-            .AutoScale = WELRONEX.MetaDraw.AutoScaleMode.AutoScaleBMP
-            .PictureOptions = .PictureOptions + WELRONEX.MetaDraw.PictureFlags.Best
-            .BackPictureAlignment = WELRONEX.MetaDraw.BackPictureAlignments.CenterScaled
+            .AutoScale = WELRONEX.MetaDraw.AutoScaleMode.FitToWindow
+            .BackPictureAlignment = WELRONEX.MetaDraw.BackPictureAlignments.Stretch
         End With
     End Sub
 
@@ -67,11 +66,11 @@ Public Class clsfrmSeiten
                 ' For "start.pgx" this tries Seiten\start.jpg first, then loads Seiten\start.pge
                 ' as a WMF.
                 If System.IO.File.Exists(myaktgeraet.Basispfad & "\Seiten\" & quickinfopfa & ".jpg") Then
-                    ctlSeitenvorschau.LoadPicture(myaktgeraet.Basispfad & "\Seiten\" & quickinfopfa & ".jpg", WELRONEX.MetaDraw.PictureSource.File)
+                    ctlSeitenvorschau.LoadPicture(myaktgeraet.Basispfad & "\Seiten\" & quickinfopfa & ".jpg", WELRONEX.MetaDraw.PictureSource.Picture)
                 ElseIf System.IO.File.Exists(myaktgeraet.Basispfad & "\Seiten\" & quickinfopfa & ".pge") Then
-                    ctlSeitenvorschau.LoadPicture(myaktgeraet.Basispfad & "\Seiten\" & quickinfopfa & ".pge", WELRONEX.MetaDraw.PictureSource.File, WELRONEX.MetaDraw.PictureType.mdWMF)
+                    ctlSeitenvorschau.LoadPicture(myaktgeraet.Basispfad & "\Seiten\" & quickinfopfa & ".pge", WELRONEX.MetaDraw.PictureSource.Picture, WELRONEX.MetaDraw.PictureType.Metafile)
                 Else
-                    ctlSeitenvorschau.LoadPicture("", WELRONEX.MetaDraw.PictureSource.File)
+                    ctlSeitenvorschau.LoadPicture("", WELRONEX.MetaDraw.PictureSource.Picture)
                 End If
                 frmMain.ActivateForm(quickinfopfa)
             End If

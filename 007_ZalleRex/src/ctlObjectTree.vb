@@ -695,7 +695,7 @@ Imports System.ComponentModel
                         seite.MDraw = New WELRONEX.MetaDraw.MetaDraw
                         With seite.MDraw
 
-                            .ScaleUnits = WELRONEX.MetaDraw.ScaleUnits.Measurement
+                            .ScaleUnits = WELRONEX.MetaDraw.ScaleUnits.Pixels
                             ' The page is drawn at the display's width and height, so the preview
                             ' has the proportions of the device screen before it is scaled down.
                             .OrigWidth = aktGeraet.Hardware.Display.Width

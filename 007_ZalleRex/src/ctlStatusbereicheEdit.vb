@@ -77,7 +77,7 @@ Public Class ctlStatusbereicheEdit
                     ctlBeispielwert.Minimum = .InputMin
                     ' Without a numeric scaled sample, the slider and the 0..100 toggle are
                     ' hidden.
-                    If Not IsNumeric(.Item(Nothing)) Then
+                    If Not IsNumeric(.BeispielwertSkaliert(Nothing)) Then
                         ctlBeispielwert.Visible = False
                         CheckBox1.Visible = False
                         Me.SetAktBereich()
@@ -155,7 +155,7 @@ Public Class ctlStatusbereicheEdit
 
         With Me.myAnzeigequelle
             ' Assigning to Integer rounds the scaled sample.
-            Dim AktBeispielwert As Integer = .Item(Me.ctlBeispielwert.Value)
+            Dim AktBeispielwert As Integer = .BeispielwertSkaliert(Me.ctlBeispielwert.Value)
 
             If Not .isBoolean Then 'bei Bool sowieso zu klein, weil intervallwert = 0
                 Dim MinBereichdelta As Integer = 1 * Me.myBereichRaster
@@ -313,7 +313,7 @@ Public Class ctlStatusbereicheEdit
             With Me.AnzeigeQuelle
                 ' Worked example: scaled window 0..100 with step 1 on a 358 px panel gives 101/358
                 ' ≈ 0.282 per pixel. The extra step gives the last value its own slot.
-                Me.myDisplayscalefaktor = (.Item(Me.myDisplayRight) - .Item(Me.myDisplayLeft) + .BeispielwertDeltaskaliert) / Me.ctlBereichpanel.Width
+                Me.myDisplayscalefaktor = (.BeispielwertSkaliert(Me.myDisplayRight) - .BeispielwertSkaliert(Me.myDisplayLeft) + .BeispielwertDeltaskaliert) / Me.ctlBereichpanel.Width
                 ' With the values above, CInt(1 / 0.564) = 2 px.
                 Me.myDisplayBereichoffset = CInt(.BeispielwertDeltaskaliert / (2 * Me.myDisplayscalefaktor))
                 ' Ticks fall every tenth of the raw window, but never below 1. For a window of
@@ -357,7 +357,7 @@ Public Class ctlStatusbereicheEdit
 
     Private Function ScaledWertfromPixelpos(ByVal aktPos As Integer) As Single
         ' Worked example: with the factor above, pixel 179 maps to Item(left) + 50.5.
-        Return Me.myAnzeigequelle.Item(myDisplayLeft) + aktPos * Me.myDisplayscalefaktor
+        Return Me.myAnzeigequelle.BeispielwertSkaliert(myDisplayLeft) + aktPos * Me.myDisplayscalefaktor
     End Function
 
     ''' <summary>
@@ -437,7 +437,7 @@ Public Class ctlStatusbereicheEdit
                         'der Bereich ist nur einstufig. deshalb hier kein Streifen mit 2 breite nötig. 
                         'Aber Punkt nimmt weniger Platz als Raster auf diesem Bereich ein
                         'der einstufige Bereich wird zentriert zwischen 2 stufen dargestellt
-                        tmpcurBereich.Left = myDisplayBereichoffset + 5 + ((Me.myaktBereich.Untergrenze - AnzeigeQuelle.Item(myDisplayLeft) - Me.myBereichRaster / 2) / Me.myDisplayscalefaktor)
+                        tmpcurBereich.Left = myDisplayBereichoffset + 5 + ((Me.myaktBereich.Untergrenze - AnzeigeQuelle.BeispielwertSkaliert(myDisplayLeft) - Me.myBereichRaster / 2) / Me.myDisplayscalefaktor)
                         If tmpcurBereich.Left < 0 Then
                             tmpcurBereich.Width += tmpcurBereich.Left
                             tmpcurBereich.Left = 0
@@ -453,7 +453,7 @@ Public Class ctlStatusbereicheEdit
                         Me.lblBereichmarker.Text = Me.myaktBereich.Untergrenze.ToString
 
                     Else
-                        tmpcurBereich.Left = Me.myDisplayBereichoffset + ((Me.myaktBereich.Untergrenze - Me.AnzeigeQuelle.Item(Me.myDisplayLeft)) / Me.myDisplayscalefaktor)
+                        tmpcurBereich.Left = Me.myDisplayBereichoffset + ((Me.myaktBereich.Untergrenze - Me.AnzeigeQuelle.BeispielwertSkaliert(Me.myDisplayLeft)) / Me.myDisplayscalefaktor)
                         tmpcurBereich.Width = CInt((Me.myaktBereich.Obergrenze - Me.myaktBereich.Untergrenze) / Me.myDisplayscalefaktor)
                         If tmpcurBereich.Left < 0 Then
                             tmpcurBereich.Width += tmpcurBereich.Left
@@ -502,8 +502,8 @@ Public Class ctlStatusbereicheEdit
         Me.ctlBereichmarker.Text = ""
         Me.ctlBereichpanel.Controls.Add(Me.ctlBereichmarker)
         Me.ctlBereichpanel.Controls.Add(Me.lblBereichmarker)
-        Me.lblDisplayLeft.Text = Me.myAnzeigequelle.Item(Me.myDisplayLeft).ToString
-        Me.lblDisplayRight.Text = Me.myAnzeigequelle.Item(Me.myDisplayRight).ToString
+        Me.lblDisplayLeft.Text = Me.myAnzeigequelle.BeispielwertSkaliert(Me.myDisplayLeft).ToString
+        Me.lblDisplayRight.Text = Me.myAnzeigequelle.BeispielwertSkaliert(Me.myDisplayRight).ToString
         If Not Me.myBereiche Is Nothing Then
             ' Sorting makes list order match value order. DeleteBereich relies on this when it
             ' picks the neighbour at index ±1.
@@ -513,7 +513,7 @@ Public Class ctlStatusbereicheEdit
             For i As Integer = 0 To Me.myBereiche.Count - 2
                 ' The divider sits half a step above range i's upper bound, between it and the
                 ' lower bound of range i+1.
-                Dim newPosWert As Single = Me.myDisplayBereichoffset + CInt(((Me.myBereiche.Item(i).Obergrenze) - Me.myAnzeigequelle.Item(Me.myDisplayLeft) + Me.myBereichRaster / 2) / Me.myDisplayscalefaktor)
+                Dim newPosWert As Single = Me.myDisplayBereichoffset + CInt(((Me.myBereiche.Item(i).Obergrenze) - Me.myAnzeigequelle.BeispielwertSkaliert(Me.myDisplayLeft) + Me.myBereichRaster / 2) / Me.myDisplayscalefaktor)
                 Me.ctlBereichpanel.Controls.Add(Me.GetNewDivider(CInt(newPosWert)))
             Next
         End If
@@ -537,7 +537,7 @@ Public Class ctlStatusbereicheEdit
             Me.ctlPreview.Image = Me.myaktBereich.Preview(New System.Drawing.Size(ctlPreview.Width, ctlPreview.Height))
         End If
 
-        Me.ctlTooltip.SetToolTip(Me.ctlBeispielwert, "roh: " & ctlBeispielwert.Value.ToString & ",skaliert: " & Me.myAnzeigequelle.Item(Nothing).ToString)
+        Me.ctlTooltip.SetToolTip(Me.ctlBeispielwert, "roh: " & ctlBeispielwert.Value.ToString & ",skaliert: " & Me.myAnzeigequelle.BeispielwertSkaliert(Nothing).ToString)
         RaiseEvent BeispielwertChanged(Me.myaktBereich)
     End Sub
 
