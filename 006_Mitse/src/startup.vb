@@ -34,7 +34,7 @@ Module startup
 
 			OEMURL = "www.vendor.example"
 			'aktUserlevel festsetzen
-			If KonfigLokal.Expertenmodus = TriStateTrue Then
+			If KonfigLokal.Expertenmodus = eJaNein.Ja Then
 				aktUserlevel = eUserLevel.advanced
 			Else
 				aktUserlevel = eUserLevel.user
@@ -50,7 +50,7 @@ Module startup
 			' run one copy; createdNew is False when another process already holds the name.
 			Appmutex = New Mutex(True, "Local\MITSE4", createdNew)
 			If Not createdNew Then
-				Info.ShowInfo("M_1121", clsInfo.eMsgBoxFontsizes.fsMedium, False, clsSound.eSounds.sndInfo)
+				Info.ShowInfo("M_1121", clsInfo.eMsgBoxFontsizes.medium, False, clsSound.eSounds.Hinweis)
 				Info = Nothing
 				End
 			End If
@@ -76,7 +76,7 @@ Module startup
 			With Lizenz
 				.LizenzText = Replace(.LizenzText, "<FIRMA>", "Muster+Partner")
 				.LizenzLink = OEMURL
-				.checkRegistration(frmLizenzDialog.DialogMode.Release)
+				.checkRegistration(frmLizenzDialog.DialogMode.showIfUnlicensed)
 			End With
 
 			Info.log("Programmstart : " & Now.ToString)

@@ -62,9 +62,16 @@ Public Module Divers
     Public Delegate Sub dAddForm2Main(ByVal SrcForm As WeifenLuo.WinFormsUI.Docking.DockContent, ByVal AddMode As GlobalKonstsVars.eAddFormMode)
 
 
-    Public Declare Function FindWindow Lib "user32" _
-        Alias "FindWindowA" _
-        (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+    ''' <summary>
+    ''' The handle of the program's open window whose title is lpWindowName, 0 if there is none
+    ''' (lpClassName is not used).
+    ''' </summary>
+    Public Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+        For Each aktform As Form In Application.OpenForms
+            If aktform.Text = lpWindowName Then Return aktform.Handle.ToInt32
+        Next
+        Return 0
+    End Function
 
     ' Erfordert eien Deklaration von Win32Api.txt:
     Public Declare Function SendMessage Lib "user32" _
@@ -1571,7 +1578,7 @@ Public Module Divers
         If Not File.Exists(firstrunfile) Then
             'config anlegen
             With KonfigLokal
-                .Speicherort = eSpeicherort.EigeneDateien
+                .Speicherort = eSpeicherort.lokalesVerzeichnis
                 .Drucker = ""
                 .AutosaveIntervall = 5
                 .ComPort = eComPorts.ComAuto

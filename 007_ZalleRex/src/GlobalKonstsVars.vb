@@ -174,7 +174,6 @@ Public Module GlobalKonstsVars
     End Enum
 
     Public Enum eSpeicherort
-        EigeneDateien
         lokalesVerzeichnis
         StartupPfad
         freieWahl

@@ -407,7 +407,9 @@ Public Class clsInfo
 
         myLog.log(lokalText)
     End Sub
-    Public Declare Auto Function PlaySound Lib "winmm.dll" (ByVal name As String, ByVal hmod As Integer, ByVal flags As Integer) As Integer
+    Public Function PlaySound(ByVal name As String, ByVal hmod As Integer, ByVal flags As Integer) As Integer
+        Return clsSound.PlaySound(name, hmod, flags)
+    End Function
 
     Private Const SND_SYNC As Byte = &H0
     Private Const SND_ASYNC As Byte = &H1

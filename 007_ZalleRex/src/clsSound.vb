@@ -1,7 +1,23 @@
 Public Class clsSound
     ' Dieser Code spielt WAV-Dateien ab.
 
-    Private Declare Auto Function PlaySound Lib "winmm.dll" (ByVal name As String, ByVal hmod As Integer, ByVal flags As Integer) As Integer
+    Private Shared myPlayer As System.Media.SoundPlayer
+
+    ''' <summary>
+    ''' Plays a WAV file, returning at once when flags hold SND_ASYNC; Nothing stops the sound
+    ''' playing. Returns 0 when the file cannot be played.
+    ''' </summary>
+    Friend Shared Function PlaySound(ByVal name As String, ByVal hmod As Integer, ByVal flags As Integer) As Integer
+        Try
+            If myPlayer IsNot Nothing Then myPlayer.Stop()
+            If name Is Nothing Then Return 1
+            myPlayer = New System.Media.SoundPlayer(name)
+            If (flags And SND_ASYNC) <> 0 Then myPlayer.Play() Else myPlayer.PlaySync()
+            Return 1
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
 
     'Verschiedene Konstanten
     Private Const SND_SYNC As Byte = &H0S

@@ -16,6 +16,7 @@ Public Class clsfrmDetailinfo
 
     Public Sub New(ByVal Titel As String)
         InitializeComponent()
+        myLocalizer = GetLocalizer(Me.GetType.Namespace)
         Text = Titel
     End Sub
 

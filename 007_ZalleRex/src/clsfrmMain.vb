@@ -94,7 +94,6 @@ Public Class clsfrmMain
     End If
 
     If Not Found Then
-      SrcForm.MdiParent = Me
       Try
         Select Case Addmode
           ' Both modes open the form as a document tab. asDockwindow only adds the View menu
