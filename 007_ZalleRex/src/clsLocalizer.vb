@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic
 Imports System.IO
 Imports System.Text
 Imports System.Data
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 
 
 ''' <summary>
@@ -18,9 +18,9 @@ Imports System.Data.OleDb
 ''' </remarks>
 Public Class clsLocalizer
     Private mytextTabelle As DataTable
-    Private da As OleDbDataAdapter
-    Private con As OleDbConnection
-    Private cb As OleDbCommandBuilder
+    Private da As SqliteDataAdapter
+    Private con As SqliteConnection
+    Private cb As SqliteCommandBuilder
     Private aktrow() As DataRow
 
 
@@ -167,10 +167,10 @@ Public Class clsLocalizer
         End If
         If System.IO.File.Exists(DB_Path) Then
             Try
-                con = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DB_Path)
-                da = New OleDbDataAdapter("SELECT * FROM TEXTE", con)
+                con = New SqliteConnection("Data Source=" & DB_Path)
+                da = New SqliteDataAdapter("SELECT * FROM TEXTE", con)
 
-                cb = New OleDbCommandBuilder(da)
+                cb = New SqliteCommandBuilder(da)
 
                 mytextTabelle = New DataTable
 
