@@ -1591,7 +1591,7 @@ Public Module Divers
             End With
 
             'sprachdatei auf orignalzustand zurücksetzen
-            Dim Resfile As String = KonfigLokal.SystemBasisPfad & "\messages.lang"
+            Dim Resfile As String = KonfigLokal.SystemBasisPfad & "\Messages.lang"
             If File.Exists(Resfile) Then
                 Dim aktLocalizer As New clsLocalizer(Path.GetFileNameWithoutExtension(Resfile), "de")
                 aktLocalizer.ResetMessages()

@@ -16,7 +16,7 @@ Public Class clsfrmDetailinfo
 
     Public Sub New(ByVal Titel As String)
         InitializeComponent()
-        myLocalizer = GetLocalizer(Me.GetType.Namespace)
+        myLocalizer = GetLocalizer("Messages")
         Text = Titel
     End Sub
 

@@ -1,0 +1,41 @@
+Imports ZalleRex
+
+' A data folder for one test: a MITSE.cfg that points DatenBasisPfad at a temp folder (free choice),
+' with the catalogues the build ships copied into its System folder, as the program finds them.
+Public Class TestData
+    Implements IDisposable
+
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+
+    Public Sub New()
+        Dim shipped = Path.Combine(Path.GetDirectoryName(GetType(TestData).Assembly.Location), "System")
+        Directory.CreateDirectory(Path.Combine(Folder, "System"))
+        For Each f In Directory.GetFiles(shipped, "*.lang")
+            File.Copy(f, Path.Combine(Folder, "System", Path.GetFileName(f)))
+        Next
+        Dim props As New clsKonfigLokal.clsKonfigProps With {.Speicherort = eSpeicherort.freieWahl, .DatenBasispfad = Folder, .lastSprache = "de"}
+        Dim cfg = Path.Combine(Folder, "MITSE.cfg")
+        Using w As New StreamWriter(cfg)
+            Call New Xml.Serialization.XmlSerializer(props.GetType).Serialize(w, props)
+        End Using
+        KonfigLokal = New clsKonfigLokal(cfg)
+    End Sub
+
+    ' Answers the next modal dialog of type T from the message loop, as a user would.
+    Public Shared Sub AnswerDialog(Of T As Form)(answer As Action(Of T))
+        Dim handler As EventHandler = Nothing
+        handler = Sub(s, e)
+                      Dim dlg = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                      If dlg IsNot Nothing AndAlso dlg.Visible Then
+                          RemoveHandler Application.Idle, handler
+                          answer(dlg)
+                      End If
+                  End Sub
+        AddHandler Application.Idle, handler
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        KonfigLokal = Nothing
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
