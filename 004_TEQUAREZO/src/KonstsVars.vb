@@ -11,5 +11,7 @@ Public Class KonstsVars
     Public Shared ProgLayoutladen As Divers.dStringparameterDelegate
     Public Shared RemoveForm As Divers.dStringparameterDelegate
     Public Shared ActivateForm As Divers.dStringparameterDelegate
+    ' Escape, the lead character of every terminal command.
+    Public Const ESC As String = Chr(27)
 
 End Class

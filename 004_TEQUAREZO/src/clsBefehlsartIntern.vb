@@ -6,7 +6,7 @@ Public Class clsBefehlsartIntern
   Inherits clsBefehlsart
   Public Sub New()
     MyBase.New()
-    Devicetyp = clsDevicelist.eDevicetype.DALRETRO
+    Devicetyp = clsDevicelist.eDevicetype.System
   End Sub
 
   Public Overrides Function ToString() As String

@@ -133,7 +133,7 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
 
       ' Button images are reduced to the device palette when ReduceColors is set. The quantizer is
       ' released after the loop.
-      myPalettequantizer = New PaletteQuantizer(CType(Parent, clsGTMMTCDeviceBase).Palette)
+      myPalettequantizer = New PaletteQuantizer(CType(Parent, clsDALRETROBaseSeite).Palette)
       Dim buttonindex As Integer
       Dim buttonvorlage As Bitmap
       For buttonindex = 0 To myButtonliste.Count - 1
@@ -141,7 +141,7 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
         With aktButton
           .Parent = Me
           .QuelleButtondarstellung = eDALRETROQuelleButtonDarstellung.individuell
-          Dim status As clsDALRETROBaseTouchbutton.eButtonState = clsDALRETROBaseTouchbutton.eButtonState.inactive
+          Dim status As clsDALRETROBaseTouchbutton.eButtonState = clsDALRETROBaseTouchbutton.eButtonState.normal
           ' With "(auto)", the button whose target page matches the parent's name, ignoring case,
           ' is drawn active.
           If myaktiveSeite = "(auto)" Then

@@ -30,14 +30,14 @@ Imports ZalleRex.Interfaces
       .Clear()
       myRahmen = 1
       Select Case myShapeTyp
-        Case eShapeTypen.Linie
+        Case eShapeTypen.Line
           .Add("Linienfarbe")
           .Add("Startpunkt")
           .Add("Endpunkt")
-        Case eShapeTypen.Rahmen, eShapeTypen.Ellipse
+        Case eShapeTypen.Rectangle, eShapeTypen.Ellipse
           .Add("Linienfarbe")
           .Add("Begrenzung")
-        Case eShapeTypen.Rechteck, eShapeTypen.Kreis
+        Case eShapeTypen.FilledRectangle, eShapeTypen.FilledEllipse
           .Add("Rahmenfarbe")
           .Add("Vordergrund")
           .Add("Begrenzung")
@@ -63,20 +63,20 @@ Imports ZalleRex.Interfaces
     ' ersteinmal Farbe festlegen
     Dim palette As clsPalette = myParent.Palette
     Select Case myShapeTyp
-      Case eShapeTypen.Kreis, eShapeTypen.Rechteck
+      Case eShapeTypen.FilledEllipse, eShapeTypen.FilledRectangle
         retval = Geraet.GALDEVIKColorAttribute.GetColorAttribut(palette.Paletteindex(myFramecolor), palette.Paletteindex(myForecolor))
       Case Else
         retval = Geraet.GALDEVIKColorAttribute.GetColorAttribut(palette.Paletteindex(myForecolor), 255)
     End Select
     Select Case myShapeTyp
-      Case eShapeTypen.Linie
+      Case eShapeTypen.Line
         ' Moves to the start point and draws the line to the end point.
         retval = retval & ESC & "GP" & myStartpunkt.X & "," & myStartpunkt.Y & ";"
         retval = retval & ESC & "GL" & myEndpunkt.X & "," & myEndpunkt.Y & ";"
-      Case eShapeTypen.Rahmen, eShapeTypen.Rechteck
+      Case eShapeTypen.Rectangle, eShapeTypen.FilledRectangle
         With myBegrenzung
           retval = retval & ESC & "GP" & .XPos & "," & .YPos & ";"
-          If myShapeTyp = eShapeTypen.Rechteck Then
+          If myShapeTyp = eShapeTypen.FilledRectangle Then
             ' A filled rectangle takes the opposite corner and a frame width. A width of 0 or less
             ' is sent as 0.
             retval = retval & ESC & "GfR" & .XPos + .Breite & "," & .YPos + .Hoehe
@@ -89,7 +89,7 @@ Imports ZalleRex.Interfaces
             retval = retval & ESC & "GR" & .XPos + .Breite & "," & .YPos + .Hoehe & ";"
           End If
         End With
-      Case eShapeTypen.Ellipse, eShapeTypen.Kreis
+      Case eShapeTypen.Ellipse, eShapeTypen.FilledEllipse
         Dim radiusx As Integer
         Dim radiusy As Integer
         ' Radien bestimmen
@@ -99,7 +99,7 @@ Imports ZalleRex.Interfaces
           radiusy = Int(.Hoehe / 2)
           ' positionieren
           retval = retval & ESC & "GP" & .XPos + radiusx & "," & .YPos + radiusy & ";"
-          If myShapeTyp = eShapeTypen.Kreis Then
+          If myShapeTyp = eShapeTypen.FilledEllipse Then
             ' A filled ellipse takes the radii and a frame width. An outline ellipse has no width
             ' value.
             retval = retval & ESC & "GfE" & radiusx & "," & radiusy

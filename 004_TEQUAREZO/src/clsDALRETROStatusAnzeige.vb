@@ -402,7 +402,7 @@
                 Dim lBitNr As Integer = -1
                 With lEV
                     Select Case .Anzeigequelle
-                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.Melderzustand, ZalleRex.clsQuelleLCN.eSTAQuelle.Schaltzustand
+                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.BinaerSensor, ZalleRex.clsQuelleLCN.eSTAQuelle.Relais
                             ' LCN sensor and switch states pick a single bit. Anschluss counts
                             ' from 1, while the bit number sent counts from 0.
                             lBitNr = .Anschluss - 1
@@ -512,7 +512,7 @@
                 lStr &= aktBereich.Text.Length.ToString & ","
                 With lEV
                     Select Case .Anzeigequelle
-                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.Melderzustand, ZalleRex.clsQuelleLCN.eSTAQuelle.Schaltzustand
+                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.BinaerSensor, ZalleRex.clsQuelleLCN.eSTAQuelle.Relais
                             lStr &= (.Anschluss - 1).ToString & ","
                         Case Else
                             lStr &= ","
@@ -578,7 +578,7 @@
                 lStr &= Textanzeigelaenge.ToString & ","
                 With lEV
                     Select Case .Anzeigequelle
-                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.Melderzustand, ZalleRex.clsQuelleLCN.eSTAQuelle.Schaltzustand
+                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.BinaerSensor, ZalleRex.clsQuelleLCN.eSTAQuelle.Relais
                             lStr &= (.Anschluss - 1).ToString & ","
                         Case Else
                             lStr &= ","
@@ -693,8 +693,8 @@
 
                 With CType(myAnzeigeQuelle, ZalleRex.clsQuelleLCN)
                     Select Case .Anzeigequelle
-                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.Melderzustand, _
-                            ZalleRex.clsQuelleLCN.eSTAQuelle.Schaltzustand
+                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.BinaerSensor, _
+                            ZalleRex.clsQuelleLCN.eSTAQuelle.Relais
                             lstr &= (.Anschluss - 1).ToString & ","
                         Case Else
                             lstr &= ","
@@ -746,7 +746,7 @@
         End With
         'neue Implementierung, Bild als Objekt im Terminal- Objekt hinterlegt 
 
-        lTerminalElement = New ZalleRex.clsTerminalElement(myParent.bezeichnung & "_" & myBezeichnung & "_" & aktBereich.Bild, lStrStartBereich)
+        lTerminalElement = New ZalleRex.clsTerminalElement(CStr(myParent.bezeichnung) & "_" & myBezeichnung & "_" & aktBereich.Bild, lStrStartBereich)
         ' The picture is stored as a terminal macro named parent_element_picture. VM then switches
         ' to that macro at both thresholds.
         lObjektID = Geraet.Terminalmakros.add(lTerminalElement)
@@ -769,7 +769,7 @@
                 lstr &= ","
                 With lEV
                     Select Case .Anzeigequelle
-                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.Melderzustand, ZalleRex.clsQuelleLCN.eSTAQuelle.Schaltzustand
+                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.BinaerSensor, ZalleRex.clsQuelleLCN.eSTAQuelle.Relais
                             lstr &= (.Anschluss - 1).ToString & ","
                         Case Else
                             lstr &= ","
@@ -853,24 +853,24 @@
                                         lPalette.Paletteindex(CType(Bereich2.Farbe, ZalleRex.clsFormatFarbe).Hintergrund) & ";"
         ' Constructing the Icon throws if the file under Basispfad\Dateien is missing or is not an
         ' icon. Such an error ends the method before any bitmap for that area is registered.
-        lBild = New System.Drawing.Icon(myParent.Parent.Basispfad & "\Dateien\" & Bereich1.Bild)
+        lBild = New System.Drawing.Icon(CStr(myParent.Parent.Basispfad) & "\Dateien\" & Bereich1.Bild)
         lAktTerminalBitmap = New ZalleRex.clsTerminalBitmap(Bereich1.Bild, myBegrenzung.Bounds.Size, _
-            ZalleRex.clsTerminalBitmap.eBildTyp.erstellterBitmapDatensatz, Drawing.Color.Transparent)
+            ZalleRex.clsTerminalBitmap.eBildTyp.Bitmap, Drawing.Color.Transparent)
         lObjektID = Geraet.Terminalbitmaps.Add(lAktTerminalBitmap)
         ' Each picture macro first sets colour 0 with the picture's background palette entry, then
         ' places the bitmap (#I) at the element's position.
         lStrStartBereichImage = ChrW(27) & "G#0," & myParent.Palette.Paletteindex(Bereich1.Bildformat.Hintergrund) & ";"
         lStrStartBereichImage = lStrStartBereichImage & ChrW(27) & "#I" & lObjektID & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
-        lTerminalElement = New ZalleRex.clsTerminalElement(myParent.bezeichnung & "_" & myBezeichnung & "_" & Bereich1.Bild, lStrStartBereichImage)
+        lTerminalElement = New ZalleRex.clsTerminalElement(CStr(myParent.bezeichnung) & "_" & myBezeichnung & "_" & Bereich1.Bild, lStrStartBereichImage)
         ID1 = Geraet.Terminalmakros.add(lTerminalElement)
 
-        lBild = New System.Drawing.Icon(myParent.Parent.Basispfad & "\Dateien\" & Bereich2.Bild)
+        lBild = New System.Drawing.Icon(CStr(myParent.Parent.Basispfad) & "\Dateien\" & Bereich2.Bild)
         lAktTerminalBitmap = New ZalleRex.clsTerminalBitmap(Bereich2.Bild, myBegrenzung.Bounds.Size, _
-            ZalleRex.clsTerminalBitmap.eBildTyp.erstellterBitmapDatensatz, Drawing.Color.Transparent)
+            ZalleRex.clsTerminalBitmap.eBildTyp.Bitmap, Drawing.Color.Transparent)
         lObjektID = Geraet.Terminalbitmaps.Add(lAktTerminalBitmap)
         lStrStartBereichImage = ChrW(27) & "G#0," & myParent.Palette.Paletteindex(Bereich2.Bildformat.Hintergrund) & ";"
         lStrStartBereichImage = lStrStartBereichImage & ChrW(27) & "#I" & lObjektID & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
-        lTerminalElement = New ZalleRex.clsTerminalElement(myParent.bezeichnung & "_" & myBezeichnung & "_" & Bereich2.Bild, lStrStartBereichImage)
+        lTerminalElement = New ZalleRex.clsTerminalElement(CStr(myParent.bezeichnung) & "_" & myBezeichnung & "_" & Bereich2.Bild, lStrStartBereichImage)
         ID2 = Geraet.Terminalmakros.add(lTerminalElement)
 
         Select Case myAnzeigeQuelle.GetType.FullName
@@ -885,8 +885,8 @@
                 lStrStartBereichTerminal &= ","
                 With CType(myAnzeigeQuelle, ZalleRex.clsQuelleLCN)
                     Select Case .Anzeigequelle
-                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.Melderzustand, _
-                            ZalleRex.clsQuelleLCN.eSTAQuelle.Schaltzustand
+                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.BinaerSensor, _
+                            ZalleRex.clsQuelleLCN.eSTAQuelle.Relais
                             lStrStartBereichTerminal &= (.Anschluss - 1).ToString & ","
                         Case Else
                             lStrStartBereichTerminal &= ","
@@ -1007,12 +1007,12 @@
                 ' lies at the bottom. It ranges from 0 to 3.
                 lRahmenMode = 0
                 If aktBereich.Rahmen > 0 Then lRahmenMode = 1
-                If aktBereich.LageBargraph = ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.unten Then lRahmenMode += 2
+                If aktBereich.LageBargraph = ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.vertikal Then lRahmenMode += 2
 
                 lstr &= lRahmenMode.ToString & ","
                 With lEV
                     Select Case .Anzeigequelle
-                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.Melderzustand, ZalleRex.clsQuelleLCN.eSTAQuelle.Schaltzustand
+                        Case ZalleRex.clsQuelleLCN.eSTAQuelle.BinaerSensor, ZalleRex.clsQuelleLCN.eSTAQuelle.Relais
                             lstr &= (.Anschluss - 1).ToString & ","
                         Case Else
                             lstr &= ","
@@ -1050,7 +1050,7 @@
 
                 lRahmenMode = 0
                 If aktBereich.Rahmen > 0 Then lRahmenMode = 1
-                If aktBereich.LageBargraph = ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.unten Then lRahmenMode += 2
+                If aktBereich.LageBargraph = ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.vertikal Then lRahmenMode += 2
 
                 lstr &= lRahmenMode.ToString & ","
                 ' Extron and System bar graphs always leave the bit field empty.
@@ -1091,7 +1091,7 @@
 
                         lRahmenMode = 0
                         If aktBereich.Rahmen > 0 Then lRahmenMode = 1
-                        If aktBereich.LageBargraph = ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.unten Then lRahmenMode += 2
+                        If aktBereich.LageBargraph = ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.vertikal Then lRahmenMode += 2
 
                         lstr &= lRahmenMode.ToString & ","
                         lstr &= ","
@@ -1140,7 +1140,7 @@
 
             Case GetType(ZalleRex.clsQuelleLCN).Name
                 Select Case CType(myAnzeigeQuelle, ZalleRex.clsQuelleLCN).Anzeigequelle
-                    Case ZalleRex.clsQuelleLCN.eSTAQuelle.Melderzustand, ZalleRex.clsQuelleLCN.eSTAQuelle.Schaltzustand
+                    Case ZalleRex.clsQuelleLCN.eSTAQuelle.BinaerSensor, ZalleRex.clsQuelleLCN.eSTAQuelle.Relais
                         lStr &= (CType(myAnzeigeQuelle, ZalleRex.clsQuelleLCN).Anschluss - 1).ToString & ","
                     Case Else
                         lStr &= ","
@@ -1225,7 +1225,7 @@
                 lEventliste = CType(Device, ZalleRex.clsDeviceBaseExtron).EingangslisteAudio
             Case ZalleRex.clsQuelleExtron.eExtronQuellsignalart.video
                 lEventliste = CType(Device, ZalleRex.clsDeviceBaseExtron).Eingangsliste
-            Case ZalleRex.clsQuelleExtron.eExtronQuellsignalart.undefiniert
+            Case ZalleRex.clsQuelleExtron.eExtronQuellsignalart.Volume
                 lEventliste = New ZalleRex.clsSimpleTerminalelementList
         End Select
 

@@ -24,7 +24,7 @@ Public Class clsDALRETROSteuerbutton
         ' field default of 10.
         myMaxSteuerbefehlziele = 3 ' SbStellmöglichkeiten.Max_SB_Stellm_Geraeteklasse '3 'wg. Kaskadierung
 
-        myEbene = clsTEObjekt.eEbenen.PHYSIKALISCH
+        myEbene = clsTEObjekt.eEbenen.Steuerung
 
         myBefehleKurz = New clsDALRETROSteuerbefehlCollection
         With myBefehleKurz

@@ -41,7 +41,7 @@ Public Class clsDALRETROText
         Windows
     End Enum
 
-    Private myFormatWindows As New clsFormatText(clsFormatText.eSubTextformat.Normal)
+    Private myFormatWindows As New clsFormatText(clsFormatText.eSubTextformat.full)
     Private myFormatRaster As New clsFormatRasterText
 
     Private myBeschriftung As String = "(text)"
@@ -157,7 +157,7 @@ Public Class clsDALRETROText
             myFormatRaster = Value
             ' The sub-format is forced on every assignment, including the assignments Clone
             ' makes, so an assigned format always renders in this mode.
-            myFormatRaster.SubTextformat = clsFormatRasterText.eSubRasterTextformat.nORMAL
+            myFormatRaster.SubTextformat = clsFormatRasterText.eSubRasterTextformat.full
         End Set
     End Property
 
@@ -171,7 +171,7 @@ Public Class clsDALRETROText
             myFormatWindows = Value
             ' The same applies here: every assigned Windows format is switched to the Windows
             ' sub-format.
-            myFormatWindows.SubTextformat = clsFormatText.eSubTextformat.Windows
+            myFormatWindows.SubTextformat = clsFormatText.eSubTextformat.full
         End Set
     End Property
     <Browsable(False), Category("Format")> _
@@ -257,7 +257,7 @@ Public Class clsDALRETROText
 
     Public Sub New()
         MyBase.New(GetType(clsDALRETROText).FullName)
-        ObjektGruppe = clsTEBaseObjektliste.eObjektGruppe.BGTextObj
+        ObjektGruppe = clsTEBaseObjektliste.eObjektGruppe.StaticObject
         ' Going through the property makes new elements start with a Windows font and rebuilds
         ' the visible properties. The field's System default only holds before this line.
         Fonttyp = eFontType.Windows
@@ -312,7 +312,7 @@ Public Class clsDALRETROText
         myFormatRaster.Parent = Me
         Select Case myFonttype
             Case eFontType.System
-                aktSize = myFormatRaster.GetTextsize(aktBeschriftung, clsFormatRasterText.eRastertextsizeMode.mitRaster)
+                aktSize = myFormatRaster.GetTextsize(aktBeschriftung, clsFormatRasterText.eRastertextsizeMode.asPixel)
             Case Else
                 aktSize = myFormatWindows.GetTextsize(aktBeschriftung, Graphics.FromImage(New Bitmap(100, 100)))
         End Select
@@ -399,7 +399,7 @@ Public Class clsDALRETROText
                 Dim aktpic As Bitmap = PreviewEX(Color.Transparent)
                 Dim q As New PaletteQuantizer(myParent.Palette)
                 ' The unreplaced label is used as the bitmap's name.
-                Dim tempTBitmap As New clsTerminalBitmap(q.QuantizeToByteArray(aktpic), myBeschriftung, clsTerminalBitmap.eBildTyp.FARBIG_KOMPRIMIERT_SW, Color.Transparent)
+                Dim tempTBitmap As New clsTerminalBitmap(q.QuantizeToByteArray(aktpic), myBeschriftung, clsTerminalBitmap.eBildTyp.Bitmap, Color.Transparent)
                 Dim aktBildNr As Integer
                 aktBildNr = Geraet.Terminalbitmaps.Add(tempTBitmap)
 

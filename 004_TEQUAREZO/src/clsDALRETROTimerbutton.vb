@@ -23,7 +23,7 @@ Imports ZalleRex
 
     Public Sub New()
         MyBase.New(GetType(clsDALRETROTimerbutton).FullName)
-        myEbene = clsTEObjekt.eEbenen.Element
+        myEbene = clsTEObjekt.eEbenen.Steuerung
         FileEndungDefault = ".tmr"
     End Sub
 

@@ -26,7 +26,7 @@ Public Class clsDALRETROTouchButtonStyle
         Dim PreviewBild As Bitmap
         Dim sz As New Size()
         myFormatRasterText.Parent = Me
-        sz = myFormatRasterText.GetTextsize(Text)
+        sz = myFormatRasterText.GetTextsize(Text, clsFormatRasterText.eRastertextsizeMode.asPixel)
 
         Select Case myDarstellung
             Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfache_Raster, ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfachesRaster_mini
@@ -49,9 +49,9 @@ Public Class clsDALRETROTouchButtonStyle
 
                 Dim MyBrush As Drawing.Brush
                 Select Case State
-                    Case eButtonState.UP
+                    Case eButtonState.normal
                         vorder = myFarbeSimpleButton.Vordergrund
-                    Case eButtonState.DOWN
+                    Case eButtonState.pressed
                         vorder = myFarbeSimpleButton.Invertierung
                     Case eButtonState.Active
                         vorder = myFarbeSimpleButton.Invertierung
@@ -75,9 +75,9 @@ Public Class clsDALRETROTouchButtonStyle
             Case eTouchButtonDarstellung.einfachesRaster_mini
                 Dim MyBrush As SolidBrush
                 Select Case State
-                    Case eButtonState.UP
+                    Case eButtonState.normal
                         vorder = Color.DarkGray
-                    Case eButtonState.DOWN
+                    Case eButtonState.pressed
                         vorder = Color.Gray
                     Case eButtonState.Active
                         vorder = Color.Gray
@@ -118,9 +118,9 @@ Public Class clsDALRETROTouchButtonStyle
                 Dim BildPfad As String = ""
                 Dim ButtonBackBitmap As Bitmap
                 Select Case State
-                    Case eButtonState.UP
+                    Case eButtonState.normal
                         BildPfad = KonfigLokal.DatenBasisPfad & "\Styles\" & ButtonStyle & "\Button_up"
-                    Case eButtonState.DOWN
+                    Case eButtonState.pressed
                         BildPfad = KonfigLokal.DatenBasisPfad & "\Styles\" & ButtonStyle & "\Button_down"
                     Case eButtonState.Active
                         BildPfad = KonfigLokal.DatenBasisPfad & "\Styles\" & ButtonStyle & "\Button_active"
@@ -157,9 +157,9 @@ Public Class clsDALRETROTouchButtonStyle
                 myFormatRasterText.updateLook(Gr, Text, myFarbe.Text, 5)
             Case eTouchButtonDarstellung.grafiktasten
                 Select Case State
-                    Case eButtonState.UP
+                    Case eButtonState.normal
                         myFormatText.updateLook(Gr, Text, myFarbe.Text, 0)
-                    Case eButtonState.DOWN
+                    Case eButtonState.pressed
                         myFormatText.updateLook(Gr, Text, myFarbePressed.Text, 0)
                     Case eButtonState.Active
                         myFormatText.updateLook(Gr, Text, myFarbePressed.Text, 0)
@@ -179,7 +179,7 @@ Public Class clsDALRETROTouchButtonStyle
                     Gr.DrawRectangle(New System.Drawing.Pen(myFarbeSimpleButton.Rahmen, 2 * myRahmen), 0, 0, Previewsize.Width, Previewsize.Height)
                 End If
             Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfachesRaster_mini
-                If State = eButtonState.UP Then
+                If State = eButtonState.normal Then
                     ' Raised for UP, sunken for DOWN and Active.
                     System.Windows.Forms.ControlPaint.DrawBorder3D(Gr, 0, 0, Previewsize.Width, Previewsize.Height, Windows.Forms.Border3DStyle.Raised)
                 Else
@@ -224,27 +224,27 @@ Public Class clsDALRETROTouchButtonStyle
         Select Case myDarstellung
             Case eTouchButtonDarstellung.einfache_Raster
                 If myRahmen > 1 Then myRahmen = 1
-                CType(myFarbeSimpleButton, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.SimpleColor
+                CType(myFarbeSimpleButton, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.full
                 MeineProps.Add("ButtonFarbeSimple")
                 MeineProps.Add("TextFormatRaster")
             Case eTouchButtonDarstellung.einfachesRaster_mini
                 myRahmen = 1
                 MeineProps.Add("TextFormatRaster")
                 MeineProps.Add("ButtonFarbe")
-                CType(myFarbe, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
+                CType(myFarbe, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.full
             Case eTouchButtonDarstellung.grafiktasten
                 MeineProps.Add("TextFormat")
                 MeineProps.Add("ButtonStyle")
                 MeineProps.Add("ButtonFarbe")
                 MeineProps.Add("ButtonFarbePressed")
-                CType(myFarbe, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
-                CType(myFarbePressed, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
+                CType(myFarbe, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.full
+                CType(myFarbePressed, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.full
             Case eTouchButtonDarstellung.einfaches_Bloecke
                 ' Listet die Properties auf, das Rahmenattribut ist transparent!!!!
                 MeineProps.Add("TextFormatRaster")
                 MeineProps.Add("ButtonFarbeSimple")
                 myRahmen = 0
-                CType(myFarbeSimpleButton, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.color1color2rahmenfarbe
+                CType(myFarbeSimpleButton, clsFormatFarbe).SubColorformat = clsFormatFarbe.eSubColorformat.full
                 myFarbeSimpleButton.Hintergrund = Color.Transparent
                 CType(myFarbeSimpleButton, clsFormatFarbe).Vordergrund = Color.Transparent
                 myFarbeSimpleButton.Invertierung = Color.Transparent

@@ -17,7 +17,7 @@ Public Class clsDALRETROTouchbutton
 
     Sub New(ByVal Typname As String)
         MyBase.New(Typname)
-        myEbene = eEbenen.geraeteebene
+        myEbene = eEbenen.Steuerung
         myButtondarstellung = New clsDALRETROTouchButtonStyle
     End Sub
 
@@ -52,15 +52,15 @@ Public Class clsDALRETROTouchbutton
 
         Dim bearbeitetesBild As Array = quantizer.QuantizeToByteArray(bmpButtondarstellung)
         Select Case Zustand
-            Case eButtonState.eBS_normal
-            Case eButtonState.eBS_pressed
+            Case eButtonState.normal
+            Case eButtonState.pressed
                 tmpNamebutton &= "_pressed"
-            Case eButtonState.eBS_active
+            Case eButtonState.active
                 tmpNamebutton &= "_active"
         End Select
 
         ' Every call adds a new entry, so a designer button registers two bitmaps.
-        terminalBitmap = New clsTerminalBitmap(bearbeitetesBild, myBezeichnung, clsTerminalBitmap.eBildTyp.TB_BUTTONBILD, Color.Transparent)
+        terminalBitmap = New clsTerminalBitmap(bearbeitetesBild, myBezeichnung, clsTerminalBitmap.eBildTyp.Bitmap, Color.Transparent)
         bitmapIndex = caption.Terminalbitmaps.Add(terminalBitmap)
 
         ' The trailing 255 is appended only when the page background is used.
@@ -117,11 +117,11 @@ Public Class clsDALRETROTouchbutton
         '
         ' Makro erstellen für Grafik nach Pressed bzw Active
         '
-        NAMEOBJEKT = GetButtonBMPMakro(eButtonState.eBS_pressed)
+        NAMEOBJEKT = GetButtonBMPMakro(eButtonState.pressed)
         If Me.myIsActive Then
-            obl = GetButtonBMPMakro(eButtonState.eBS_active)
+            obl = GetButtonBMPMakro(eButtonState.active)
         Else
-            obl = GetButtonBMPMakro(eButtonState.eBS_normal)
+            obl = GetButtonBMPMakro(eButtonState.normal)
         End If
 
 

@@ -12,7 +12,7 @@ Public Class clsDeviceSMSMC35
     myBefehlsart = New clsBefehlsartSMS
     myDatenquelle = Nothing
     myComSettings = New clsComSettings(1, "19200", System.IO.Ports.Handshake.None)
-    Devicetyp = clsDevicelist.eDevicetype.SMSMC35
+    Devicetyp = clsDevicelist.eDevicetype.SMS_MC35
 		AllowMultiple = False
   End Sub ' New()
 

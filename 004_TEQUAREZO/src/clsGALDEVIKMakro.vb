@@ -84,7 +84,7 @@ Public Class clsGALDEVIKMakro
         Try
             Dim makro As clsTerminalElement
 
-            makro = CType(dalretro, clsQUAREZO).UserMakros.Find(CType(myMakroTerminalID, String), clsTerminalElementList.eFindMode.findbyTerminalID)
+            makro = CType(dalretro, clsQUAREZO).UserMakros.Find(CType(myMakroTerminalID, String), clsTerminalElementList.eFindMode.TerminalID)
             If Not makro Is Nothing Then
                 myMakrotext = ConvertToDecimalview(makro.Data, True)
                 myMakroName = makro.Text
@@ -137,12 +137,12 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
                 Case eExecutemode.indirect
                     Try
                         dalretro = GetToplevelParent("")
-                        makro = dalretro.UserMakros.Find(CType(myMakroTerminalID, String), clsTerminalElementList.eFindMode.findbyTerminalID)
+                        makro = dalretro.UserMakros.Find(CType(myMakroTerminalID, String), clsTerminalElementList.eFindMode.TerminalID)
                         makroID = -1
                         ' If the ID is no longer in the user macro list, a macro with the same
                         ' data is searched for, and its ID replaces the stored one.
                         If makro Is Nothing Then
-                            makroID = dalretro.UserMakros.Find(myMakrotext, clsTerminalElementList.eFindMode.findByData).TerminalID
+                            makroID = dalretro.UserMakros.Find(myMakrotext, clsTerminalElementList.eFindMode.Data).TerminalID
                             ' Name and found ID are the parameters of message M_1131.
                             dafArr = System.Array.CreateInstance(GetType(String), 2)
                             dafArr(0) = myMakroName

@@ -54,7 +54,7 @@ Public Class clsLCNStatusbereich
         Set(ByVal Value As ZalleRex.clsFormatFarbeText)
             Me.myFarbeText = Value
             ' Every assignment forces the RGB sub-format, whatever the assigned object carried.
-            CType(myFarbeText, ZalleRex.clsFormatFarbe).SubColorformat = ZalleRex.clsFormatFarbe.eSubColorformat.RGB
+            CType(myFarbeText, ZalleRex.clsFormatFarbe).SubColorformat = ZalleRex.clsFormatFarbe.eSubColorformat.onlyForecolor
         End Set
     End Property
 
@@ -93,7 +93,7 @@ Public Class clsLCNStatusbereich
             MyBase.myFormatstring = "" 'Default
             Select Case myAnzeigeArt
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
-                    If CType(myParent, ZalleRex.clsGrafikObjekt).Ebene = ZalleRex.clsTEObjekt.eEbenen.Bild Then
+                    If CType(myParent, ZalleRex.clsGrafikObjekt).Ebene = ZalleRex.clsTEObjekt.eEbenen.Hintergrund Then
                         ' On the Bild layer the format is Anzeigestellen spaces inside braces.
                         ' With 3 positions it is "{0:   }".
                         MyBase.myFormatstring = New String(" "c, Me.myAnzeigestellen)
@@ -113,17 +113,17 @@ Public Class clsLCNStatusbereich
                     MyBase.myFormatstring = "{0}"
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zeit
                     Select Case myZeitformat
-                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum
+                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum_kurz
                             MyBase.myFormatstring = "DD.MM"
-                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Uhrzeit
+                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Zeit
                             MyBase.myFormatstring = "hh:mm"
-                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum_Langjahr
+                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum_lang
                             MyBase.myFormatstring = "DD.MM.YY"
-                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum_Tag_Langjahr
+                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum_WTag
                             MyBase.myFormatstring = "WW, DD.MM.YY"
-                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.DatumUhrzeitLangjahr
+                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum_Zeit
                             MyBase.myFormatstring = "DD.MM.YY, hh:mm"
-                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Uhrzeit_Datum_Kurzjahr
+                        Case ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Zeit_Datum
                             MyBase.myFormatstring = "hh:mm, DD.MM.YY"
                     End Select
             End Select
@@ -390,7 +390,7 @@ Public Class clsLCNStatusbereich
 
             Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
                 Me.myFormatText.Parent = Me
-                myBitmap = Me.GetPreviewbitmap(Me.myFormatText.GetTextsize(Me.Vorschau, ZalleRex.clsFormatRasterText.eRastertextsizeMode.Standard))
+                myBitmap = Me.GetPreviewbitmap(Me.myFormatText.GetTextsize(Me.Vorschau, ZalleRex.clsFormatRasterText.eRastertextsizeMode.asPixel))
                 GraphicsObj = Graphics.FromImage(myBitmap)
                 ' Numeric kinds are always drawn right-aligned, matching what validate enforces.
                 Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.right
@@ -398,7 +398,7 @@ Public Class clsLCNStatusbereich
 
             Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Text, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zeit, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Textauswahltabelle, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.LCNVar
                 Me.myFormatText.Parent = Me
-                myBitmap = Me.GetPreviewbitmap(Me.myFormatText.GetTextsize(Me.Vorschau, ZalleRex.clsFormatRasterText.eRastertextsizeMode.Standard))
+                myBitmap = Me.GetPreviewbitmap(Me.myFormatText.GetTextsize(Me.Vorschau, ZalleRex.clsFormatRasterText.eRastertextsizeMode.asPixel))
                 GraphicsObj = Graphics.FromImage(myBitmap)
                 Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.left
                 GraphicsObj.DrawImageUnscaled(myFormatText.toBitmap(Me.Vorschau, Me.myFarbeText.Text), 0, 0)
@@ -446,7 +446,7 @@ Public Class clsLCNStatusbereich
                 End If
 
                 Select Case Me.myLageBargraph
-                    Case ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.Rechts
+                    Case ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.horizontal
                         If val < Me.myMin Then
                             aktBarBreite = 0
                         ElseIf val < Me.myMax Then
@@ -455,7 +455,7 @@ Public Class clsLCNStatusbereich
                             ' keeps the full width.
                             aktBarBreite = CInt(((val - Me.myMin) * aktBarBreite) / (Me.myMax - Me.myMin))
                         End If
-                    Case ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.Oben
+                    Case ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.vertikal
                         If val < Me.myMin Then
                             aktBarHoehe = 0
                         ElseIf val < Me.myMax Then

@@ -164,7 +164,7 @@ Partial Public Class clsQUAREZO
                 GALDEVIKColorAttribute.Reset()
                 ctlL.Inc(L.bezeichnung)
                 L.myLog = myLog
-                L.TEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.cAlleObjekte
+                L.TEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.alle
 
                 myLog.log("Generierung Seite " & L.bezeichnung & " /ID: " & L.TerminalID.ToString & " /Objekte: " & L.TEObjekte.Count.ToString, Me)
 
@@ -185,8 +185,8 @@ Partial Public Class clsQUAREZO
                 myLog.log("Generierung Timer", Me)
                 myDALRETROTimers.Parent = Me
                 myDALRETROTimers.validate(myLog)
-                myDALRETROTimers.SaveTimersettings(Projektausgabepfad, Me)
-                myDeviceliste.Filter = clsDevicelist.eDevicetype.cIRTrans
+                myDALRETROTimers.SaveTimersettings(Projektausgabepfad, Me, eJaNein.Nein)
+                myDeviceliste.Filter = clsDevicelist.eDevicetype.IRTrans
                 If myDeviceliste.Count > 0 Then
                     myDeviceliste.FilteredItem(0).SaveIRBefehle(Projektausgabepfad, Me)
                 End If
@@ -304,7 +304,7 @@ Partial Public Class clsQUAREZO
         Dim d1 As IO.DirectoryInfo
         For Each d1 In di.GetDirectories
             ' Deletes every subfolder of UserFonts whose name is not a used font.
-            If Not myUsedTerminalRasterFonts.Contains(d1.Name) Then DeleteDir(d1.FullName)
+            If Not myUsedTerminalRasterFonts.Contains(d1.Name) Then DeleteDir(d1.FullName, True)
         Next
     End Sub
 
@@ -319,11 +319,11 @@ Partial Public Class clsQUAREZO
             If DirectCast(myCreateOptions, clsCreateOptions).UseGroupedDirs Then
                 .WriteLine("GROUPED_DIRS = 1")
             End If
-            myDeviceliste.Filter = clsDevicelist.eDevicetype.cLCN
+            myDeviceliste.Filter = clsDevicelist.eDevicetype.LCNKonverter
             If Not myDeviceliste.Count = 0 Then
                 .WriteLine("USERPARSER = LCN")
             End If
-            myDeviceliste.Filter = clsDevicelist.eDevicetype.cExtronDSP
+            myDeviceliste.Filter = clsDevicelist.eDevicetype.EXTRON
             If Not myDeviceliste.Count = 0 Then
                 ' Only the first Extron device is written, keyed by its port, e.g. port 2 gives
                 ' "USERPARSER2=ExtronSIS".
@@ -334,11 +334,11 @@ Partial Public Class clsQUAREZO
                 s = Divers.ConvertToHex(s)
                 .WriteLine("EXTRONREQ=" & s)
             End If
-            myDeviceliste.Filter = clsDevicelist.eDevicetype.cIRTrans
+            myDeviceliste.Filter = clsDevicelist.eDevicetype.IRTrans
             If Not myDeviceliste.Count = 0 Then
                 .WriteLine("USERPARSER" & CType(myDeviceliste.FilteredItem(0), clsDeviceSerial).ComSettings.Port & "=" & "IRTrans")
             End If
-            myDeviceliste.Filter = clsDevicelist.eDevicetype.cSMSMC35
+            myDeviceliste.Filter = clsDevicelist.eDevicetype.SMS_MC35
             If Not myDeviceliste.Count = 0 Then
                 .WriteLine("USERPARSER" & CType(myDeviceliste.FilteredItem(0), clsDeviceSerial).ComSettings.Port & "=" & "SMS")
             End If
@@ -346,7 +346,7 @@ Partial Public Class clsQUAREZO
             .WriteLine("STARTUPMACRO = " & 1000)
             .WriteLine("RESET_ON_CF_CHANGE=1")
             .WriteLine("TIMERDATA_ON_CF=1")
-            myDeviceliste.Filter = clsDevicelist.eDevicetype.cSerial
+            myDeviceliste.Filter = clsDevicelist.eDevicetype.Serialdevice
             For Each x In myDeviceliste
                 .WriteLine("COM" & x.ComSettings.Port.ToString & "=" & x.ComSettings.ToString)
             Next
@@ -355,7 +355,7 @@ Partial Public Class clsQUAREZO
         End With
         ' The device list filter is shared state, so it is set back to all devices after the
         ' filtered queries.
-        myDeviceliste.Filter = clsDevicelist.eDevicetype.cAlleDevices
+        myDeviceliste.Filter = clsDevicelist.eDevicetype.alle
     End Sub
 #End Region
 

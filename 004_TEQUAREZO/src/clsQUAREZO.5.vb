@@ -30,12 +30,12 @@ Partial Public Class clsQUAREZO
                 .Bezeichnung = sourceRow("Bezeichnung")
                 ' Key feedback mapping: sound only gives Ton, invert only gives Blink, both give
                 ' Ton_Blink. With neither flag, the page default is kept.
-                If CBool(sourceRow("Quittungston")) Then .Tastenquittung = clsDALRETROBaseSeite.eTastenquittung.Ton
+                If CBool(sourceRow("Quittungston")) Then .Tastenquittung = clsDALRETROBaseSeite.eTastenquittung.akustisch
                 If CBool(sourceRow("invertieren")) Then
                     If CBool(sourceRow("Quittungston")) Then
-                        .Tastenquittung = clsDALRETROBaseSeite.eTastenquittung.Ton_Blink
+                        .Tastenquittung = clsDALRETROBaseSeite.eTastenquittung.akustisch_optisch
                     Else
-                        .Tastenquittung = clsDALRETROBaseSeite.eTastenquittung.Blink
+                        .Tastenquittung = clsDALRETROBaseSeite.eTastenquittung.optisch
                     End If
                 End If
                 .TouchzeitLang = sourceRow("ZeitTastelang")
@@ -246,18 +246,18 @@ Partial Public Class clsQUAREZO
             Select Case .ObjType
                 Case WELRONEX.MetaDraw.ObjectTypes.RoundRect
                     If .FillStyle = WELRONEX.MetaDraw.FillStyle.Transparent Then
-                        Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.RechteckR_Hohl
+                        Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.Rectangle
                     Else
-                        Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.RechteckR_Voll
+                        Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.FilledRectangle
                     End If
                 Case WELRONEX.MetaDraw.ObjectTypes.Rectangle
                     If .FillStyle = WELRONEX.MetaDraw.FillStyle.Transparent Then
-                        Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.Rechteck_Hohl
+                        Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.Rectangle
                     Else
-                        Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.Rechteck_Voll
+                        Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.FilledRectangle
                     End If
                 Case WELRONEX.MetaDraw.ObjectTypes.Line
-                    Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.Linie
+                    Shape.ShapeTyp = clsDALRETROShape.eShapeTypen.Line
             End Select
 
             Select Case .ObjType

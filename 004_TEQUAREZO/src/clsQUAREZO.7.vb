@@ -341,20 +341,20 @@ Partial Public Class clsQUAREZO
                 Select Case CInt(.Item("Quelle"))
                     Case 0 'Zeit
 
-                        statusbereich.Zeitformat = ZalleRex.clsLCNBaseStatusbereich.eZeitformat.hhmm_24h
+                        statusbereich.Zeitformat = ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Zeit
 
 
                     Case 1 'Datum
-                        statusbereich.Zeitformat = ZalleRex.clsLCNBaseStatusbereich.eZeitformat.ddmmyyyy
+                        statusbereich.Zeitformat = ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum_lang
 
                     Case 2 'Datum+Zeit
-                        statusbereich.Zeitformat = ZalleRex.clsLCNBaseStatusbereich.eZeitformat.ddmmyyyy_medium
+                        statusbereich.Zeitformat = ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum_Zeit
                     Case 3 'Wochentag
-                        statusbereich.Zeitformat = ZalleRex.clsLCNBaseStatusbereich.eZeitformat.wochentag
+                        statusbereich.Zeitformat = ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum_WTag
 
                     Case 4 'Kalenderwoche
 
-                        statusbereich.Zeitformat = ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Kalenderwochenformat
+                        statusbereich.Zeitformat = ZalleRex.clsLCNBaseStatusbereich.eZeitformat.Datum_WTag
 
                 End Select
 

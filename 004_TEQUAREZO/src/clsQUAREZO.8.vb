@@ -82,7 +82,7 @@ Partial Public Class clsQUAREZO
                 Dim curAttribut As Integer = 0
                 ' Every underline mode other than off maps to attribute 1. All other text is
                 ' attribute 0.
-                If .Underline <> clsFormatRasterText.eUnderline.off Then
+                If .Underline <> eJaNein.Nein Then
                     curAttribut = 1 '&H01
                 End If
 
@@ -282,7 +282,7 @@ Public Class clsDALRETROBild
         With MyBase.myFormatImage
             .Hintergrund = Color.Transparent
             .TransparentFarbe = ZalleRex.GlobalKonstsVars.Farbe_transparent
-            .Skalierung = clsFormatImage.eImageScalemode.auto
+            .Skalierung = clsFormatImage.eImageScalemode.zoom
         End With
         ReduceColors = True
         myUseSeitenhintergrund = True
@@ -294,8 +294,8 @@ Public Class clsDALRETROBild
         ' Unlike the parameterless constructor, this sizes the element from the file itself
         ' through SetFormat(True).
         MyBase.New(GetType(clsDALRETROBild).FullName)
-        ObjektGruppe = clsTEBaseObjektliste.eObjektGruppe.ETSDevice
-        myEbene = clsTEObjekt.eEbenen.Objekt
+        ObjektGruppe = clsTEBaseObjektliste.eObjektGruppe.StaticObject
+        myEbene = clsTEObjekt.eEbenen.Steuerung
         myDateiname = Bildatei
         With MyBase.myFormatImage
             .Hintergrund = Color.Transparent
@@ -343,7 +343,7 @@ Public Class clsDALRETROBild
         With MyBase.myFormatImage
             Select Case IO.Path.GetExtension(myDateiname).ToLower
                 Case ".ico"
-                    myFormatImage.Skalierung = clsFormatImage.eImageScalemode.Normal
+                    myFormatImage.Skalierung = clsFormatImage.eImageScalemode.original
                     If autosize Then
                         ' Icons keep their native size and cannot be resized. The Icon is disposed
                         ' at once because it is needed only for its size.
@@ -354,7 +354,7 @@ Public Class clsDALRETROBild
                     End If
                     myresizeable = False
                 Case Else
-                    myFormatImage.Skalierung = clsFormatImage.eImageScalemode.ProportSizable   ' nicht erlaubt: .FixedSize
+                    myFormatImage.Skalierung = clsFormatImage.eImageScalemode.zoom   ' nicht erlaubt: .FixedSize
                     If autosize Then
                         Dim bmp As New Bitmap(myDateiname)
                         ' The width follows the file's aspect ratio at the current height, e.g. a
@@ -389,7 +389,7 @@ Public Class clsDALRETROBild
         ' palette terminals.
         Dim PaletteQuantize As New ImageManipulation.PaletteQuantizer(CType(myParent.Palette, ArrayList))
         Dim quantizedByteArray As Byte() = PaletteQuantize.QuantizeToByteArray(bmp)
-        Dim tMTCOBM As clsTerminalBitmap = New clsTerminalBitmap(quantizedByteArray, myDateiname, clsTerminalBitmap.eBildTyp.I, Color.Transparent)
+        Dim tMTCOBM As clsTerminalBitmap = New clsTerminalBitmap(quantizedByteArray, myDateiname, clsTerminalBitmap.eBildTyp.Bitmap, Color.Transparent)
         'Bild in GALDEVIK-Bitmaps aufnehmen, Index des Bildes unter GALDEVIK ermitteln
         'kann auch gleich ein anderes Bild sein, wenn dieses schon vorhanden ist
         curID = Geraet.Terminalbitmaps.Add(tMTCOBM)

@@ -109,13 +109,13 @@ Partial Public Class clsQUAREZO
     Protected Overrides Sub SetSubDirs()
         MyBase.SetSubDirs()
 
-        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Bilder, New ZalleRex.Divers.SubDirEintrag("Bilder"))
-        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Icon, New ZalleRex.Divers.SubDirEintrag("Icons"))
+        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Bilder, New ZalleRex.Divers.SubDirEintrag("Bilder", True))
+        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Icon, New ZalleRex.Divers.SubDirEintrag("Icons", True))
 
-        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.vorlagentemplates, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad))
-        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Animgrafiken, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad))
-        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Scrollbargrafiken, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad))
-        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Timergrafik, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad))
+        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.vorlagentemplates, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad, True))
+        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Animgrafiken, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad, True))
+        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Scrollbargrafiken, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad, True))
+        SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.Timergrafik, New ZalleRex.Divers.SubDirEintrag(Vorlagenpfad, True))
 
         SubDirs.Add(ZalleRex.GlobalKonstsVars.eObjektListTyp.FONT, New ZalleRex.Divers.SubDirEintrag(KonfigLokal.FontBasisPfad & "\" & myObjekttyp, False))
     End Sub

@@ -107,7 +107,7 @@ Public Class clsQuelleSystem
         mySystemquelle = eQuelleSystem.Datum_Zeit
         ' The fields are set before this call because it reads mySystemquelle and myUseBit.
         FillVisiblePropsListe()
-        Devicetyp = clsDevicelist.eDevicetype.QUAREZO
+        Devicetyp = clsDevicelist.eDevicetype.System
     End Sub
     '----------------------------------------------------------------------------
     Public Overrides Sub FillVisiblePropsListe()

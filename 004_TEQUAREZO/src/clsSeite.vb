@@ -156,7 +156,7 @@ Public Class clsSeite
         MyBase.New(GetType(clsSeite).FullName)
 
         myTEObjekte = New clsTEObjektliste
-        myTastenquittung = eTastenquittung.quittonbeiTouch
+        myTastenquittung = eTastenquittung.akustisch
         myButtondarstellung = New clsDALRETROTouchButtonStyle
         myHintergrundbild = New clsDALRETROBild()
         myHintergrundbild.Bildformat.Skalierung = ZalleRex.clsFormatImage.eImageScalemode.stretch
@@ -223,7 +223,7 @@ Public Class clsSeite
         Dim AnzahlMengenbereiche As Int32 = 0
         Dim statusbezeichnungen As New ArrayList
 
-        myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.Statusanzeigen
+        myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.StatusControl
         For Each aktStatus As clsDALRETROStatusanzeige In myTEObjekte
             aktStatus.Parent = Me
 
@@ -262,7 +262,7 @@ Public Class clsSeite
         Dim hatQuittung As Boolean = False
         Dim hatNonQuittung As Boolean = False
 
-        myTEObjekte.Filter = TE_QUAREZO.clsTEBaseObjektliste.eObjektGruppe.Touchbuttons
+        myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.Touchbutton
         For Each aktiveButton In myTEObjekte
 
             aktiveButton.parent = Me
@@ -296,7 +296,7 @@ Public Class clsSeite
         ' Custom buttons combined with acknowledgement on touch or always produce warning M_1078.
         If hatQuittung Then
             Select Case myTastenquittung
-                Case eTastenquittung.quittonbeiTouch, eTastenquittung.immer
+                Case eTastenquittung.akustisch, eTastenquittung.akustisch_optisch
                     aktlog.log("M_1078", clsLog.eLogEintragsTyp.Warnung, Me)
                     aktErgebnis = aktErgebnis Or eValidateResult.Warnung
                 Case Else
@@ -307,7 +307,7 @@ Public Class clsSeite
         ' produce warning M_1079.
         If hatNonQuittung Then
             Select Case myTastenquittung
-                Case eTastenquittung.keine, eTastenquittung.quittonbeiRelease
+                Case eTastenquittung.ohne, eTastenquittung.optisch
                     aktlog.log("M_1079", clsLog.eLogEintragsTyp.Warnung, Me)
                     aktErgebnis = aktErgebnis Or eValidateResult.Warnung
                 Case Else
@@ -373,7 +373,7 @@ Public Class clsSeite
         If myPreSeitenmakro >= 0 Then
             ' The macro is looked up by its ID as a string. An unknown ID is skipped silently, and
             ' each successful generation raises its use count.
-            Dim tempMakro As clsTerminalElement = CType(myParent.UserMakros, clsTerminalElementList).Find(CStr(myPreSeitenmakro), clsTerminalElementList.eFindMode.ID)
+            Dim tempMakro As clsTerminalElement = CType(myParent.UserMakros, clsTerminalElementList).Find(CStr(myPreSeitenmakro), clsTerminalElementList.eFindMode.TerminalID)
             If Not tempMakro Is Nothing Then
 
                 aktString &= Chr(&H1B) & "SCM" & tempMakro.TerminalID & ";"
@@ -381,7 +381,7 @@ Public Class clsSeite
             End If
         End If
 
-        myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.AnzeigeObjekte
+        myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.StaticObject
         For Each aktObj As clsTEObjekt In myTEObjekte
             ' Display objects with a TerminalID below 2000 are reset to -1 on every generation;
             ' only IDs of 2000 and above are kept.
@@ -455,7 +455,7 @@ Public Class clsSeite
             Dim vorfilter As clsDevicelist.eDevicetype = .Devices.Filter
             ' Only GPIO and HSI8 devices are taken, and each is treated as an Extron device. The
             ' saved filter is restored after the loop.
-            .Devices.Filter = ZalleRex.clsDevicelist.eDevicetype.GPIO Or ZalleRex.clsDevicelist.eDevicetype.HSI8
+            .Devices.Filter = ZalleRex.clsDevicelist.eDevicetype.EXTRON
 
             Dim reqstring As String = ""
             Dim response As String = "*"
@@ -473,7 +473,7 @@ Public Class clsSeite
 
         If myPostSeitenmakro >= 0 Then
 
-            Dim tempMakro As clsTerminalElement = CType(myParent.UserMakros, clsTerminalElementList).Find(CStr(myPostSeitenmakro), clsTerminalElementList.eFindMode.ID)
+            Dim tempMakro As clsTerminalElement = CType(myParent.UserMakros, clsTerminalElementList).Find(CStr(myPostSeitenmakro), clsTerminalElementList.eFindMode.TerminalID)
             If Not tempMakro Is Nothing Then
 
                 aktString &= Chr(&H1B) & "SCM" & tempMakro.TerminalID & ";"
@@ -518,7 +518,7 @@ Public Class clsSeite
         Dim aktQuant As New ImageManipulation.OctreeQuantizer(myParent.Hardware.Farbanzahl, myParent.Hardware.maxColorBits)
 
         'Knöpfe preview ersetzen
-        Me.myTEObjekte.Filter = TE_QUAREZO.clsTEBaseObjektliste.eObjektGruppe.Touchbuttons
+        Me.myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.Touchbutton
         Dim b As Bitmap
         For Each akttasteobj In myTEObjekte
             Dim akttaste As clsDALRETROTouchButtonStyle
@@ -532,8 +532,8 @@ Public Class clsSeite
                         ' quantizer sees full colours. Both the pressed and released states add to
                         ' the palette.
                         akttasteobj.ReduceColors = False
-                        aktQuant.Quantize(akttaste.Preview(DirectCast(akttasteobj, clsGrafikObjekt).Begrenzung.Bounds.Size, "dummy", clsDALRETROBaseTouchbuttonStyle.eButtonState.unten))
-                        aktQuant.Quantize(akttaste.Preview(DirectCast(akttasteobj, clsGrafikObjekt).Begrenzung.Bounds.Size, "dummy", clsDALRETROBaseTouchbuttonStyle.eButtonState.oben))
+                        aktQuant.Quantize(akttaste.Preview(DirectCast(akttasteobj, clsGrafikObjekt).Begrenzung.Bounds.Size, "dummy", clsDALRETROBaseTouchbuttonStyle.eButtonState.pressed))
+                        aktQuant.Quantize(akttaste.Preview(DirectCast(akttasteobj, clsGrafikObjekt).Begrenzung.Bounds.Size, "dummy", clsDALRETROBaseTouchbuttonStyle.eButtonState.normal))
                         akttasteobj.ReduceColors = True
 
                 End Select
@@ -542,7 +542,7 @@ Public Class clsSeite
 
         Next
 
-        myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.AnzeigeObjekte
+        myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.StaticObject
         For Each aktObj As clsGrafikObjekt In myTEObjekte
 
             aktObj.Parent = Me
@@ -557,7 +557,7 @@ Public Class clsSeite
 
         Next
 
-        myTEObjekte.Filter = TE_QUAREZO.clsTEBaseObjektliste.eObjektGruppe.Statusanzeigen
+        myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.StatusControl
         For Each aktSTA As clsDALRETROStatusanzeige In myTEObjekte
             aktSTA.Parent = Me
             Try

@@ -91,7 +91,7 @@ Public Class clsSteuerbefehlDALRETRO
         ' Reached for any command type not listed above; an error is shown and an empty string is
         ' returned.
         Case Else
-          GlobalKonstsVars.Info.ShowInfo(myBefehlsart.GetType.Name, "Befehlsart unbekannt in clsSteuerbefehl.CreateHardwarebefehl", clsInfo.eMsgBoxFontsizes.Normal, False, clsInfo.eInfoTyp.Fehler)
+          GlobalKonstsVars.Info.ShowInfo(myBefehlsart.GetType.Name, "Befehlsart unbekannt in clsSteuerbefehl.CreateHardwarebefehl", clsInfo.eMsgBoxFontsizes.standard, False, clsInfo.eInfoTyp.Fehler)
       End Select
     End If
     Return Hardwarebefehl
