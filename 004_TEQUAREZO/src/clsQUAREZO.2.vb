@@ -308,6 +308,45 @@ Partial Public Class clsQUAREZO
         Next
     End Sub
 
+    ''' <summary>
+    ''' The macros a page's backlight saver runs (ESC #S seconds,macro; in clsSeite): the light goes
+    ''' off, and 1003 then calls the page stored in MTCOVAR_ZIELBACKLIGHTSAVER, 1005 the previous page.
+    ''' </summary>
+    Private Sub CreateBacklightmakros()
+        AddFixedMakro(STARTBACKLIGHMAKROS, "Backlight", ESC & "!L0;")
+        AddFixedMakro(STARTBACKLIGHMAKROS + 2, "Backlight Zielseite", ESC & "!L0;" & ESC & "SCM" & MTCOVAR_ZIELBACKLIGHTSAVER & "v;")
+        AddFixedMakro(STARTBACKLIGHMAKROS + 4, "Backlight vorherige Seite", ESC & "!L0;" & ESC & "SCM" & MTCOVAR_LETZTESEITE & "v;")
+    End Sub
+
+    ''' <summary>
+    ''' The clock setting screen the page target Timersetup calls, built like a timer's own setting
+    ''' macro (clsDALRETROTimer) with number 0, which no timer takes.
+    ''' </summary>
+    Private Sub CreateUhrStellmakro()
+        AddFixedMakro(UHRSETUPMAKRONR, "Uhr stellen", ESC & "#S0;" & ESC & "PE0;" & ESC & "PD;" & ESC & "Gc" & ESC & "VD" & ESC & "!L16;" & _
+            ESC & "#S" & TIMEOUTTIMEREINSTELLUNG & ",1;" & ESC & "CA0;")
+    End Sub
+
+    ''' <summary>
+    ''' The startup macro (STARTUPMACRO in startup.ini): every device's project start sequence, then
+    ''' the start page.
+    ''' </summary>
+    Private Sub CreateAutostartMakro()
+        Dim Makro As String = ""
+        myDeviceliste.Filter = clsDevicelist.eDevicetype.alle
+        For Each aktDevice As clsDevice In myDeviceliste
+            Makro &= aktDevice.CreateProjectStartSequence("")
+        Next
+        Makro &= ESC & "SCM" & mySeitenliste.TerminalIDof(Startseite) & ";"
+        AddFixedMakro(AUTOSTARTMAKRO, "Autostart", Makro)
+    End Sub
+
+    Private Sub AddFixedMakro(ByVal TerminalID As Integer, ByVal Name As String, ByVal Makro As String)
+        Dim aktMakro As New clsTerminalElement(Name, Makro)
+        aktMakro.TerminalID = TerminalID
+        myTerminalMakros.Add(aktMakro)
+    End Sub
+
     Private Sub CreateConfigFile()
         Dim w As System.IO.StreamWriter
         Dim x As clsDeviceSerial
