@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports ZalleRex
 
 ' A data folder for one test: a MITSE.cfg that points DatenBasisPfad at a temp folder (free choice),
@@ -13,7 +14,7 @@ Public Class TestData
         For Each f In Directory.GetFiles(shipped, "*.lang")
             File.Copy(f, Path.Combine(Folder, "System", Path.GetFileName(f)))
         Next
-        Dim props As New clsKonfigLokal.clsKonfigProps With {.Speicherort = eSpeicherort.freieWahl, .DatenBasispfad = Folder, .lastSprache = "de"}
+        Dim props As New clsKonfigLokal.clsKonfigProps With {.Speicherort = eSpeicherort.freieWahl, .DatenBasispfad = Folder, .lastSprache = "de", .MainFensterPos = New Rectangle(0, 0, 800, 600)}
         Dim cfg = Path.Combine(Folder, "MITSE.cfg")
         Using w As New StreamWriter(cfg)
             Call New Xml.Serialization.XmlSerializer(props.GetType).Serialize(w, props)

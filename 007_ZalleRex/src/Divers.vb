@@ -1583,6 +1583,7 @@ Public Module Divers
                 .AutosaveIntervall = 5
                 .ComPort = eComPorts.ComAuto
                 .FensterZustand = FormWindowState.Maximized
+                .FensterPos = Screen.PrimaryScreen.WorkingArea
                 .lastProjekt = ""
                 .lastSprache = Application.CurrentCulture.TwoLetterISOLanguageName
                 .Meldungsdauer = 10
