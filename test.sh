@@ -7,10 +7,9 @@ export MONO_IOMAP=all
 # Windows need a display: without one, the tests run under their own Xvfb on a free display number.
 xvfb=()
 [ -n "${DISPLAY:-}" ] || xvfb=(xvfb-run -a -s "-screen 0 1280x1024x24")
-packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 status=0
 log=$(mktemp)
-"${xvfb[@]}" timeout 1800 mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Debug/net48/Tests.dll \
+"${xvfb[@]}" timeout 1800 mono tests/bin/Debug/net48/xunit.console.exe tests/bin/Debug/net48/Tests.dll \
   -noappdomain -parallel none | tee "$log" || status=$?
 # The runner's totals as the plain closing line "N passed, N failed".
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$log" |

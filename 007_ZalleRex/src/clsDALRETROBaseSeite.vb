@@ -20,6 +20,10 @@ Partial Public Class clsDALRETROBaseSeite
 
     Public Sub New(ByVal Typname As String)
         MyBase.New(Typname)
+        myBacklightZielintern = New clsDALRETROSeitenwechsel
+        myPalette = New clsPalette
+        myUserpalette = New ArrayList
+        nextSizes = New Generic.Dictionary(Of String, Size)
     End Sub
 
 #Region "Deklarationen / Properties allgemein"
@@ -279,7 +283,7 @@ Partial Public Class clsDALRETROBaseSeite
         Set(ByVal Value As clsHierarchicalElementlist)
         End Set
     End Property
-    <System.ComponentModel.Browsable(False)> _
+    <System.ComponentModel.Browsable(False), System.Xml.Serialization.XmlIgnore()> _
     Public Overridable Property SeitenlisteBasis() As clsHierarchicalElementlist
         Get
             Return CType(myParent.SeitenlisteBasis, clsHierarchicalElementlist)

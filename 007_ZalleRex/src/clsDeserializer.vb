@@ -52,6 +52,8 @@ Public Class clsDeserializer
     Private Shared Function Deserialize(ByVal Objekttyp As Type, ByVal doc As XmlDocument, ByVal aktNamespace As String) As Object
         Dim weitere As New List(Of Type)
         For Each attr As XmlAttribute In doc.SelectNodes("//@*[local-name()='type' and namespace-uri()='http://www.w3.org/2001/XMLSchema-instance']")
+            ' xsd: names are the schema's built-in types, which the serializer knows.
+            If attr.Value.StartsWith("xsd:") Then Continue For
             Dim t As Type = FindType(attr.Value.Substring(attr.Value.IndexOf(":") + 1), aktNamespace)
             If t IsNot Nothing AndAlso Not weitere.Contains(t) Then weitere.Add(t)
         Next

@@ -68,7 +68,7 @@ Public Class clsDeviceSerial
 
     Public Event Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Implements System.ComponentModel.IComponent.Disposed
 
-    Public Property Site() As System.ComponentModel.ISite Implements System.ComponentModel.IComponent.Site
+    <Xml.Serialization.XmlIgnore()> Public Property Site() As System.ComponentModel.ISite Implements System.ComponentModel.IComponent.Site
         Get
             Return Me
         End Get
@@ -118,7 +118,7 @@ Public Class clsDeviceSerial
 
     End Sub
 
-    Public ReadOnly Property Verbs() As ComponentModel.Design.DesignerVerbCollection Implements System.ComponentModel.Design.IMenuCommandService.Verbs
+    <Xml.Serialization.XmlIgnore()> Public ReadOnly Property Verbs() As ComponentModel.Design.DesignerVerbCollection Implements System.ComponentModel.Design.IMenuCommandService.Verbs
         Get
             Return myverbs
         End Get

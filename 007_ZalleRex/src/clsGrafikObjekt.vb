@@ -37,6 +37,7 @@ Public Class clsGrafikObjekt
 
     Public Sub New(ByVal Typname As String)
         MyBase.New(Typname)
+        myBegrenzung = New clsObjektBegrenzung
     End Sub
 
     ''' <summary>
@@ -299,6 +300,7 @@ Public Class clsGrafikObjekt
             ' Die Darstellungsgrenzen werden bis nach ganz oben vererbt.
 
             Dim ParentSeite = GetToplevelParent("clsGrafikObjektContainer")
+            If ParentSeite Is Nothing AndAlso TypeOf GetToplevelParent() Is clsGeraet Then ParentSeite = GetToplevelParent()
             If Not ParentSeite Is Nothing Then
                 If ParentSeite.GetType.BaseType Is GetType(clsBaseGrafikObjektContainer) Then
                     myBegrenzung.Displaysize = New Size(ParentSeite.Begrenzung.Breite, ParentSeite.Begrenzung.Hoehe)

@@ -103,7 +103,7 @@ Public Class clsfrmMain
           Case eAddFormMode.asDocumentWindow
             SrcForm.Show(ctlDockPanel, WeifenLuo.WinFormsUI.Docking.DockState.Document)
           Case Else
-            SrcForm.Show(ctlDockPanel, WeifenLuo.WinFormsUI.Docking.DockState.Unknown)
+            SrcForm.Show(ctlDockPanel)
         End Select
       Catch ex As Exception
         Info.ShowFehler(ex)
