@@ -415,21 +415,51 @@ namespace WELRONEX.MetaDraw
             }
         }
 
+        /// <summary>The topmost object at a point of the drawing, ObjHandle.Null where there is none (mouse selection).</summary>
+        public ObjHandle ObjectAt(Point drawingPoint)
+        {
+            DrawObject o = objects.LastOrDefault(x => x.Bounds.Contains(drawingPoint));
+            return o == null ? ObjHandle.Null : (ObjHandle)o.Handle;
+        }
+
+        /// <summary>A point of the control (as mouse events give it) in drawing coordinates, undoing the AutoScale scaling.</summary>
+        public Point ClientToDrawing(Point clientPoint)
+        {
+            using (Matrix m = ViewTransform())
+            {
+                if (!m.IsInvertible) return clientPoint;
+                m.Invert();
+                var p = new[] { new PointF(clientPoint.X, clientPoint.Y) };
+                m.TransformPoints(p);
+                return new Point((int)Math.Floor(p[0].X), (int)Math.Floor(p[0].Y));
+            }
+        }
+
+        // How the drawing is placed in the control.
+        private Matrix ViewTransform()
+        {
+            var m = new Matrix();
+            int w = PicWidth, h = PicHeight;
+            Size c = ClientSize;
+            if (w <= 0 || h <= 0) return m;
+            if (autoScale == AutoScaleMode.FitToWindow)
+            {
+                float f = Math.Min(c.Width / (float)w, c.Height / (float)h);
+                m.Translate((c.Width - w * f) / 2, (c.Height - h * f) / 2);
+                m.Scale(f, f);
+            }
+            else if (autoScale == AutoScaleMode.Resize)
+                m.Scale(c.Width / (float)w, c.Height / (float)h);
+            return m;
+        }
+
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
             int w = PicWidth, h = PicHeight;
             if (w <= 0 || h <= 0) return;
             Graphics g = e.Graphics;
-            Size c = ClientSize;
-            if (autoScale == AutoScaleMode.FitToWindow)
-            {
-                float f = Math.Min(c.Width / (float)w, c.Height / (float)h);
-                g.TranslateTransform((c.Width - w * f) / 2, (c.Height - h * f) / 2);
-                g.ScaleTransform(f, f);
-            }
-            else if (autoScale == AutoScaleMode.Resize)
-                g.ScaleTransform(c.Width / (float)w, c.Height / (float)h);
+            using (Matrix m = ViewTransform()) g.Transform = m;
             g.InterpolationMode = InterpolationMode.HighQualityBicubic;
             Draw(g, true);
             using (var pen = new Pen(SystemColors.Highlight) { DashStyle = DashStyle.Dash })
