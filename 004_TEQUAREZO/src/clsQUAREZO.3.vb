@@ -436,7 +436,7 @@ Partial Public Class clsQUAREZO
         If IO.File.Exists(myDatei) Then
             mySeite = CType(Divers.LoadObjectfromFile(GetType(clsSeite), myDatei), clsSeite)
         Else
-            Info.ShowInfo(myDatei, "E_1003", clsInfo.eMsgBoxFontsizes.font12, True, clsInfo.eInfoTyp.Info)
+            Info.ShowInfo(myDatei, "E_1003", clsInfo.eMsgBoxFontsizes.standard, True, clsInfo.eInfoTyp.Hinweis)
         End If
 
         ' A missing file or a failed load still returns an empty page, never Nothing.
@@ -461,7 +461,7 @@ Partial Public Class clsQUAREZO
         Dim Dateiname As String
         Dim Pos As Integer
         Dim Send As String
-        Dim myComResult As ZalleRex.clsSerialCom.eComResult = ZalleRex.clsSerialCom.eComResult.csOK
+        Dim myComResult As ZalleRex.clsSerialCom.eComResult = ZalleRex.clsSerialCom.eComResult.OK
 
         ' Only the file name is kept. The terminal path is built from the fixed prefix below,
         ' whatever folder DateiPfad names.
@@ -481,7 +481,7 @@ Partial Public Class clsQUAREZO
             myComResult = .Sendtext(Send, Chr(6), 500)
         End With
 
-        If myComResult = ZalleRex.clsSerialCom.eComResult.csOK Then
+        If myComResult = ZalleRex.clsSerialCom.eComResult.OK Then
             Return True
         Else
             Return False
@@ -507,7 +507,7 @@ Partial Public Class clsQUAREZO
         Dim InternalProgressinfo As Boolean
         Dim OldBaudrate As Integer
 
-        myComResult = clsSerialCom.eComResult.csOK
+        myComResult = clsSerialCom.eComResult.OK
 
         'Aktuelle Baudrate sichern und auf Übertragungsrate umstellen
         InternalProgressinfo = False
@@ -566,9 +566,9 @@ Partial Public Class clsQUAREZO
                 myComResult = .Sendtext(Chr(5), Chr(22), 3000)
 
                 Select Case myComResult
-                    Case clsSerialCom.eComResult.csOK
+                    Case clsSerialCom.eComResult.OK
                         myBlockOK = True
-                    Case clsSerialCom.eComResult.csNACK
+                    Case clsSerialCom.eComResult.NACK
                         If CInt(aktUserlevel) > 2 Then
                             myLog.log("NACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                         End If
@@ -587,9 +587,9 @@ Partial Public Class clsQUAREZO
             myComResult = SerialCom.ReceiveText(Send, Chr(6), 3000)
 
             Select Case myComResult
-                Case clsSerialCom.eComResult.csOK
+                Case clsSerialCom.eComResult.OK
                     myBlockOK = True
-                Case clsSerialCom.eComResult.csNACK
+                Case clsSerialCom.eComResult.NACK
                     If CInt(aktUserlevel) > 2 Then
                         myLog.log("NACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                     End If
@@ -703,7 +703,7 @@ Partial Public Class clsQUAREZO
         ' start value keeps the sum at 4 or more hex digits, so the padding never takes effect.
         Mytext = "," & Right("0000" & Hex(lng), 4) & ","
 
-        If SerialCom.Sendtext(Mytext, Chr(6), 3000) <> clsSerialCom.eComResult.csOK Then
+        If SerialCom.Sendtext(Mytext, Chr(6), 3000) <> clsSerialCom.eComResult.OK Then
             FileOk = False
             If myLog IsNot Nothing Then
                 myLog.log("Fehler in SaveBlock2CF : " & Mytext, clsLog.eLogEintragsTyp.Fehler, Me)
@@ -784,6 +784,51 @@ Partial Public Class clsQUAREZO
         Sourcedir = Nothing
         Info.ProgressStop(ctlFortschritt, True)
         Return Result
+    End Function
+
+    ''' <summary>
+    ''' Sends the output folder the device built to the terminal over the serial line: FindTerminal
+    ''' looks for it on the port the options name (every port for from_Geraet and ComAuto), then
+    ''' SaveDir2CF writes every file of the folder and its subfolders. Ziel stays as it is, so a
+    ''' backup after the transfer goes to the device's own Backup folder.
+    ''' </summary>
+    Private Function TransmitSeriell(ByRef Ziel As Object) As Boolean
+        Dim Exclude As New ArrayList
+        Dim ok As Boolean
+        ' Refused without a valid licence, as the memory card transfer is.
+        If Not Lizenz.LizenzOK Then
+            Info.ShowInfo("M_1016")
+            Return False
+        End If
+        If myLog Is Nothing Then myLog = New clsLog(Basispfad & "\Log.txt", myBezeichnung)
+        myLog.log("M_1094", Me)
+
+        If KonfigLokal.ComPort = eComPorts.from_Geraet Or KonfigLokal.ComPort = eComPorts.ComAuto Then
+            ok = FindTerminal()
+        Else
+            ok = FindTerminal(KonfigLokal.ComPort.ToString)
+        End If
+        If Not ok Then
+            myLog.log("M_1081", clsLog.eLogEintragsTyp.Fehler, Me)
+            Return False
+        End If
+        myLog.log(SerialCom.Com.PortName & " : " & myaktFirmwareversion, clsLog.eLogEintragsTyp.Info, Me)
+
+        ' The timer files (*.tmr) hold the user's settings on the terminal and stay there when
+        ' asked, as in the memory card transfer.
+        If myTransmitOptions.KeepUsersettings Then
+            For Each Datei As String In IO.Directory.GetFiles(Projektausgabepfad, "*.tmr", IO.SearchOption.AllDirectories)
+                Exclude.Add(IO.Path.GetFileName(Datei).ToLower)
+            Next
+        End If
+        ok = SaveDir2CF(Projektausgabepfad, "", Exclude, True, True, Nothing)
+        SerialCom.Close()
+        If ok Then
+            myLastTransmit = Now
+            Save()
+            myLog.log("M_1087", Me)
+        End If
+        Return ok
     End Function
 
 End Class

@@ -12,7 +12,7 @@ Public Class clsfrmAdvanced
     Private bCancel As Boolean = False
     Private aktlog As clsLog
 
-    Private Declare Ansi Function CharToOem Lib "User32" Alias "CharToOemA" (ByVal lpszSrc As String, ByVal lpszDst As String) As Long
+    ' CharToOem is ZalleRex.GlobalKonstsVars.CharToOem, the managed code page 850 form of user32 CharToOemA.
 
     Public Sub New()
         MyBase.New()
@@ -49,7 +49,7 @@ Public Class clsfrmAdvanced
         If Not aktGeraet Is Nothing Then
             With Me.cboQuellenauswahl
                 .Items.Add(aktGeraet.Hardware)
-                aktGeraet.Devices.Filter = clsDevicelist.eDevicetype.Enum_Datenquelle
+                aktGeraet.Devices.Filter = clsDevicelist.eDevicetype.Serialdevice
                 For Each ControlDevice In aktGeraet.Devices
                     ' Links each data source back to the device that owns it.
                     If Not ControlDevice.Datenquelle Is Nothing Then ControlDevice.Datenquelle.Parent = ControlDevice
@@ -174,7 +174,7 @@ Public Class clsfrmAdvanced
             Dim result As clsSerialCom.eComResult = clsSerialCom.eComResult.OK
             result = serialCom.Open("")
             If result <> clsSerialCom.eComResult.OK Then
-                Info.ShowInfo("Com-Error :" & result.ToString, clsInfo.eMsgBoxFontsizes.Font12, True, clsSound.eSounds.Klirr)
+                Info.ShowInfo("Com-Error :" & result.ToString, clsInfo.eMsgBoxFontsizes.standard, True, clsSound.eSounds.Fehler)
 
 
             End If

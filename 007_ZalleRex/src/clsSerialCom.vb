@@ -23,6 +23,9 @@ Public Class clsSerialCom
     Private Const DefaultTimeoutMS As Int32 = 500
 
     Private WithEvents mySerial As New SerialPort
+    ' Mono's SerialPort never raises DataReceived: while the port is open, this poll raises it for
+    ' bytes waiting to be read.
+    Private WithEvents myDataPoll As New System.Timers.Timer(50) With {.AutoReset = False}
     Public Port As String = "Com1"
     Private ComResult As eComResult = eComResult.OK
     Public Enum eComResult
@@ -83,6 +86,7 @@ Public Class clsSerialCom
                 .WriteTimeout = 3000
                 .DtrEnable = False
                 .Open()
+                myDataPoll.Start()
             End With
 
             Open = eComResult.OK
@@ -90,8 +94,9 @@ Public Class clsSerialCom
             Open = eComResult.ComInUse
         Catch ex As Exception
             ' Failures other than access denied are classified by message text, so both English
-            ' and German wording is checked. Any other message yields Fehler.
-            If (InStr(ex.Message, "exist") <> 0) Then
+            ' and German wording is checked, and Mono's for a missing port file. Any other message
+            ' yields Fehler.
+            If (InStr(ex.Message, "exist") <> 0) Or (InStr(ex.Message, "No such file") <> 0) Then
                 Open = eComResult.ComNotExisting
                 Exit Function
             End If
@@ -127,6 +132,7 @@ Public Class clsSerialCom
         With mySerial
             If Not .IsOpen Then
                 .Open()
+                myDataPoll.Start()
             End If
             .Write(Bytearray, 0, Bytearray.Length)
 
@@ -149,6 +155,7 @@ Public Class clsSerialCom
                 If Not .IsOpen Then
                     .ReadTimeout = TimeoutMS
                     .Open()
+                    myDataPoll.Start()
                     .DiscardInBuffer()
                     .DiscardOutBuffer()
                 End If
@@ -192,6 +199,7 @@ Public Class clsSerialCom
             With mySerial
                 If Not .IsOpen Then
                     .Open()
+                    myDataPoll.Start()
                 End If
                 ResponseString = ""
 
@@ -253,7 +261,7 @@ Public Class clsSerialCom
             Try
 
 
-                If Not .IsOpen Then .Open()
+                If Not .IsOpen Then .Open() : myDataPoll.Start()
 
 
                 .ReadTimeout = RcvTimeout
@@ -343,6 +351,14 @@ Public Class clsSerialCom
     Private Sub myTimeout_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles myTimeout.Elapsed
         bTimeout = True
         myTimeout.Stop()
+    End Sub
+    Private Sub myDataPoll_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles myDataPoll.Elapsed
+        Try
+            If Not mySerial.IsOpen Then Exit Sub
+            If mySerial.BytesToRead > 0 Then RaiseEvent DataReceived()
+            myDataPoll.Start()
+        Catch ex As Exception
+        End Try
     End Sub
     ''' <summary>
     ''' SerialPort raises DataReceived on a secondary thread, so handlers must marshal to the UI
