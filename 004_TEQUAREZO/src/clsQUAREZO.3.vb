@@ -786,4 +786,49 @@ Partial Public Class clsQUAREZO
         Return Result
     End Function
 
+    ''' <summary>
+    ''' Sends the output folder the device built to the terminal over the serial line: FindTerminal
+    ''' looks for it on the port the options name (every port for from_Geraet and ComAuto), then
+    ''' SaveDir2CF writes every file of the folder and its subfolders. Ziel stays as it is, so a
+    ''' backup after the transfer goes to the device's own Backup folder.
+    ''' </summary>
+    Private Function TransmitSeriell(ByRef Ziel As Object) As Boolean
+        Dim Exclude As New ArrayList
+        Dim ok As Boolean
+        ' Refused without a valid licence, as the memory card transfer is.
+        If Not Lizenz.LizenzOK Then
+            Info.ShowInfo("M_1016")
+            Return False
+        End If
+        If myLog Is Nothing Then myLog = New clsLog(Basispfad & "\Log.txt", myBezeichnung)
+        myLog.log("M_1094", Me)
+
+        If KonfigLokal.ComPort = eComPorts.from_Geraet Or KonfigLokal.ComPort = eComPorts.ComAuto Then
+            ok = FindTerminal()
+        Else
+            ok = FindTerminal(KonfigLokal.ComPort.ToString)
+        End If
+        If Not ok Then
+            myLog.log("M_1081", clsLog.eLogEintragsTyp.Fehler, Me)
+            Return False
+        End If
+        myLog.log(SerialCom.Com.PortName & " : " & myaktFirmwareversion, clsLog.eLogEintragsTyp.Info, Me)
+
+        ' The timer files (*.tmr) hold the user's settings on the terminal and stay there when
+        ' asked, as in the memory card transfer.
+        If myTransmitOptions.KeepUsersettings Then
+            For Each Datei As String In IO.Directory.GetFiles(Projektausgabepfad, "*.tmr", IO.SearchOption.AllDirectories)
+                Exclude.Add(IO.Path.GetFileName(Datei).ToLower)
+            Next
+        End If
+        ok = SaveDir2CF(Projektausgabepfad, "", Exclude, True, True, Nothing)
+        SerialCom.Close()
+        If ok Then
+            myLastTransmit = Now
+            Save()
+            myLog.log("M_1087", Me)
+        End If
+        Return ok
+    End Function
+
 End Class

@@ -12,7 +12,7 @@ Public Class clsfrmAdvanced
     Private bCancel As Boolean = False
     Private aktlog As clsLog
 
-    Private Declare Ansi Function CharToOem Lib "User32" Alias "CharToOemA" (ByVal lpszSrc As String, ByVal lpszDst As String) As Long
+    ' CharToOem is ZalleRex.GlobalKonstsVars.CharToOem, the managed code page 850 form of user32 CharToOemA.
 
     Public Sub New()
         MyBase.New()
