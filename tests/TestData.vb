@@ -20,6 +20,8 @@ Public Class TestData
             Call New Xml.Serialization.XmlSerializer(props.GetType).Serialize(w, props)
         End Using
         KonfigLokal = New clsKonfigLokal(cfg)
+        ' Localizers are cached per catalogue; a cached one would still point at an earlier test's folder.
+        Localizers.Clear()
     End Sub
 
     ' Answers the next modal dialog of type T from the message loop, as a user would.
@@ -37,6 +39,7 @@ Public Class TestData
 
     Public Sub Dispose() Implements IDisposable.Dispose
         KonfigLokal = Nothing
+        Localizers.Clear()
         Directory.Delete(Folder, True)
     End Sub
 End Class
