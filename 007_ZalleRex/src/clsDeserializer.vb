@@ -58,9 +58,15 @@ Public Class clsDeserializer
             If t IsNot Nothing AndAlso Not weitere.Contains(t) Then weitere.Add(t)
         Next
         Dim Serializer As New XmlSerializer(Objekttyp, weitere.ToArray)
+        Dim result As Object
         Using reader As New XmlNodeReader(doc)
-            Return Serializer.Deserialize(reader)
+            result = Serializer.Deserialize(reader)
         End Using
+        ' A loaded object counts as saved; an object from an older version brings itself up to
+        ' date from its XML.
+        If TypeOf result Is Interfaces.IBEhierarchical Then CType(result, Interfaces.IBEhierarchical).AfterDeserialize()
+        If TypeOf result Is Interfaces.IBEupdateable Then CType(result, Interfaces.IBEupdateable).Update(doc.DocumentElement)
+        Return result
     End Function
 
     Private Shared Function FindType(ByVal Typname As String, ByVal aktNamespace As String) As Type
