@@ -49,7 +49,7 @@ Public Class clsfrmAdvanced
         If Not aktGeraet Is Nothing Then
             With Me.cboQuellenauswahl
                 .Items.Add(aktGeraet.Hardware)
-                aktGeraet.Devices.Filter = clsDevicelist.eDevicetype.Serialdevice
+                aktGeraet.Devices.Filter = clsDevicelist.eDevicetype.alle
                 For Each ControlDevice In aktGeraet.Devices
                     ' Links each data source back to the device that owns it.
                     If Not ControlDevice.Datenquelle Is Nothing Then ControlDevice.Datenquelle.Parent = ControlDevice
