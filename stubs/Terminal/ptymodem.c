@@ -1,9 +1,9 @@
 /* Stands in for the modem-control lines of a real serial port on the stand-in's pseudo-terminal
  * (terminal.py). Mono 6.8's SerialPort.Open reads them (ioctl TIOCMGET) to set DTR and fails on a
  * pty, which has none ("Inappropriate ioctl for device"). Preloaded into mono
- * (LD_PRELOAD=.../ptymodem.so), it answers that request on such a line with "no line set"; every
+ * (LD_PRELOAD=.../bin/ptymodem.so), it answers that request on such a line with "no line set"; every
  * other call, and every real serial port, goes to the C library unchanged.
- * Build: cc -shared -fPIC -o ptymodem.so ptymodem.c -ldl */
+ * Build: cc -shared -fPIC -o bin/ptymodem.so ptymodem.c -ldl */
 #define _GNU_SOURCE
 #include <dlfcn.h>
 #include <errno.h>

@@ -3,18 +3,19 @@
 touch terminal (--device terminal) or the IRTrans infrared transceiver (--device irtrans).
 
 It opens a pseudo-terminal and links it under the names given with --link (default COM1 in the
-current folder). Mono opens a serial port name as a file path, so the program reaches the device
-through its own port setting: the options' COM port (KonfigLokal.ComPort, e.g. COM1) for the
-terminal, "Com<n>" (the IR dialog's port number) for the IRTrans. Mono needs ptymodem.so beside this
-file preloaded (see ptymodem.c). Nothing is sent anywhere but to the pseudo-terminal.
+current folder). Mono opens a serial port name as a file path, relative to the program's working
+folder (its program folder when the data location is a free choice), so the program reaches the
+device through its own port setting: the options' COM port (KonfigLokal.ComPort, e.g. COM1) for
+the terminal, "Com<n>" (the IR dialog's port number) for the IRTrans. Mono needs bin/ptymodem.so
+beside this file preloaded (see ptymodem.c). Nothing is sent anywhere but to the pseudo-terminal.
 
 The protocol is the one the program's code speaks (004 clsQUAREZO, 007 clsSerialCom, clsfrmSerKommando):
-terminal  ESC "?V"                -> ESC "?V" and the firmware version digits (FindTerminal reads "V...")
-          ESC "#Fp" path EOT       -> file opened on the next ENQ: SYN, then ACK (NAK if it can't be)
-          n "," n bytes "," hhhh "," -> block appended, ACK if hhhh is the low 16 bits of 65535 + the
-                                      byte sum, else NAK; a block under 512 bytes ends the file
-          "0;"                      -> file ends, ACK
-          ESC "#FR" path EOT       -> file deleted, ACK (NAK if there is none)
+terminal  ESC "?V"                    -> ESC "?V" and the firmware version digits (FindTerminal reads "V...")
+          ESC "#Fp" path EOT           -> file opened on the next ENQ: SYN, then ACK (NAK if it can't be)
+          n "," n bytes "," hhhh ","   -> block appended, ACK if hhhh is the low 16 bits of 65535 + the
+                                          byte sum, else NAK; a block under 512 bytes ends the file
+          "0;"                         -> file ends, ACK
+          ESC "#FR" path EOT           -> file deleted, ACK (NAK if there is none)
           other ESC commands (display, reset, calibration) are only printed.
           Files land under --dir, the terminal's drive ("ide:") and both kinds of slash dropped.
 irtrans   frames: length byte (whole frame), checksum (sum of the rest mod 256), command, data.
