@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports ZalleRex
 
 ' A data folder for one test: a MITSE.cfg that points DatenBasisPfad at a temp folder (free choice),
@@ -13,12 +14,14 @@ Public Class TestData
         For Each f In Directory.GetFiles(shipped, "*.lang")
             File.Copy(f, Path.Combine(Folder, "System", Path.GetFileName(f)))
         Next
-        Dim props As New clsKonfigLokal.clsKonfigProps With {.Speicherort = eSpeicherort.freieWahl, .DatenBasispfad = Folder, .lastSprache = "de"}
+        Dim props As New clsKonfigLokal.clsKonfigProps With {.Speicherort = eSpeicherort.freieWahl, .DatenBasispfad = Folder, .lastSprache = "de", .MainFensterPos = New Rectangle(0, 0, 800, 600)}
         Dim cfg = Path.Combine(Folder, "MITSE.cfg")
         Using w As New StreamWriter(cfg)
             Call New Xml.Serialization.XmlSerializer(props.GetType).Serialize(w, props)
         End Using
         KonfigLokal = New clsKonfigLokal(cfg)
+        ' Localizers are cached per catalogue; a cached one would still point at an earlier test's folder.
+        Localizers.Clear()
     End Sub
 
     ' Answers the next modal dialog of type T from the message loop, as a user would.
@@ -36,6 +39,7 @@ Public Class TestData
 
     Public Sub Dispose() Implements IDisposable.Dispose
         KonfigLokal = Nothing
+        Localizers.Clear()
         Directory.Delete(Folder, True)
     End Sub
 End Class
