@@ -4,6 +4,9 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build 006_Mitse/src/Mitse.vbproj -c Debug -nologo -v q
 export MONO_IOMAP=all
+# Lets Mono open the terminal stand-in's pseudo-terminal as a serial port (stubs/Terminal).
+mkdir -p stubs/Terminal/bin && cc -shared -fPIC -o stubs/Terminal/bin/ptymodem.so stubs/Terminal/ptymodem.c -ldl
+export LD_PRELOAD=$PWD/stubs/Terminal/bin/ptymodem.so
 out=006_Mitse/src/bin/Debug/net48
 exe=$out/Mitse.exe
 # First start: the shipped catalogues and templates go into the data folder of the default

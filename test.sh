@@ -4,6 +4,9 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Mitse.slnx -c Debug -nologo -v q
 export MONO_IOMAP=all
+# Lets Mono open the terminal stand-in's pseudo-terminal as a serial port (stubs/Terminal).
+mkdir -p stubs/Terminal/bin && cc -shared -fPIC -o stubs/Terminal/bin/ptymodem.so stubs/Terminal/ptymodem.c -ldl
+export LD_PRELOAD=$PWD/stubs/Terminal/bin/ptymodem.so
 # Windows need a display: without one, the tests run under their own Xvfb on a free display number.
 xvfb=()
 [ -n "${DISPLAY:-}" ] || xvfb=(xvfb-run -a -s "-screen 0 1280x1024x24")

@@ -427,6 +427,10 @@ Partial Public Class clsQUAREZO
             For Each ComPort In SerialPort.GetPortNames
                 If ComPort.ToLower.Contains("com") Then myPorts.Add(ComPort, ComPort)
             Next
+            ' Mono lists only /dev/tty* here: a port named like the options' COM ports is a file.
+            For Each ComPort In [Enum].GetNames(GetType(eComPorts))
+                If IO.File.Exists(ComPort) AndAlso Not myPorts.ContainsKey(ComPort) Then myPorts.Add(ComPort, ComPort)
+            Next
         End If
 
         Dim BaudRate As Integer
