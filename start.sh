@@ -13,7 +13,7 @@ exe=$out/Mitse.exe
 # storage setting (the user's Personal folder \ product name), as an installer would put them.
 data="$HOME/Mitse"
 mkdir -p "$data"
-for dir in System Vorlagen; do
+for dir in System Vorlagen Fonts; do
   [ -d "$out/$dir" ] && mkdir -p "$data/$dir" && cp -rn "$out/$dir/." "$data/$dir/"
 done
 if [ -n "${DISPLAY:-}" ]; then exec mono "$exe" "$@"; else exec xvfb-run -a mono "$exe" "$@"; fi

@@ -2,17 +2,20 @@ Imports System.Drawing
 Imports ZalleRex
 
 ' A data folder for one test: a MITSE.cfg that points DatenBasisPfad at a temp folder (free choice),
-' with the catalogues the build ships copied into its System folder, as the program finds them.
+' with the catalogues and templates the build ships copied into it, as start.sh installs them.
 Public Class TestData
     Implements IDisposable
 
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
 
     Public Sub New()
-        Dim shipped = Path.Combine(Path.GetDirectoryName(GetType(TestData).Assembly.Location), "System")
-        Directory.CreateDirectory(Path.Combine(Folder, "System"))
-        For Each f In Directory.GetFiles(shipped, "*.lang")
-            File.Copy(f, Path.Combine(Folder, "System", Path.GetFileName(f)))
+        Dim shipped = Path.GetDirectoryName(GetType(TestData).Assembly.Location)
+        For Each teil In {"System", "Vorlagen", "Fonts"}
+            For Each f In Directory.GetFiles(Path.Combine(shipped, teil), "*", SearchOption.AllDirectories)
+                Dim target = Path.Combine(Folder, f.Substring(shipped.Length + 1))
+                Directory.CreateDirectory(Path.GetDirectoryName(target))
+                File.Copy(f, target)
+            Next
         Next
         Dim props As New clsKonfigLokal.clsKonfigProps With {.Speicherort = eSpeicherort.freieWahl, .DatenBasispfad = Folder, .lastSprache = "de", .MainFensterPos = New Rectangle(0, 0, 800, 600)}
         Dim cfg = Path.Combine(Folder, "MITSE.cfg")

@@ -214,11 +214,11 @@ Partial Public Class clsQUAREZO
         Layoutladen(KonfigLokal.HardwarePfad & "\" & myLayoutfile)
 
         ShowStatusinfo(1, "Vorlagenlisten erstellen.....")
-        Vorlagen(eDALRETROVorlagentyp.Seiten) = New clsTerminalElementList(Vorlagenpfad, eDALRETROVorlagentyp.Seiten)
-        Vorlagen(eDALRETROVorlagentyp.Seitenteile) = New clsTerminalElementList(Vorlagenpfad, eDALRETROVorlagentyp.Seitenteile)
-        Vorlagen(eDALRETROVorlagentyp.Icons) = New clsTerminalElementList(Vorlagenpfad, eDALRETROVorlagentyp.Icons)
-        Vorlagen(eDALRETROVorlagentyp.Loginseiten) = New clsTerminalElementList(Vorlagenpfad, eDALRETROVorlagentyp.Loginseiten)
-        Vorlagen(eDALRETROVorlagentyp.Timergrafik) = New clsTerminalElementList(Vorlagenpfad, eDALRETROVorlagentyp.Timergrafik)
+        Vorlagen(eDALRETROVorlagentyp.bitmaps) = New clsTerminalElementList(Vorlagenpfad, eDALRETROVorlagentyp.bitmaps)
+        Vorlagen(eDALRETROVorlagentyp.stepnamen) = New clsTerminalElementList(Vorlagenpfad, eDALRETROVorlagentyp.stepnamen)
+        Vorlagen(eDALRETROVorlagentyp.staab2) = New clsTerminalElementList(Vorlagenpfad, eDALRETROVorlagentyp.staab2)
+        Vorlagen(eDALRETROVorlagentyp.staab1) = New clsTerminalElementList(Vorlagenpfad, eDALRETROVorlagentyp.staab1)
+        Vorlagen(eDALRETROVorlagentyp.Timername) = New clsTerminalElementList(Vorlagenpfad, eDALRETROVorlagentyp.Timername)
 
 
         ' Init fills the page, style and font lists, and it runs before the page list is
@@ -326,7 +326,7 @@ Partial Public Class clsQUAREZO
 
         ' The page list is rebuilt from Basispfad\Seiten on every call, and the previous list
         ' object is replaced.
-        mySeitenliste = New clsTerminalElementList(Me.Basispfad & "\Seiten", eDALRETROVorlagentyp.Seiten)
+        mySeitenliste = New clsTerminalElementList(Me.Basispfad & "\Seiten", eDALRETROVorlagentyp.bitmaps)
 
         With mySeitenliste
             .SuspendLayout()

@@ -114,17 +114,14 @@ Public Module GlobalKonstsVars
         cTerminalSounds = 7
     End Enum
 
+    ''' <summary>Template lists of a device (index of clsDALRETROGeraet.Vorlagen), by the files they
+    ''' hold: navigation bars, pages, timer buttons, status displays, touch buttons.</summary>
     Public Enum eDALRETROVorlagentyp
         stepnamen = 0
         bitmaps = 1
         Timername = 2
         staab1 = 3
         staab2 = 4
-        Seiten = 10
-        Seitenteile
-        Icons
-        Loginseiten
-        Timergrafik
     End Enum
 
     Public Enum eDALRETROQuelleButtonDarstellung

@@ -371,7 +371,7 @@ Imports BE_Attribute
     End Function
     Public Overrides Sub Fillseitenliste()
         Dim replayMd As New WELRONEX.MetaDraw.MetaDraw
-        Me.mySeitenliste = New clsTerminalElementList(Me.Basispfad & "\Seiten", eDALRETROVorlagentyp.Seiten)
+        Me.mySeitenliste = New clsTerminalElementList(Me.Basispfad & "\Seiten", eDALRETROVorlagentyp.bitmaps)
         With Me.mySeitenliste
             Dim SeitenzielString As String
             .SuspendLayout()

@@ -14,6 +14,7 @@ Public Class clsDeserializer
     Private myObject As Object
 
     Public Sub New(ByVal Datei As String, ByVal aktNamespace As String)
+        If Not File.Exists(Datei) Then Return
         Try
             Dim doc As New XmlDocument
             doc.Load(Datei)
@@ -32,6 +33,7 @@ Public Class clsDeserializer
     End Sub
 
     Public Sub New(ByVal Objekttyp As Type, ByVal Datei As String)
+        If Not File.Exists(Datei) Then Return
         Try
             Dim doc As New XmlDocument
             doc.Load(Datei)
@@ -41,7 +43,7 @@ Public Class clsDeserializer
         End Try
     End Sub
 
-    ''' <summary>Das gelesene Objekt, Nothing wenn das Lesen fehlschlug.</summary>
+    ''' <summary>Das gelesene Objekt, Nothing wenn die Datei fehlt oder das Lesen fehlschlug.</summary>
     Public ReadOnly Property DeserializedObject() As Object
         Get
             Return myObject

@@ -26,6 +26,10 @@ Public Class clsDeviceBaseSystem
     ''' <remarks></remarks>
     Protected Friend myVariablenListe As New clsSimpleTerminalelementList()
 
+    Public Sub New()
+        Devicetyp = clsDevicelist.eDevicetype.System
+    End Sub
+
     ''' <summary>
     ''' Stays 0 x 0 until Display is set; the summary below says only ControlPage containers need
     ''' it.
