@@ -4,7 +4,7 @@ Imports WeifenLuo.WinFormsUI.Docking
 Imports System.IO
 Imports System.Xml
 Imports System.Xml.Serialization
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 Imports ZalleRex.BE_Attribute
 Partial Public Class clsQUAREZO
 	Inherits ZalleRex.clsDALRETROGeraet
@@ -121,8 +121,8 @@ Partial Public Class clsQUAREZO
     Public Sub ImportTE2Projekt(ByVal DBname As String)
         myLog = New ZalleRex.clsLog(Me.Basispfad & "\ImportLog.txt", myBezeichnung)
         Dim progress As ZalleRex.ctlProgressinfo
-        Dim conn As OleDbConnection
-        Dim adapter As OleDbDataAdapter = Nothing
+        Dim conn As SqliteConnection
+        Dim adapter As SqliteDataAdapter = Nothing
         conn = Nothing
         Dim minVersion As String = ""
         Dim tabelle As DataTable
@@ -131,11 +131,11 @@ Partial Public Class clsQUAREZO
             Dim makro As ZalleRex.clsTerminalElement
             Dim seitenRow As DataRow
             Dim makroRow As DataRow
-            System.IO.File.Delete(Me.Basispfad & "\Seiten\start.pgx")
+            System.IO.File.Delete(Me.Basispfad & "\Seiten\Start.pgx")
             ZalleRex.GlobalKonstsVars.frmMain.RemoveDocumentForms()
             ZalleRex.GlobalKonstsVars.frmMain.AddForm2Main(ZalleRex.GlobalKonstsVars.frmAllgemein, ZalleRex.GlobalKonstsVars.eAddFormMode.NewForm)
-            conn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER; Data Source=" & DBname)
-            adapter = New OleDbDataAdapter("SELECT * FROM Version ", conn)
+            conn = New SqliteConnection("Data Source=" & DBname)
+            adapter = New SqliteDataAdapter("SELECT * FROM Version ", conn)
             tabelle = New DataTable
             adapter.Fill(tabelle)
             dbVersion = CStr(tabelle.Rows(0)("DBVersion"))
@@ -148,7 +148,7 @@ Partial Public Class clsQUAREZO
                 ' run.
                 Exit Try
             End If
-            adapter = New OleDbDataAdapter("SELECT * FROM Projekte", conn)
+            adapter = New SqliteDataAdapter("SELECT * FROM Projekte", conn)
             ' Clear drops only rows; columns from earlier queries stay in the table next to the
             ' new ones.
             tabelle.Clear()
@@ -166,7 +166,7 @@ Partial Public Class clsQUAREZO
                 myBeschreibung = CStr(tabelle.Rows(0)("Beschreibung"))
             End If
             Me.myBeschreibung = myBeschreibung & " Import von V" & dbVersion & " " & Now.ToShortDateString
-            adapter = New OleDbDataAdapter("SELECT * FROM Seiten order by Bezeichnung", conn)
+            adapter = New SqliteDataAdapter("SELECT * FROM Seiten order by Bezeichnung", conn)
             tabelle.Clear()
             adapter.Fill(tabelle)
             progress = ZalleRex.GlobalKonstsVars.Info.GetProgressinfo("", tabelle.Rows.Count, False)
@@ -188,7 +188,7 @@ Partial Public Class clsQUAREZO
                 End If
             Next
             ' Only macros numbered 5000 and above are imported as user macros.
-            adapter = New OleDbDataAdapter("SELECT * FROM Makros WHERE NrImDisplay>=5000 order by Bezeichnung", conn)
+            adapter = New SqliteDataAdapter("SELECT * FROM Makros WHERE NrImDisplay>=5000 order by Bezeichnung", conn)
             tabelle.Clear()
             adapter.Fill(tabelle)
             For Each makroRow In tabelle.Rows

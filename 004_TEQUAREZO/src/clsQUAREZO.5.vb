@@ -5,12 +5,12 @@ Partial Public Class clsQUAREZO
     Inherits ZalleRex.clsDALRETROGeraet
 
 
-        Public Sub ImportTE2Seite(ByVal con As OleDb.OleDbConnection, ByVal Seitenname As String)
+        Public Sub ImportTE2Seite(ByVal con As Mono.Data.Sqlite.SqliteConnection, ByVal Seitenname As String)
             Dim id As Integer = 0
             Dim S As clsSeite = New clsSeite
             With S
                 'Suchen und laden der Objektdaten
-                Dim da As New OleDb.OleDbDataAdapter("SELECT * FROM Seiten where Bezeichnung like ?", con)
+                Dim da As New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM Seiten where Bezeichnung like ?", con)
                 da.SelectCommand.Parameters.AddWithValue("?", Seitenname)
                 Dim dt As New DataTable
                 da.Fill(dt)
@@ -20,7 +20,7 @@ Partial Public Class clsQUAREZO
                 id = CInt(sourceRow("ID"))
 
                 'Suchen und Prüfen der Seitendaten
-                If Not System.IO.File.Exists(Path.GetDirectoryName(con.DataSource) & "\" & sourceRow("filename")) Then
+                If Not System.IO.File.Exists(Path.GetDirectoryName(New Mono.Data.Sqlite.SqliteConnectionStringBuilder(con.ConnectionString).DataSource) & "\" & sourceRow("filename")) Then
                     myLog.log("Seitendatei nicht gefunden : " & sourceRow("Bezeichnung"), clsLog.eLogEintragsTyp.Fehler, Me)
                     Exit Sub
                 End If
@@ -51,6 +51,7 @@ Partial Public Class clsQUAREZO
                 End If
                 .Backlightsaver = sourceRow("ZeitBacklightoff")
                 If CBool(sourceRow("geheaufStartseite")) Then .Zielseite = "Start"
+                .XMLHintergrund = New clsColorlight
                 ' Colour index 255 means transparent; any other value indexes the page palette.
                 If sourceRow("Backcolorindex") = 255 Then
                     .Hintergrundfarbe = Color.Transparent
@@ -61,9 +62,9 @@ Partial Public Class clsQUAREZO
                 'Zuweisen des Hintergrundes -------------------------------------------------------------------------------------------
 
                 .MDraw = New WELRONEX.MetaDraw.MetaDraw
-                .MDraw.LoadPicture((Path.GetDirectoryName(con.DataSource) & "\") & sourceRow("filename"))
+                .MDraw.LoadPicture((Path.GetDirectoryName(New Mono.Data.Sqlite.SqliteConnectionStringBuilder(con.ConnectionString).DataSource) & "\") & sourceRow("filename"))
                 If Not sourceRow.IsNull("Hintergrundbild_ID") Then
-                    da = New OleDb.OleDbDataAdapter("SELECT * FROM Bilder where ID=?", con)
+                    da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM Bilder where ID=?", con)
                     da.SelectCommand.Parameters.AddWithValue("?", sourceRow("Hintergrundbild_ID"))
                     ' Without Clear, Fill would append the image rows to the page row already in
                     ' the table.
@@ -76,12 +77,12 @@ Partial Public Class clsQUAREZO
                         ' background name stays unset.
                         If id_bausteine > 0 Then
                             Dim dt_bausteine As New DataTable
-                            da = New OleDb.OleDbDataAdapter("SELECT * FROM Bildbausteine where ID=" & id_bausteine, con)
+                            da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM Bildbausteine where ID=" & id_bausteine, con)
                             da.Fill(dt_bausteine)
 
                             If dt_bausteine.Rows.Count > 0 Then
                                 .Hintergrundbild = dt_bausteine.Rows(0)("origFilename")
-                                Dim sourceFile As String = System.IO.Path.GetDirectoryName(con.DataSource) & "\" & .Hintergrundbild
+                                Dim sourceFile As String = System.IO.Path.GetDirectoryName(New Mono.Data.Sqlite.SqliteConnectionStringBuilder(con.ConnectionString).DataSource) & "\" & .Hintergrundbild
                                 Dim targetFile As String = Basispfad & "\Dateien\" & .Hintergrundbild
                                 If System.IO.File.Exists(sourceFile) Then
                                     ' The image is copied into the project's Dateien folder,
@@ -103,7 +104,7 @@ Partial Public Class clsQUAREZO
                 End If
 
                 'Suchen und laden der Objektdaten
-                da = New OleDb.OleDbDataAdapter("SELECT * FROM Objekte where Seiten_ID=" & id, con)
+                da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM Objekte where Seiten_ID=" & id, con)
                 ' The shared table is cleared so it holds only this page's Objekte rows; the ID
                 ' lookups below would otherwise also match rows from the earlier queries.
                 dt.Clear()
@@ -275,10 +276,10 @@ Partial Public Class clsQUAREZO
         Seite.TEObjekte.Add(Shape)
     End Sub
 
-    Private Sub ImportTE2NavButton(ByVal Objektdaten As DataRow, ByVal Seite As clsSeite, ByVal con As OleDb.OleDbConnection)
+    Private Sub ImportTE2NavButton(ByVal Objektdaten As DataRow, ByVal Seite As clsSeite, ByVal con As Mono.Data.Sqlite.SqliteConnection)
         'Navbutton Seite
         Dim dt As New DataTable
-        Dim da As New OleDb.OleDbDataAdapter("SELECT * FROM NavButtons where Objekt_ID=?", con)
+        Dim da As New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM NavButtons where Objekt_ID=?", con)
         da.SelectCommand.Parameters.AddWithValue("?", Objektdaten("ID"))
         da.Fill(dt)
 
@@ -343,7 +344,7 @@ Partial Public Class clsQUAREZO
             ' other negative IDs leave the target unset.
             Select Case Zielseite_ID
                 Case Is > 0
-                    da = New OleDb.OleDbDataAdapter("SELECT * FROM Seiten where ID=" & Zielseite_ID, con)
+                    da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM Seiten where ID=" & Zielseite_ID, con)
                     dt.Clear()
                     da.Fill(dt)
                     If dt.Rows.Count > 0 Then
@@ -365,7 +366,7 @@ Partial Public Class clsQUAREZO
 
     End Sub
 
-    Private Sub ImportTE2FindButtonbeschriftung(ByVal Objektdaten As DataRow, ByVal con As OleDb.OleDbConnection, ByVal b As clsDALRETROTouchbutton, ByVal Seite As clsSeite)
+    Private Sub ImportTE2FindButtonbeschriftung(ByVal Objektdaten As DataRow, ByVal con As Mono.Data.Sqlite.SqliteConnection, ByVal b As clsDALRETROTouchbutton, ByVal Seite As clsSeite)
         ' The caption stays empty if no text label overlaps the button.
         b.Beschriftung = ""
         With Seite

@@ -3,17 +3,17 @@ Imports ZalleRex
 Partial Public Class clsQUAREZO
     Inherits clsDALRETROGeraet
 
-    Private Function ImportTE2Systext(ByVal Objektdaten As System.Data.DataRow, ByVal Seite As clsSeite, ByVal con As System.Data.OleDb.OleDbConnection) As clsDALRETROText
-        Dim da As System.Data.OleDb.OleDbDataAdapter
+    Private Function ImportTE2Systext(ByVal Objektdaten As System.Data.DataRow, ByVal Seite As clsSeite, ByVal con As Mono.Data.Sqlite.SqliteConnection) As clsDALRETROText
+        Dim da As Mono.Data.Sqlite.SqliteDataAdapter
         Dim Tabelle As New System.Data.DataTable
         Dim myText As clsDALRETROText
         Dim myRow As DataRow
 
         myText = New clsDALRETROText
 
-        da = New System.Data.OleDb.OleDbDataAdapter("SELECT * FROM Texte where Objekt_ID=?", con)
-        ' OleDb binds ? placeholders by position and ignores the parameter name, so parameters
-        ' must be added in placeholder order.
+        da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM Texte where Objekt_ID=?", con)
+        ' Mono.Data.Sqlite binds ? placeholders by position and ignores the parameter name, so
+        ' parameters must be added in placeholder order.
         da.SelectCommand.Parameters.AddWithValue("@Objekt_ID", Objektdaten("ID"))
         da.Fill(Tabelle)
         With myText
@@ -41,13 +41,13 @@ Partial Public Class clsQUAREZO
         Return myText
     End Function
 
-    Private Function ImportTE2Textformat(ByVal ObjektID As Integer, ByVal con As System.Data.OleDb.OleDbConnection) As clsFormatRasterText
-        Dim daFormat As System.Data.OleDb.OleDbDataAdapter
+    Private Function ImportTE2Textformat(ByVal ObjektID As Integer, ByVal con As Mono.Data.Sqlite.SqliteConnection) As clsFormatRasterText
+        Dim daFormat As Mono.Data.Sqlite.SqliteDataAdapter
         Dim TabelleFormat As New System.Data.DataTable
         Dim myformatRow As DataRow
         Dim myFormat As New clsFormatRasterText
 
-        daFormat = New System.Data.OleDb.OleDbDataAdapter("SELECT * FROM Texte where Objekt_ID=" & ObjektID, con)
+        daFormat = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM Texte where Objekt_ID=" & ObjektID, con)
         daFormat.Fill(TabelleFormat)
 
 
@@ -69,7 +69,7 @@ Partial Public Class clsQUAREZO
 
     End Function
 
-    Private Sub ImportTE2Bild(ByVal Objektdaten As System.Data.DataRow, ByVal Seite As clsSeite, ByVal con As System.Data.OleDb.OleDbConnection)
+    Private Sub ImportTE2Bild(ByVal Objektdaten As System.Data.DataRow, ByVal Seite As clsSeite, ByVal con As Mono.Data.Sqlite.SqliteConnection)
         Dim myBildDatei As String
         Dim myBild As clsDALRETROBild
 
@@ -100,8 +100,8 @@ Partial Public Class clsQUAREZO
     ''' block file from the database folder into Basispfad\Dateien. Returns the bare file name on
     ''' success. Returns "" after logging when the picture row, block row or source file is missing.
     ''' </summary>
-    Private Function ImportTE2GetBilddatei(ByVal ObjektID As Integer, ByVal BildID As Integer, ByVal con As System.Data.OleDb.OleDbConnection) As String
-        Dim da As System.Data.OleDb.OleDbDataAdapter
+    Private Function ImportTE2GetBilddatei(ByVal ObjektID As Integer, ByVal BildID As Integer, ByVal con As Mono.Data.Sqlite.SqliteConnection) As String
+        Dim da As Mono.Data.Sqlite.SqliteDataAdapter
         Dim Tabelle As New System.Data.DataTable
         Dim BausteinID As Integer = -1
         Dim myBausteinTabelle As System.Data.DataTable
@@ -109,19 +109,19 @@ Partial Public Class clsQUAREZO
         Dim Dateiname_Baustein As String
 
         If BildID > 0 Then
-            da = New System.Data.OleDb.OleDbDataAdapter("SELECT * FROM Bilder where ID=" & BildID, con)
+            da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM Bilder where ID=" & BildID, con)
         Else
-            da = New System.Data.OleDb.OleDbDataAdapter("SELECT * FROM Bilder where Objekt_ID=" & ObjektID, con)
+            da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM Bilder where Objekt_ID=" & ObjektID, con)
         End If
         da.Fill(Tabelle)
         If Tabelle.Rows.Count > 0 Then
             BausteinID = CInt(Tabelle.Rows(0).Item("Baustein_ID"))
 
             myBausteinTabelle = New System.Data.DataTable
-            da = New System.Data.OleDb.OleDbDataAdapter("SELECT * FROM Bildbausteine where ID=" & BausteinID, con)
+            da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM Bildbausteine where ID=" & BausteinID, con)
             da.Fill(myBausteinTabelle)
             If myBausteinTabelle.Rows.Count > 0 Then
-                Dateiname_Baustein = System.IO.Path.GetDirectoryName(con.DataSource) & "\" & myBausteinTabelle.Rows(0).Item("origFilename")
+                Dateiname_Baustein = System.IO.Path.GetDirectoryName(New Mono.Data.Sqlite.SqliteConnectionStringBuilder(con.ConnectionString).DataSource) & "\" & myBausteinTabelle.Rows(0).Item("origFilename")
 
                 Dateiname = Basispfad & "\Dateien\" & myBausteinTabelle.Rows(0).Item("origFilename")
 
@@ -145,15 +145,15 @@ Partial Public Class clsQUAREZO
 
     End Function
 
-    Private Sub ImportTE2SteuerButton(ByVal Objektdaten As System.Data.DataRow, ByVal Seite As clsSeite, ByVal con As System.Data.OleDb.OleDbConnection)
-        Dim da As System.Data.OleDb.OleDbDataAdapter
+    Private Sub ImportTE2SteuerButton(ByVal Objektdaten As System.Data.DataRow, ByVal Seite As clsSeite, ByVal con As Mono.Data.Sqlite.SqliteConnection)
+        Dim da As Mono.Data.Sqlite.SqliteDataAdapter
         Dim Tabelle As New System.Data.DataTable
         Dim myButton As clsDALRETROSteuerbutton
         Dim myBefehlsart As clsBefehlsart
         Dim myBefehl As clsSteuerbefehlDALRETRO
         Dim myRow As DataRow
 
-        da = New System.Data.OleDb.OleDbDataAdapter("SELECT * FROM SteuerButtons where Objekt_ID=?", con)
+        da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM SteuerButtons where Objekt_ID=?", con)
         da.SelectCommand.Parameters.AddWithValue("@Objekt_ID", Objektdaten("ID"))
         da.Fill(Tabelle)
 
@@ -254,8 +254,8 @@ Partial Public Class clsQUAREZO
     ''' TimerButtons row, and its targets are LCN commands from the SteuerButtons rows of the same
     ''' object.
     ''' </summary>
-    Private Sub ImportTE2TimerButton(ByVal Objektdaten As System.Data.DataRow, ByVal Seite As clsSeite, ByVal con As System.Data.OleDb.OleDbConnection)
-        Dim da As System.Data.OleDb.OleDbDataAdapter
+    Private Sub ImportTE2TimerButton(ByVal Objektdaten As System.Data.DataRow, ByVal Seite As clsSeite, ByVal con As Mono.Data.Sqlite.SqliteConnection)
+        Dim da As Mono.Data.Sqlite.SqliteDataAdapter
         Dim Tabelle As New System.Data.DataTable
         Dim myButton As clsDALRETROTimerbutton
         Dim myBefehlsart As clsBefehlsartLCN
@@ -264,7 +264,7 @@ Partial Public Class clsQUAREZO
         Dim i As Integer
         Dim myRow As System.Data.DataRow
 
-        da = New System.Data.OleDb.OleDbDataAdapter("SELECT * FROM TimerButtons where Objekt_ID=?", con)
+        da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM TimerButtons where Objekt_ID=?", con)
         da.SelectCommand.Parameters.AddWithValue("@Objekt_ID", Objektdaten("ID"))
         da.Fill(Tabelle)
 
@@ -338,7 +338,7 @@ Partial Public Class clsQUAREZO
                     End If
                 Next
 
-                da = New System.Data.OleDb.OleDbDataAdapter("SELECT * FROM SteuerButtons where Objekt_ID=?", con)
+                da = New Mono.Data.Sqlite.SqliteDataAdapter("SELECT * FROM SteuerButtons where Objekt_ID=?", con)
                 da.SelectCommand.Parameters.AddWithValue("@Objekt_ID", .Item("Objekt_ID"))
             End With
             ' Clear drops the TimerButtons row before the same table is filled with SteuerButtons

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports Mono.Data.Sqlite
 
 Imports WELRONEX.MetaDraw
 
@@ -12,20 +12,20 @@ Partial Public Class clsQUAREZO
     ''' Builds one status display from the imported object row and its Statusanzeigen row, then adds
     ''' it to the page. Unsupported formats are logged as warnings, and the display is still added.
     ''' </summary>
-    Private Sub ImportTE2Statuscontrol(ByVal Objektdaten As DataRow, ByVal Seite As clsSeite, ByVal con As OleDbConnection)
-        Dim statuscontroldata As New DataTable, adapter As OleDbDataAdapter
+    Private Sub ImportTE2Statuscontrol(ByVal Objektdaten As DataRow, ByVal Seite As clsSeite, ByVal con As SqliteConnection)
+        Dim statuscontroldata As New DataTable, adapter As SqliteDataAdapter
         Dim quelle As Object
 
 
         Dim sta As clsDALRETROStatusanzeige
         Dim statusbereich As clsLCNStatusbereich
-        Dim tempadapter As OleDbDataAdapter
+        Dim tempadapter As SqliteDataAdapter
         Dim steuerbefehl As clsSteuerbefehlDALRETRO
         Dim tempseite As Integer
 
 
         ' The object ID is passed as a parameter, and the first row that matches is used below.
-        adapter = New OleDbDataAdapter("SELECT * FROM Statusanzeigen where Objekt_ID=?", con)
+        adapter = New SqliteDataAdapter("SELECT * FROM Statusanzeigen where Objekt_ID=?", con)
         adapter.SelectCommand.Parameters.AddWithValue("@Objekt_ID", Objektdaten("ID"))
 
         adapter.Fill(statuscontroldata)
@@ -222,7 +222,7 @@ Partial Public Class clsQUAREZO
 
                 If tempseite >= 0 Then
 
-                    tempadapter = New OleDbDataAdapter("SELECT * FROM Seiten where ID=" & tempseite, con)
+                    tempadapter = New SqliteDataAdapter("SELECT * FROM Seiten where ID=" & tempseite, con)
                     tempadapter.Fill(innerTable)
 
                     If innerTable.Rows.Count > 0 Then
@@ -263,7 +263,7 @@ Partial Public Class clsQUAREZO
                     NavigationControl = New ZalleRex.clsDALRETROSeitenwechsel
 
 
-                    tempadapter = New OleDbDataAdapter("SELECT * FROM Seiten where ID=" & tempseite, con)
+                    tempadapter = New SqliteDataAdapter("SELECT * FROM Seiten where ID=" & tempseite, con)
                     ' Clear the table first, otherwise the off-page row from the first Fill would
                     ' still be Rows(0) and the on range would point at the wrong page.
                     innerTable.Clear()
