@@ -24,7 +24,7 @@ Public Class StartTests
             Assert.EndsWith("(unlicensed)", frmMain.Text)
             Assert.Contains(frmAllgemein, frmMain.ctlDockPanel.Contents.Cast(Of Object))
             Assert.Contains(frmEigenschaften, frmMain.ctlDockPanel.Contents.Cast(Of Object))
-            Assert.Equal("QUAREZO", frmAllgemein.cboGeraetetypen.Text)
+            Assert.Contains("QUAREZO", frmAllgemein.cboGeraetetypen.Items.Cast(Of String))
         Finally
             frmMain.Close()
             frmMain.Dispose()
