@@ -74,9 +74,10 @@ Public Module GlobalKonstsVars
         Transparent
     End Enum
 
+    ''' <summary>Ja has the value of True, so a Boolean converts to it.</summary>
     Public Enum eJaNein
         Nein = 0
-        Ja = 1
+        Ja = -1
     End Enum
 
     Public Enum eSTBTastenereignis
