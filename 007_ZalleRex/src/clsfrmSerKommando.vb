@@ -446,7 +446,7 @@ Public Class clsfrmSerKommando
             aktKommandoliste = New clsTEBaseObjektliste
             SaveObjecttoFile(aktKommandoliste, fileName, "Projekt", ".xml", "")
         Else
-            aktKommandoliste = CType(LoadObjectfromFile(fileName, ""), clsTEBaseObjektliste)
+            aktKommandoliste = CType(LoadObjectfromFile(GetType(clsTEBaseObjektliste), fileName), clsTEBaseObjektliste)
         End If
 
         Cursor = Cursors.Default
@@ -599,7 +599,7 @@ Public Class clsfrmSerKommando
 
             ' No type has been loaded yet, so the list comes from the file or starts empty.
             If aktKommandoliste Is Nothing Then
-                aktKommandoliste = CType(LoadObjectfromFile(typName, ""), clsTEBaseObjektliste)
+                aktKommandoliste = CType(LoadObjectfromFile(GetType(clsTEBaseObjektliste), typName), clsTEBaseObjektliste)
                 If aktKommandoliste Is Nothing Then
                     aktKommandoliste = New clsTEBaseObjektliste
                 End If
