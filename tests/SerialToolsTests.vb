@@ -13,6 +13,7 @@ Public Class SerialToolsTests
 
     Private ReadOnly data As New TestData
     Private standIn As Process
+    Private fenster As clsfrmAdvanced
     Private link As String
     Private ReadOnly ausgabe As New List(Of String)
 
@@ -39,27 +40,43 @@ Public Class SerialToolsTests
         Info = New clsInfo With {.ShowInfoMessages = False}
     End Sub
 
-    ' Waits, pumping the message loop, until the stand-in has printed the line.
-    Private Function StandInSah(zeile As String) As Boolean
-        Dim bis = Now.AddSeconds(5)
-        Do Until Now > bis
-            SyncLock ausgabe
-                If ausgabe.Contains(zeile) Then Return True
-            End SyncLock
+    ' Waits up to five seconds, pumping the message loop, until the condition holds.
+    Private Shared Function Bis(bedingung As Func(Of Boolean)) As Boolean
+        Dim ende = Now.AddSeconds(5)
+        Do Until bedingung()
+            If Now > ende Then Return False
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         Loop
-        Return False
+        Return True
     End Function
 
-    ' Answers the next plain input box (Info.ask's InputBox) with the text, as a user types and presses Enter.
-    Private Shared Sub Eingabe(text As String)
+    ' Waits until the stand-in has printed the line.
+    Private Function StandInSah(zeile As String) As Boolean
+        Return Bis(Function()
+                       SyncLock ausgabe
+                           Return ausgabe.Contains(zeile)
+                       End SyncLock
+                   End Function)
+    End Function
+
+    ' Answers the next dialog whose form type has the name (Info.ask's InputBox is a plain Form, Mono's
+    ' file dialog a DialogForm) from the message loop, as a user types the text and presses Enter.
+    Private Shared Sub Eingabe(text As String, Optional dialog As String = "Form")
         Dim handler As EventHandler = Nothing
         handler = Sub(s, e)
-                      Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType() Is GetType(Form) AndAlso f.Visible)
+                      Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = dialog AndAlso f.Visible)
                       If box IsNot Nothing Then
                           RemoveHandler Application.Idle, handler
-                          box.Controls.OfType(Of TextBox).Single().Text = text
+                          Dim felder As New List(Of Control)
+                          Dim sammeln As Action(Of Control) = Sub(c)
+                                                                  felder.Add(c)
+                                                                  For Each k As Control In c.Controls
+                                                                      sammeln(k)
+                                                                  Next
+                                                              End Sub
+                          sammeln(box)
+                          felder.First(Function(c) TypeOf c Is TextBox OrElse (TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)).Text = text
                           CType(box.AcceptButton, Button).PerformClick()
                       End If
                   End Sub
@@ -121,13 +138,96 @@ Public Class SerialToolsTests
         Assert.True(StandInSah("command 'R'"))
     End Sub
 
+    ' The expert window as the device opens it, the stand-in on the options' COM
+    ' port. Sources are the terminal, its system device and an LCN coupler; the test tab is chosen
+    ' when a test works on it.
+    Private Function Expertenfenster(testtab As Boolean, ParamArray standInArgs As String()) As clsfrmAdvanced
+        StartStandIn("terminal", "COM1", standInArgs)
+        KonfigLokal.ComPort = eComPorts.COM1
+        aktGeraet = CType(LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
+        aktGeraet.Devices.Add(New clsDeviceLCNKonverter)
+        Dim frm As New clsfrmAdvanced
+        fenster = frm
+        frm.Show()
+        If testtab Then frm.ctlRegister.SelectedTab = frm.Test
+        Return frm
+    End Function
+
+    ' J38: the terminal chosen as source, the port opened, a text with <ESC> sent; the receive view
+    ' shows the terminal's answer in the same notation.
+    <Fact>
+    Public Sub ExpertWindowSendsTextWithEscAndShowsTheAnswer()
+        Dim frm = Expertenfenster(True, "--version", "090115")
+        frm.cboQuellenauswahl.SelectedItem = aktGeraet.Hardware
+        frm.cmdComOpen.PerformClick()
+        frm.txtComSend.Text = "<ESC>?V"
+        frm.cmdComSend.PerformClick()
+        Assert.True(Bis(Function() frm.txtComReceive.Text = "<ESC>?V090115"), frm.txtComReceive.Text)
+        frm.cmdCleartxtComReceive.PerformClick()
+        Assert.Equal("", frm.txtComReceive.Text)
+    End Sub
+
+    ' J38: "suchen" finds the terminal and shows its version, which enables reset and clearing the
+    ' EEPROM; both reach the terminal.
+    <Fact>
+    Public Sub ExpertWindowFindsTheTerminalThenResetsAndClearsEE()
+        Dim frm = Expertenfenster(False, "--version", "080402")
+        Assert.False(frm.cmdReset.Enabled)
+        frm.cmdFindTerminal.PerformClick()
+        Assert.Equal("V080402", frm.txtDALRETROVersion.Text)
+        frm.cmdReset.PerformClick()
+        Assert.True(StandInSah("command 'R'"))
+        frm.cmdEEloeschen.PerformClick()
+        Assert.True(StandInSah("command 'EE'"))
+        Assert.True(StandInSah("command 'EWC'"))
+    End Sub
+
+    ' J38: the data-source test request sends the source's telegram for the test value plus delta,
+    ' held to the source's range (an LCN A1 output, 0..50: 45 + 10 is sent as 50).
+    <Fact>
+    Public Sub TestRequestSendsTheSourceTelegramWithinItsRange()
+        Dim frm = Expertenfenster(True)
+        Dim lcn = aktGeraet.Devices.Cast(Of Object).OfType(Of clsDeviceLCNKonverter).Single()
+        frm.cboQuellenauswahl.SelectedItem = lcn
+        Dim quelle = CType(frm.ctlQuelleneigenschaften.SelectedObject, clsQuelleLCN)
+        quelle.Segment = 0
+        quelle.Modul = 7
+        frm.txtTestwert.Text = "45"
+        frm.ctlTestwertDelta.Value = 10
+        frm.cmdSendRequest.PerformClick()
+        Assert.Equal("50", frm.txtTestwert.Text)
+        ' 14 00 00 07 10 32 (output A1 of module 7 in segment 0 at 50), in the 2-byte protocol.
+        Assert.True(StandInSah("other 312420202020202721202342"))
+    End Sub
+
+    ' J38: a text file sent line by line: <REM> lines are only shown, <PAUSE> waits, <LOG> writes what
+    ' was received into the log beside the file, other lines go out in the decimal notation.
+    <Fact>
+    Public Sub TextFileIsSentLineByLine()
+        Dim datei = Path.Combine(data.Folder, "lauf.txt")
+        File.WriteAllLines(datei, {"<REM>Anfang", "<ESC>?V", "<PAUSE>100", "<LOG>", "<ESC>R"})
+        Dim frm = Expertenfenster(True, "--version", "070101")
+        frm.cboQuellenauswahl.SelectedItem = aktGeraet.Hardware
+        frm.ctlZeilenpause.Value = 300
+        Eingabe(datei, "DialogForm")
+        frm.cmdSendfile.PerformClick()
+        Assert.True(StandInSah("command 'R'"))
+        Assert.Contains(",<ESC>?V070101", File.ReadAllText(Path.ChangeExtension(datei, ".log")))
+        SyncLock ausgabe
+            Assert.DoesNotContain(ausgabe, Function(zeile) zeile.StartsWith("other"))
+        End SyncLock
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' Closing the expert window closes its port.
+        If fenster IsNot Nothing Then fenster.Close()
         If standIn IsNot Nothing Then
             standIn.Kill()
             standIn.WaitForExit()
             File.Delete(link)
         End If
         Info = Nothing
+        aktGeraet = Nothing
         data.Dispose()
     End Sub
 End Class

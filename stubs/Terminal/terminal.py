@@ -16,7 +16,8 @@ terminal  ESC "?V"                    -> ESC "?V" and the firmware version digit
                                           byte sum, else NAK; a block under 512 bytes ends the file
           "0;"                         -> file ends, ACK
           ESC "#FR" path EOT           -> file deleted, ACK (NAK if there is none)
-          other ESC commands (display, reset, calibration) are only printed.
+          other ESC commands (display, reset, calibration) are only printed, and so are other
+          bytes (e.g. a data source's telegram from the expert window's test request), in hex.
           Files land under --dir, the terminal's drive ("ide:") and both kinds of slash dropped.
 irtrans   frames: length byte (whole frame), checksum (sum of the rest mod 256), command, data.
           Command 0x12 (learn) -> "O", then after --delay the learned code (--code, hex) as a frame;
@@ -125,7 +126,12 @@ def terminal(line, args):
                     print("file", size, "bytes", flush=True)
             b = line.byte()
             continue
-        b = line.byte()  # anything else is not for the terminal
+        if b is not None:  # anything else is not for the terminal: only printed, in hex
+            rest, end = line.until({ESC, ENQ})
+            print("other", (bytes([b]) + rest).hex(), flush=True)
+            b = end
+        if b is None:
+            b = line.byte()
 
 
 def local(folder, path):
