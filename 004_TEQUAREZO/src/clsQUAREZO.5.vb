@@ -51,7 +51,6 @@ Partial Public Class clsQUAREZO
                 End If
                 .Backlightsaver = sourceRow("ZeitBacklightoff")
                 If CBool(sourceRow("geheaufStartseite")) Then .Zielseite = "Start"
-                .XMLHintergrund = New clsColorlight
                 ' Colour index 255 means transparent; any other value indexes the page palette.
                 If sourceRow("Backcolorindex") = 255 Then
                     .Hintergrundfarbe = Color.Transparent
