@@ -21,6 +21,7 @@ Partial Public Class clsDALRETROBaseSeite
     Public Sub New(ByVal Typname As String)
         MyBase.New(Typname)
         myBacklightZielintern = New clsDALRETROSeitenwechsel
+        myBackcolor = New clsColorlight
         myPalette = New clsPalette
         myUserpalette = New ArrayList
         nextSizes = New Generic.Dictionary(Of String, Size)
