@@ -121,6 +121,9 @@ Public Class clsfrmAllgemein
 
     Public Sub FillHardwareliste()
         bFillFlag = True
+        ' Load runs again when the window is docked anew (Mono recreates its handle), so the list
+        ' is rebuilt rather than appended to.
+        cboGeraetetypen.Items.Clear()
         ' Every *.mod file in the template folder becomes a device type, shown by its file name
         ' without extension. cmdneuesGeraet_Click rebuilds the template path from that text.
         For Each f As String In IO.Directory.GetFiles(KonfigLokal.VorlagenBasisPfad, "*.mod")
@@ -464,7 +467,7 @@ Public Class clsfrmAllgemein
                             CType(tempGeraet, clsGeraet).Close(True)
                             System.Windows.Forms.Application.DoEvents()
                         End If
-                        Divers.DeleteToRecycleBin(aktProjekt.Basispfad, True)
+                        Divers.DeleteToRecycleBin(.Tag, True)
                         FillProjektliste()
                         Me.ctlGeraeteListe.Items.Clear()
                         EnableGeraeteControls(False)
