@@ -58,8 +58,8 @@ Public Class clsProjekt
         End If
         IO.Directory.CreateDirectory(mypath)
         ' This assigns the field directly and bypasses the Dateiname setter, so myBezeichnung
-        ' is not derived from this path.
-        myDateiname = mypath & "\" & myName & ".pjt"
+        ' is not derived from this path. The file name is the one the project list loads.
+        myDateiname = mypath & "\Projekt.pjt"
         Dim mysuccess As Boolean = SaveObjecttoFile(Me, myDateiname, ".pjt", ".xml")
         ' If saving fails, the function falls through and returns False.
         If mysuccess = True Then Return True
