@@ -279,10 +279,11 @@ Public Class clsfrmMain
 
       ' Panel index 2 on the status bar built in AddControls.
       ShowStatusinfo(2, aktUserlevel.ToString())
-      ' Creates a new instance on each load. AddForm2Main finds an existing admin document by
-      ' caption and then only activates it.
+      ' The window is kept in frmAdmin (read by Ansicht→Admin) and added again on each load;
+      ' a new one is made only when there is none or it was closed.
       If aktUserlevel > eUserLevel.advanced Then
-        AddForm2Main(New clsfrmAdmin, eAddFormMode.asDocumentWindow)
+        If frmAdmin Is Nothing OrElse frmAdmin.IsDisposed Then frmAdmin = New clsfrmAdmin
+        AddForm2Main(frmAdmin, eAddFormMode.asDocumentWindow)
       End If
       With Me
         ' These values are written only by mnuFileEnd_Click and mnuExtrasLayoutspeichern_Click.
@@ -484,12 +485,12 @@ Public Class clsfrmMain
   End Sub
 
   Private Sub mnuAnsichtAdmin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAnsichtAdmin.Click
-    frmAdmin.Select()
+    frmAdmin.Activate()
   End Sub
 
   Private Sub mnuAnsichtAdvanced_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAnsichtAdvanced.Click
     If frmAdvanced IsNot Nothing Then
-      frmAdvanced.Select()
+      frmAdvanced.Activate()
     Else
 
     End If
@@ -585,8 +586,8 @@ Public Class clsfrmMain
     Next
 
     myLocalizer = SetControlsBeschriftung(Me, Nothing, "")
-    SetMenueBeschriftung(Me.ctlmenue, myLocalizer, "")
     SetSprachmenue()
+    SetMenueBeschriftung(Me.ctlmenue, myLocalizer, "")
 
     ' Only document windows are relabelled here. Tool windows in panes are not.
     For Each myForm As WeifenLuo.WinFormsUI.Docking.DockContent In Me.ctlDockPanel.Documents
