@@ -27,11 +27,11 @@ Public Class TestData
         Localizers.Clear()
     End Sub
 
-    ' Answers the next modal dialog of type T from the message loop, as a user would.
-    Public Shared Sub AnswerDialog(Of T As Form)(answer As Action(Of T))
+    ' Answers the next modal dialog of type T (and, if given, of that Name) from the message loop, as a user would.
+    Public Shared Sub AnswerDialog(Of T As Form)(answer As Action(Of T), Optional name As String = Nothing)
         Dim handler As EventHandler = Nothing
         handler = Sub(s, e)
-                      Dim dlg = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                      Dim dlg = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) name Is Nothing OrElse f.Name = name)
                       If dlg IsNot Nothing AndAlso dlg.Visible Then
                           RemoveHandler Application.Idle, handler
                           answer(dlg)

@@ -1,0 +1,229 @@
+Imports System.Drawing
+Imports Mono.Data.Sqlite
+Imports LizenzDialog
+Imports ZalleRex
+
+' The main window's menus (jobs J3-J5, J34, J41-J43, J45-J48): the main window is built behind the
+' licence check as at the start (see StartTests), shown, and driven through its menu items.
+Public Class MainWindowTests
+    Implements IDisposable
+
+    Private ReadOnly data As New TestData
+
+    Private Sub Hauptfenster()
+        Directory.CreateDirectory(KonfigLokal.ProjektBasisPfad)
+        Info = New clsInfo
+        Lizenz = New frmLizenzDialog("MITSE_V3", Path.Combine(data.Folder, "MITSE4.lic"))
+        Lizenz.checkRegistration(frmLizenzDialog.DialogMode.showNever)
+        frmAllgemein = New clsfrmAllgemein
+        frmMain = New clsfrmMain
+        frmEigenschaften = New clsfrmEigenschaften
+        frmMain.Show()
+        frmMain.Activate()
+        Application.DoEvents()
+    End Sub
+
+    Private Function Menue(tag As String, Optional items As Menu.MenuItemCollection = Nothing) As MenuItem
+        For Each item As MenuItem In If(items, frmMain.Menu.MenuItems)
+            If CStr(item.Tag) = tag Then Return item
+            Dim unten = Menue(tag, item.MenuItems)
+            If unten IsNot Nothing Then Return unten
+        Next
+        Return Nothing
+    End Function
+
+    Private Function Sql(katalog As String, text As String) As Object
+        Using con As New SqliteConnection("Data Source=" & Path.Combine(data.Folder, "System", katalog & ".lang")), cmd As New SqliteCommand(text, con)
+            con.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Private ReadOnly Property Cfg As String
+        Get
+            Return Path.Combine(data.Folder, "MITSE.cfg")
+        End Get
+    End Property
+
+    <Fact>
+    Public Sub ExitSavesWindowPositionAndConfig()
+        Hauptfenster()
+        frmMain.Location = New Point(40, 30)
+        frmMain.Size = New Size(700, 500)
+        Menue("mnuFileEnd").PerformClick()
+        Assert.True(frmMain.IsDisposed)
+        Assert.Equal(New Rectangle(40, 30, 700, 500), New clsKonfigLokal(Cfg).FensterPos)
+    End Sub
+
+    <Fact>
+    Public Sub AnsichtAdminBringsTheAdminWindowTheProgramMade()
+        aktUserlevel = eUserLevel.admin
+        Hauptfenster()
+        Assert.Contains(frmAdmin, frmMain.ctlDockPanel.Contents.Cast(Of Object))
+        frmAllgemein.Activate()
+        Assert.Same(frmAllgemein, frmAdmin.Pane.ActiveContent)
+        Menue("mnuAnsichtAdmin").PerformClick()
+        Assert.Same(frmAdmin, frmAdmin.Pane.ActiveContent)
+    End Sub
+
+    ' Under Mono the dock panel tells of a new active document when its layout changes (a window
+    ' added or closed), not when a tab is clicked.
+    <Fact>
+    Public Sub QuickInfoFollowsTheActivePage()
+        Hauptfenster()
+        Dim geraet As New TE_QUAREZO.clsQUAREZO
+        geraet.Devices.Add(New TE_QUAREZO.clsDeviceSystem With {.Devicetyp = clsDevicelist.eDevicetype.system, .Display = New Size(320, 240)})
+        geraet.Dateiname = data.Folder & "\Projekte\P\D\QUAREZO.mod"
+        frmQuickInfo = New clsfrmQuickInfo
+        frmQuickInfo.Init(KonfigLokal.HardwarePfad & "\QUAREZO_MITSE_DOC.xsl")
+        frmMain.AddForm2Main(frmQuickInfo, eAddFormMode.addincontainer)
+        frmAdmin = New clsfrmAdmin
+        frmMain.AddForm2Main(frmAdmin, eAddFormMode.asDocumentWindow)
+        Application.DoEvents()
+        Assert.True(frmQuickInfo.IsHidden)
+        frmMain.AddForm2Main(New TE_QUAREZO.clsfrmSeite(KonfigLokal.VorlagenBasisPfad & "\clsQUAREZO\Start.pgx", geraet), eAddFormMode.NewForm)
+        Application.DoEvents()
+        Assert.False(frmQuickInfo.IsHidden)
+    End Sub
+
+    ' The panel keeps the stylesheet's path: "Reload Stylesheet" reads the file again.
+    <Fact>
+    Public Sub ReloadStylesheetReadsTheFileAgain()
+        Dim xsl = Path.Combine(data.Folder, "QUAREZO_MITSE_DOC.xsl")
+        File.Copy(Path.Combine(Application.StartupPath, "Hardware", "QUAREZO_MITSE_DOC.xsl"), xsl)
+        Using panel As New clsfrmQuickInfo
+            panel.Init(xsl)
+            File.WriteAllText(xsl, "<kein/>")
+            Assert.ThrowsAny(Of Exception)(Sub() panel.ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Reload Stylesheet").PerformClick())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LanguageMenuRelabelsTheMainWindow()
+        Sql("ZalleRex", "INSERT INTO TEXTE (ID, orig, Status, de, en) VALUES ('menue.mnuFile', 'Datei', 0, 'Datei', 'File')")
+        Hauptfenster()
+        Assert.Equal("Datei", frmMain.mnuFile.Text)
+        Menue("Sprache.en").PerformClick()
+        Assert.Equal("File", frmMain.mnuFile.Text)
+        Assert.Equal("en", KonfigLokal.lastSprache)
+        Assert.Equal({"de", "en", "pl", "es"}, Menue("mnuExtrasSprache").MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
+    End Sub
+
+    <Fact>
+    Public Sub OptionsAreSavedAndReadAtTheNextStart()
+        Hauptfenster()
+        TestData.AnswerDialog(Of Form)(Sub(f)
+                                           Dim grid = f.Controls.OfType(Of PropertyGrid).Single
+                                           ComponentModel.TypeDescriptor.GetProperties(grid.SelectedObject)("AutosaveIntervall").SetValue(grid.SelectedObject, 7)
+                                           f.Controls.OfType(Of Button).Single.PerformClick()
+                                       End Sub, "frmEdit")
+        Menue("mnuExtrasOptionen").PerformClick()
+        Assert.Equal(7, New clsKonfigLokal(Cfg).AutosaveIntervall)
+    End Sub
+
+    <Fact>
+    Public Sub LayoutIsSavedAndLoadedWithTheSameWindows()
+        Hauptfenster()
+        frmEigenschaften.DockState = WeifenLuo.WinFormsUI.Docking.DockState.DockLeft
+        Menue("mnuExtrasLayoutSpeichern").PerformClick()
+        Assert.True(File.Exists(Path.Combine(data.Folder, "System", "MainLayout.layout")))
+        frmEigenschaften.DockState = WeifenLuo.WinFormsUI.Docking.DockState.Document
+        Menue("mnuExtrasLayoutLaden").PerformClick()
+        Assert.Equal(WeifenLuo.WinFormsUI.Docking.DockState.DockLeft, frmEigenschaften.DockState)
+        Assert.Equal({"clsfrmAllgemein", "clsfrmEigenschaften"}, frmMain.ctlDockPanel.Contents.Select(Function(c) c.GetType.Name).OrderBy(Function(n) n))
+    End Sub
+
+    ' No manual ships: the code's own message names the file it looked for.
+    <Fact>
+    Public Sub HelpWithoutManualSaysWhichFileIsMissing()
+        Hauptfenster()
+        Dim text As String = Nothing
+        TestData.AnswerDialog(Of clsfrmInfo)(Sub(f)
+                                                 text = f.Controls.Find("lblInfotext", True)(0).Text
+                                                 f.Close()
+                                             End Sub)
+        Menue("mnuHilfeHilfe").PerformClick()
+        Assert.Equal("Helpfile <user_manual_de.pdf> not found", text)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsVersionAndLicensee()
+        Hauptfenster()
+        Dim texte As String() = Nothing
+        TestData.AnswerDialog(Of Form)(Sub(f)
+                                           texte = {f.Controls.Find("lbl_version", True)(0).Text, f.Controls.Find("lblLizenznehmer", True)(0).Text}
+                                           f.Close()
+                                       End Sub, "clsfrmAbout")
+        Menue("mnuHilfeAbout").PerformClick()
+        Assert.Equal({Application.ProductVersion, Lizenz.UserName}, texte)
+    End Sub
+
+    ' The admin window's buttons export every catalogue to Sprachfiles\<catalogue>_<language>.csv and
+    ' import it back; its combo sets the user level for the session.
+    <Fact>
+    Public Sub AdminWindowExportsAndImportsTheCataloguesAndSetsTheLevel()
+        Sql("ZalleRex", "INSERT INTO TEXTE (ID, orig, Status, de) VALUES ('menue.mnuFile', 'Datei', 0, 'Datei')")
+        aktUserlevel = eUserLevel.admin
+        Hauptfenster()
+        frmAdmin.Activate()
+        Dim knopf = Function(name As String) CType(frmAdmin.Controls.Find(name, True)(0), Button)
+        knopf("cmdExportSprachdatei").PerformClick()
+        Dim csv = Path.Combine(data.Folder, "Sprachfiles", "ZalleRex_de.csv")
+        Dim zeilen = File.ReadAllLines(csv)
+        Assert.Contains("""menue.mnuFile"";Datei;Datei;", zeilen)
+        File.WriteAllLines(csv, zeilen.Select(Function(z) z.Replace(";Datei;Datei;", ";Datei;Akte;")))
+        knopf("cmdImportSprachdatei").PerformClick()
+        Assert.Equal("Akte", Sql("ZalleRex", "SELECT de FROM TEXTE WHERE ID = 'menue.mnuFile'"))
+        CType(frmAdmin.Controls.Find("cbotempUserlevel", True)(0), ComboBox).SelectedIndex = 0
+        Assert.Equal(eUserLevel.user, aktUserlevel)
+    End Sub
+
+    ' A device log (as "Gerät erstellen" shows it): saved as Log.xml beside the LogStylesheet.xsl it
+    ' names, in the log window "Protokoll", which a second Show reuses.
+    <Fact>
+    Public Sub DeviceLogIsSavedWithItsStylesheetAndShownInOneWindow()
+        Dim log As New clsLog(data.Folder & "\Projekte\P\D\Log.txt", "D")
+        log.log("Seite fehlt", clsLog.eLogEintragsTyp.Fehler, Nothing)
+        log.Show()
+        log.Show()
+        Try
+            Dim xml = File.ReadAllText(Path.Combine(data.Folder, "Projekte", "P", "D", "Log.xml"))
+            Assert.Contains("LogStylesheet.xsl", xml)
+            Assert.Contains("Seite fehlt", xml)
+            Assert.True(File.Exists(Path.Combine(data.Folder, "Projekte", "P", "D", "LogStylesheet.xsl")))
+            Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Single.Text)
+        Finally
+            Application.OpenForms.OfType(Of clsfrmLog).ToList.ForEach(Sub(f) f.Dispose())
+        End Try
+    End Sub
+
+    ' A message the catalogue marks user-selectable offers "show again"; unticked, it is not shown again.
+    <Fact>
+    Public Sub UntickedMessageIsStoredAsDontShow()
+        Sql("Messages", "INSERT INTO TEXTE (ID, orig, Showmode, de) VALUES ('M_9000', 'Hinweis', 1, 'Hinweis')")
+        Info = New clsInfo
+        Dim angeboten As Boolean
+        TestData.AnswerDialog(Of clsfrmInfo)(Sub(f)
+                                                 Dim wieder = CType(f.Controls.Find("ctlShowMessageagain", True)(0), CheckBox)
+                                                 angeboten = wieder.Visible
+                                                 wieder.Checked = False
+                                                 f.Close()
+                                             End Sub)
+        Info.ShowInfo("M_9000")
+        Assert.True(angeboten)
+        Assert.Equal(2L, Sql("Messages", "SELECT Showmode FROM TEXTE WHERE ID = 'M_9000'"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If frmMain IsNot Nothing AndAlso Not frmMain.IsDisposed Then frmMain.Close()
+        frmMain?.Dispose()
+        frmMain = Nothing
+        frmAdmin?.Dispose()
+        frmAdmin = Nothing
+        frmQuickInfo?.Dispose()
+        frmQuickInfo = Nothing
+        aktUserlevel = eUserLevel.user
+        Info = Nothing
+        data.Dispose()
+    End Sub
+End Class
