@@ -56,14 +56,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub AnsichtAdminBringsTheAdminWindowTheProgramMade()
+    Public Sub AnsichtAdminAndAdvancedBringTheirWindowsToFront()
         aktUserlevel = eUserLevel.admin
         Hauptfenster()
+        frmAdvanced = New TE_QUAREZO.clsfrmAdvanced
+        frmMain.AddForm2Main(frmAdvanced, eAddFormMode.modal)
         Assert.Contains(frmAdmin, frmMain.ctlDockPanel.Contents.Cast(Of Object))
-        frmAllgemein.Activate()
-        Assert.Same(frmAllgemein, frmAdmin.Pane.ActiveContent)
-        Menue("mnuAnsichtAdmin").PerformClick()
-        Assert.Same(frmAdmin, frmAdmin.Pane.ActiveContent)
+        Dim vorn = Function(f As WeifenLuo.WinFormsUI.Docking.DockContent) f.Pane.ActiveContent Is f
+        For Each item In {"mnuAnsichtAdmin", "mnuAnsichtAdvanced"}
+            frmAllgemein.Activate()
+            Assert.False(vorn(frmAdmin) OrElse vorn(frmAdvanced))
+            Menue(item).PerformClick()
+            Assert.True(vorn(If(item = "mnuAnsichtAdmin", frmAdmin, frmAdvanced)))
+        Next
     End Sub
 
     ' Under Mono the dock panel tells of a new active document when its layout changes (a window
@@ -220,6 +225,8 @@ Public Class MainWindowTests
         frmMain = Nothing
         frmAdmin?.Dispose()
         frmAdmin = Nothing
+        frmAdvanced?.Dispose()
+        frmAdvanced = Nothing
         frmQuickInfo?.Dispose()
         frmQuickInfo = Nothing
         aktUserlevel = eUserLevel.user
