@@ -19,7 +19,6 @@ Public Class MainWindowTests
         frmMain = New clsfrmMain
         frmEigenschaften = New clsfrmEigenschaften
         frmMain.Show()
-        frmMain.Activate()
         Application.DoEvents()
     End Sub
 
@@ -203,9 +202,10 @@ Public Class MainWindowTests
     End Sub
 
     ' A message the catalogue marks user-selectable offers "show again"; unticked, it is not shown again.
+    ' Each message goes to the program log.
     <Fact>
-    Public Sub UntickedMessageIsStoredAsDontShow()
-        Sql("Messages", "INSERT INTO TEXTE (ID, orig, Showmode, de) VALUES ('M_9000', 'Hinweis', 1, 'Hinweis')")
+    Public Sub UntickedMessageIsStoredAsDontShowAndLogged()
+        Sql("Messages", "INSERT INTO TEXTE (ID, orig, Showmode, de) VALUES ('M_9000', 'Gerät fehlt', 1, 'Gerät fehlt')")
         Info = New clsInfo
         Dim angeboten As Boolean
         TestData.AnswerDialog(Of clsfrmInfo)(Sub(f)
@@ -217,6 +217,7 @@ Public Class MainWindowTests
         Info.ShowInfo("M_9000")
         Assert.True(angeboten)
         Assert.Equal(2L, Sql("Messages", "SELECT Showmode FROM TEXTE WHERE ID = 'M_9000'"))
+        Assert.EndsWith(",Info,,Gerät fehlt", File.ReadAllLines(Path.Combine(data.Folder, Application.ProductName & ".log")).Last)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -229,6 +230,11 @@ Public Class MainWindowTests
         frmAdvanced = Nothing
         frmQuickInfo?.Dispose()
         frmQuickInfo = Nothing
+        frmAllgemein?.Dispose()
+        frmAllgemein = Nothing
+        frmEigenschaften?.Dispose()
+        frmEigenschaften = Nothing
+        Lizenz = Nothing
         aktUserlevel = eUserLevel.user
         Info = Nothing
         data.Dispose()
