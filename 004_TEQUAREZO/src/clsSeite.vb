@@ -251,6 +251,7 @@ Public Class clsSeite
             myLog.log(64 & "(akt:" & AnzahlMengenbereiche.ToString & ")", "M_1136", ZalleRex.clsLog.eLogEintragsTyp.Fehler, Me)
         End If
 
+        myBacklightZielintern.Parent = Me
         aktErgebnis = aktErgebnis Or myBacklightZielintern.validate(aktlog)
 
         ' IDs 1 to 1099 are rejected. 0 and negative values pass, and the message names -1 as the
