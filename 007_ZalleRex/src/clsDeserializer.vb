@@ -61,7 +61,8 @@ Public Class clsDeserializer
         Next
         Dim Serializer As New XmlSerializer(Objekttyp, weitere.ToArray)
         Dim result As Object
-        Using reader As New XmlNodeReader(doc)
+        ' Read from the text: Mono's XmlNodeReader leaves xsi:type="xsd:int" entries as XmlNode().
+        Using reader As XmlReader = XmlReader.Create(New StringReader(doc.OuterXml))
             result = Serializer.Deserialize(reader)
         End Using
         ' A loaded object counts as saved; an object from an older version brings itself up to
