@@ -127,7 +127,10 @@ Partial Public Class clsQUAREZO
             End If
 
             Dateiname = "S" & Format(Elem.TerminalID, "0000") & ".str"
-            fs = New System.IO.StreamWriter(System.IO.Path.Combine(Vorzusetzen, Dateiname), False, System.Text.Encoding.Default)
+            ' The terminal's files hold one byte per character and no BOM, as Windows' ANSI
+            ' Encoding.Default wrote them (Mono's follows the locale: UTF-8 with a BOM); ISO-8859-1
+            ' keeps each character code as its byte.
+            fs = New System.IO.StreamWriter(System.IO.Path.Combine(Vorzusetzen, Dateiname), False, System.Text.Encoding.GetEncoding("iso-8859-1"))
             With fs
                 .Write(Elem.Text)
                 .Flush()
@@ -167,7 +170,7 @@ Partial Public Class clsQUAREZO
             System.IO.Directory.CreateDirectory(Ausgabepfad)
         End If
 
-        fdata = New System.IO.StreamWriter(System.IO.Path.Combine(Ausgabepfad, Datenname), False, System.Text.Encoding.Default)
+        fdata = New System.IO.StreamWriter(System.IO.Path.Combine(Ausgabepfad, Datenname), False, System.Text.Encoding.GetEncoding("iso-8859-1"))
         findex = New System.IO.BinaryWriter(New System.IO.FileStream(System.IO.Path.Combine(Ausgabepfad, Dateiname), IO.FileMode.OpenOrCreate))
         ' The first text starts after the 6-character "Snnnn:" prefix of the first line, so
         ' offsets begin at 6 and not at 0.
@@ -180,7 +183,7 @@ Partial Public Class clsQUAREZO
                 Data = "S" & Format(Elem.TerminalID, "0000") & ":" & Data
 
                 With fdata
-                    .WriteLine(Data)
+                    .Write(Data & vbCrLf)
                 End With
 
                 ' Each index record is 8 bytes, little-endian: ID as UInt16, offset as UInt32,
@@ -193,7 +196,7 @@ Partial Public Class clsQUAREZO
                 ' Each record in STRINGS.STR is the 6-character "Snnnn:" prefix, the text and the
                 ' 2-character line break, so the next text starts Length + 2 + 6 bytes further on.
                 ' Example: a first text of 10 characters sits at offset 6, and the next text sits
-                ' at 6 + 10 + 2 + 6 = 24. This assumes one byte per character in Encoding.Default.
+                ' at 6 + 10 + 2 + 6 = 24. This assumes one byte per character.
                 Offset += Length + 2 + 6 'Nullterminating unterdrücken
             End If
         Next Elem
@@ -237,7 +240,7 @@ Partial Public Class clsQUAREZO
                     System.IO.Directory.CreateDirectory(Vorzusetzen)
                 End If
 
-                fs = New System.IO.StreamWriter(System.IO.Path.Combine(Vorzusetzen, Dateiname), False, System.Text.Encoding.Default)
+                fs = New System.IO.StreamWriter(System.IO.Path.Combine(Vorzusetzen, Dateiname), False, System.Text.Encoding.GetEncoding("iso-8859-1"))
                 With fs
                     .Write(Divers.ConvertFromDecimalview(Elem.Data))
                     .Flush()
@@ -352,7 +355,7 @@ Partial Public Class clsQUAREZO
 
         Dim Data As String
 
-        fdata = New System.IO.StreamWriter(System.IO.Path.Combine(Ausgabepfad, Datenname), False, System.Text.Encoding.Default)
+        fdata = New System.IO.StreamWriter(System.IO.Path.Combine(Ausgabepfad, Datenname), False, System.Text.Encoding.GetEncoding("iso-8859-1"))
         findex = New System.IO.BinaryWriter(New System.IO.FileStream(System.IO.Path.Combine(Ausgabepfad, Dateiname), IO.FileMode.OpenOrCreate))
         ' Offsets skip the "Mnnnn:" prefix of the first line.
         Offset = 6
@@ -364,7 +367,7 @@ Partial Public Class clsQUAREZO
                 Data = "M" & Format(Elem.TerminalID, "0000") & ":" & Data
 
                 With fdata
-                    .WriteLine(Data)
+                    .Write(Data & vbCrLf)
                 End With
 
                 With findex
@@ -401,7 +404,7 @@ Partial Public Class clsQUAREZO
         Dim fs As IO.StreamWriter
         ' This file is written regardless of the element list and always to Projektausgabepfad,
         ' not to Ausgabepfad. It uses the StreamWriter's default UTF-8 encoding, while the bundle
-        ' uses Encoding.Default.
+        ' uses ISO-8859-1.
         fs = New IO.StreamWriter(Projektausgabepfad & "\Macro\M1000\M1000.mac")
         With fs
             ' Each text command ends with Chr(4), as the other terminal commands here do.
