@@ -357,6 +357,8 @@ Public Overridable ReadOnly Property Objekttyp() As String
         ' bzw. auslesen ....
 
         Dim NewNode As System.Xml.XmlNode
+        ' Without a document (Dokumentation erstellen passes Nothing) the object starts its own.
+        If XMLDoc Is Nothing Then XMLDoc = New System.Xml.XmlDocument
         If Knoten Is Nothing Then
             ' hier werden die Informationen des BasisObjektes eingespeichert
             NewNode = XMLDoc.CreateElement("TEObjekt")
