@@ -1,0 +1,145 @@
+Imports System.Drawing
+Imports System.Text
+Imports ZalleRex
+Imports TE_QUAREZO
+Imports LizenzDialog
+
+' The device output and what is done with it (jobs J17, J18, J20, J22, J23, J44), unlicensed, on a
+' device the program makes from its template. The sample project is the one device the code builds
+' unlicensed (any other stops at its page count); the memory card is refused unlicensed, so its test
+' goes on with the calls Transmit makes behind the licence check.
+Public Class OutputTests
+    Implements IDisposable
+
+    Private ReadOnly data As New TestData
+
+    Public Sub New()
+        Info = New clsInfo With {.ShowInfoMessages = False}
+        Lizenz = New frmLizenzDialog("MITSE_V3", Path.Combine(data.Folder, "MITSE4.lic"))
+        Assert.False(Lizenz.checkRegistration(frmLizenzDialog.DialogMode.showNever))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        aktGeraet = Nothing
+        Info = Nothing
+        Lizenz = Nothing
+        data.Dispose()
+    End Sub
+
+    Private Function NeuesGeraet(name As String) As clsQUAREZO
+        Dim geraet = CType(Divers.LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
+        Dim projekt = Path.Combine(data.Folder, "Haus")
+        Directory.CreateDirectory(projekt)
+        Assert.True(geraet.CreateNew(name, projekt))
+        geraet.Init()
+        Return geraet
+    End Function
+
+    ' A file by its path below a folder the program names with backslashes.
+    Private Shared Function Datei(ordner As String, name As String) As String
+        Return Path.Combine(ordner.Replace("\", "/"), name)
+    End Function
+
+    Private Shared Function Dateien(ordner As String) As String()
+        ordner = ordner.Replace("\", "/")
+        Return Directory.GetFiles(ordner, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(ordner.Length + 1)).OrderBy(Function(f) f).ToArray
+    End Function
+
+    <Fact>
+    Public Sub SampleProjectBuildsItsOutputFolder()
+        Dim geraet = NeuesGeraet("Beispielprojekt MITSE")
+        ' As "Gerät erstellen" does: the device being built is the current one.
+        aktGeraet = geraet
+        ' The start page holds a text in a Windows font (drawn as a bitmap) and one in the terminal's
+        ' raster font (sent as a string). It keeps a terminal ID from an earlier build: a page
+        ' numbered now makes the build reload the open page windows through the main window.
+        Dim seite = geraet.LoadSeitefromFile("Start", New WELRONEX.MetaDraw.MetaDraw)
+        For Each typ In {clsDALRETROText.eFontType.Windows, clsDALRETROText.eFontType.System}
+            seite.TEObjekte.Add(New clsDALRETROText With {.Fonttyp = typ, .Beschriftung = "Flur " & typ.ToString,
+                .Begrenzung = New clsObjektBegrenzung(New Size(320, 240)) With {.Bounds = New Rectangle(10, If(typ = clsDALRETROText.eFontType.System, 100, 10), 100, 30)}})
+        Next
+        seite.TerminalID = 1101
+        seite.Status = eStatus.ischanged
+        seite.Save()
+
+        Assert.True(geraet.CreateAusgabe())
+        Dim ausgabe = geraet.Projektausgabepfad
+        Assert.Contains("STARTUPMACRO = 1000", File.ReadAllLines(Datei(ausgabe, "startup.ini")))
+        ' Macros, strings: the bytes the terminal reads, one per character, no BOM.
+        Assert.Equal(Encoding.ASCII.GetBytes(ChrW(27) & "SCM1101;"), File.ReadAllBytes(Datei(ausgabe, "Macro/M1000.mac")))
+        Assert.StartsWith(ChrW(27) & "#S0;", Encoding.ASCII.GetString(File.ReadAllBytes(Datei(ausgabe, "Macro/M1101.mac"))))
+        Assert.Equal(Encoding.ASCII.GetBytes("Flur System"), File.ReadAllBytes(Datei(ausgabe, "String/S1100.str")))
+        ' The bitmap holds palette indices (255: transparent).
+        Dim palette = seite.Palette.Count
+        Assert.All(File.ReadAllBytes(Datei(ausgabe, "8bpp/B000.8BP")), Sub(b) Assert.True(b < palette OrElse b = 255))
+        Assert.Equal(File.ReadAllBytes(Path.Combine(KonfigLokal.HardwarePfad, "storage.dat")), File.ReadAllBytes(Datei(ausgabe, "backup/storage.dat")))
+    End Sub
+
+    <Fact>
+    Public Sub UnlicensedBuildStopsBeyondThreePageEntries()
+        Dim geraet = NeuesGeraet("Flur")
+        ' The start page and the three fixed targets.
+        Assert.Equal(4, geraet.Seitenliste.Count)
+        Assert.False(geraet.CreateAusgabe())
+        Assert.False(Directory.Exists(geraet.Projektausgabepfad.Replace("\", "/")))
+        Assert.Contains("M_1016", File.ReadAllText(Datei(geraet.Basispfad, "Log.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub MemoryCardIsRefusedUnlicensed()
+        Dim geraet = NeuesGeraet("Beispielprojekt MITSE")
+        Assert.True(geraet.CreateAusgabe())
+        geraet.TransmitOptions.Methode = clsTransmitOptions.eTransmitMethode.Speicherkarte
+        Dim karte As Object = Path.Combine(data.Folder, "Karte")
+        Assert.False(geraet.Transmit(karte))
+        Assert.False(Directory.Exists(CStr(karte)))
+
+        ' Behind the check: the card's old output goes, the new one is copied whole.
+        Directory.CreateDirectory(CStr(karte))
+        File.WriteAllText(Path.Combine(CStr(karte), "alt.txt"), "")
+        Divers.DeleteToRecycleBin(CStr(karte), False)
+        Assert.True(Divers.CopyDir(geraet.Projektausgabepfad, CStr(karte), New ArrayList, True, True, Nothing))
+        Assert.Equal(Dateien(geraet.Projektausgabepfad), Dateien(CStr(karte)))
+    End Sub
+
+    <Fact>
+    Public Sub DocumentationOfADeviceStartsItsOwnDocument()
+        Dim geraet = NeuesGeraet("Flur")
+        Dim knoten = geraet.toXMLDoc(Nothing, Nothing)
+        Assert.Equal("TEObjekt", knoten.Name)
+        Assert.Equal(geraet.ToString, knoten.InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub ExportedDeviceImportsIntoAProjectWithItsStyles()
+        Dim geraet = NeuesGeraet("Küche")
+        ' A button style the device uses; its name needs the zip's code page 850.
+        Directory.CreateDirectory(Datei(geraet.Basispfad, "UsedStyles/Glänzend"))
+        File.WriteAllText(Datei(geraet.Basispfad, "UsedStyles/Glänzend/normal.png"), "")
+        Dim teb = Path.Combine(data.Folder, "Küche.teb")
+        geraet.Backup(teb, True)
+
+        ' Gerät importieren: the backup unzipped into a folder of the project named after it.
+        Dim ziel = Path.Combine(data.Folder, "Villa", "Küche")
+        Directory.CreateDirectory(ziel)
+        Assert.True(Divers.ExtractZip(teb, ziel))
+        clsDALRETROGeraet.Import(ziel)
+        Assert.Equal(Dateien(geraet.Basispfad), Dateien(ziel))
+        Assert.True(File.Exists(Datei(KonfigLokal.DatenBasisPfad, "Styles/Glänzend/normal.png")))
+    End Sub
+
+    <Fact>
+    Public Sub AutomaticBackupCopiesTheOpenDevice()
+        Dim geraet = NeuesGeraet("Flur")
+        aktGeraet = geraet
+        Dim autobackup = Datei(geraet.Basispfad, "autobackup")
+        ' While output is made, backups are suspended.
+        geraet.allowBackup = False
+        Divers.BackupGeraet(Nothing)
+        Assert.False(Directory.Exists(autobackup))
+        geraet.allowBackup = True
+        Divers.BackupGeraet(Nothing)
+        Assert.Equal(Dateien(geraet.Basispfad).Where(Function(f) Not f.StartsWith("autobackup/")), Dateien(autobackup))
+        Assert.True(geraet.allowBackup)
+    End Sub
+End Class
