@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.Text
+Imports ICSharpCode.SharpZipLib.Zip
 Imports ZalleRex
 Imports TE_QUAREZO
 Imports LizenzDialog
@@ -113,7 +114,7 @@ Public Class OutputTests
     <Fact>
     Public Sub ExportedDeviceImportsIntoAProjectWithItsStyles()
         Dim geraet = NeuesGeraet("Küche")
-        ' A button style the device uses; its name needs the zip's code page 850.
+        ' A button style the device uses, under a name that is not ASCII.
         Directory.CreateDirectory(Datei(geraet.Basispfad, "UsedStyles/Glänzend"))
         File.WriteAllText(Datei(geraet.Basispfad, "UsedStyles/Glänzend/normal.png"), "")
         Dim teb = Path.Combine(data.Folder, "Küche.teb")
@@ -126,6 +127,19 @@ Public Class OutputTests
         clsDALRETROGeraet.Import(ziel)
         Assert.Equal(Dateien(geraet.Basispfad), Dateien(ziel))
         Assert.True(File.Exists(Datei(KonfigLokal.DatenBasisPfad, "Styles/Glänzend/normal.png")))
+    End Sub
+
+    ' A backup of the Windows program names its entries in code page 850 (no UTF-8 flag).
+    <Fact>
+    Public Sub OldBackupKeepsItsCodePage850Names()
+        Dim quelle = Path.Combine(data.Folder, "Alt")
+        Directory.CreateDirectory(Path.Combine(quelle, "Seiten"))
+        File.WriteAllText(Path.Combine(quelle, "Seiten", "Küche.pgx"), "")
+        Dim teb = Path.Combine(data.Folder, "Alt.teb")
+        Call New FastZip With {.StringCodec = StringCodec.FromCodePage(850).WithForcedLegacyEncoding()}.CreateZip(teb, quelle, True, "")
+        Dim ziel = Path.Combine(data.Folder, "Villa", "Alt")
+        Assert.True(Divers.ExtractZip(teb, ziel))
+        Assert.Equal({"Seiten/Küche.pgx"}, Dateien(ziel))
     End Sub
 
     <Fact>
