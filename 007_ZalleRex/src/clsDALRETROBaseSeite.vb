@@ -22,6 +22,7 @@ Partial Public Class clsDALRETROBaseSeite
         MyBase.New(Typname)
         myBacklightZielintern = New clsDALRETROSeitenwechsel
         myPalette = New clsPalette
+        myBackcolor = New clsColorlight
         myUserpalette = New ArrayList
         nextSizes = New Generic.Dictionary(Of String, Size)
     End Sub
