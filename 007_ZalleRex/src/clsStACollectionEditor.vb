@@ -45,8 +45,9 @@ Public Class clsStACollectionEditor
         If edSvc Is Nothing Then
             Return MyBase.EditValue(provider, value)
         End If
-        ' expanded is set late bound, so the provider must expose that member or the call throws.
-        provInfos = provider
+        ' The grid entry is collapsed late bound; it is the context (Mono's grid passes a service
+        ' container as the provider).
+        provInfos = context
         provInfos.expanded = False
 
         CollEditor = New clsfrmDALRETROStatusanzeigeEditor()
