@@ -23,7 +23,6 @@ Partial Public Class clsDALRETROBaseSeite
         myBacklightZielintern = New clsDALRETROSeitenwechsel
         myBackcolor = New clsColorlight
         myPalette = New clsPalette
-        myBackcolor = New clsColorlight
         myUserpalette = New ArrayList
         nextSizes = New Generic.Dictionary(Of String, Size)
     End Sub
