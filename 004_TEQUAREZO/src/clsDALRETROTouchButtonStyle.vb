@@ -136,14 +136,15 @@ Public Class clsDALRETROTouchButtonStyle
 
                 ' PNG is preferred over BMP, and only a PNG sets myUseSeitenhintergrund. Without
                 ' either file, notfound.bmp from the application folder is loaded. If that is
-                ' missing too, the Bitmap constructor throws and nothing here catches it.
+                ' missing too, reading it throws and nothing here catches it. The files are read
+                ' through File, which follows the backslash paths on Mono too.
                 If System.IO.File.Exists(BildPfad & ".PNG") Then
-                    ButtonBackBitmap = New Bitmap(BildPfad & ".PNG")
+                    ButtonBackBitmap = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(BildPfad & ".PNG")))
                     myUseSeitenhintergrund = True
                 ElseIf System.IO.File.Exists(BildPfad & ".bmp") Then
-                    ButtonBackBitmap = New Bitmap(BildPfad & ".bmp")
+                    ButtonBackBitmap = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(BildPfad & ".bmp")))
                 Else
-                    ButtonBackBitmap = New Bitmap(KonfigLokal.Anwendungsverzeichnis & "\notfound.bmp")
+                    ButtonBackBitmap = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(KonfigLokal.Anwendungsverzeichnis & "\notfound.bmp")))
                 End If
                 Gr.DrawImage(CreateStyleButton(ButtonBackBitmap, Previewsize), 0, 0)
                 ButtonBackBitmap.Dispose()

@@ -15,6 +15,7 @@ Imports ZalleRex
  XmlInclude(GetType(clsDALRETROShape)), _
  XmlInclude(GetType(clsDALRETRONavigationsLeiste)), _
  XmlInclude(GetType(clsDALRETRONavigationsbutton)), _
+ XmlInclude(GetType(clsDALRETROBaseMediacontrol)), _
  ComponentModel.RefreshProperties(ComponentModel.RefreshProperties.All)> _
 Public Class clsTEObjektliste
   Inherits clsTEBaseObjektliste

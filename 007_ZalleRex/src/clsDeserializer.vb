@@ -61,9 +61,9 @@ Public Class clsDeserializer
         Next
         Dim Serializer As New XmlSerializer(Objekttyp, weitere.ToArray)
         Dim result As Object
-        Using reader As New XmlNodeReader(doc)
-            result = Serializer.Deserialize(reader)
-        End Using
+        ' Read from the text: over an XmlNodeReader, Mono's serializer leaves xsd: typed entries
+        ' (the palettes' colours) as XmlNode().
+        result = Serializer.Deserialize(New StringReader(doc.OuterXml))
         ' A loaded object counts as saved; an object from an older version brings itself up to
         ' date from its XML.
         If TypeOf result Is Interfaces.IBEhierarchical Then CType(result, Interfaces.IBEhierarchical).AfterDeserialize()

@@ -277,9 +277,9 @@ Public Class clsGrafikObjekt
     End Sub
 
     Public Overridable Sub CreateNewGraphics()
-        ' notfound.bmp must exist in the application directory or the Bitmap constructor throws.
-        ' MDraw must not be Nothing here.
-        Dim newBitmap As New Bitmap(KonfigLokal.Anwendungsverzeichnis & "notfound.bmp")
+        ' notfound.bmp must exist in the application directory or reading it throws. It is read
+        ' through File, which follows the backslash path on Mono too. MDraw must not be Nothing here.
+        Dim newBitmap As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(KonfigLokal.Anwendungsverzeichnis & "notfound.bmp")))
         With Me.MDraw
             .LoadPicture(CObj(newBitmap), Picture)
             ' The ID now points at the placeholder picture just loaded.
