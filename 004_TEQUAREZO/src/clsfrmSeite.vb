@@ -304,11 +304,12 @@ Public Class clsfrmSeite
 
     ''' <summary>
     ''' Die Seite hat unter neuem Namen gespeichert: Titel nachziehen und die Verweise der Seiten
-    ''' umbenennen.
+    ''' umbenennen. Die Seitenfenster laden danach neu, diese Seite schon aus ihrer neuen Datei.
     ''' </summary>
     Private Sub mySeite_BezeichnungChanged(ByVal OldBezeichnung As String, ByRef NewBezeichnung As String) Handles mySeite.BezeichnungChanged
         Text = NewBezeichnung
         TabText = Text
+        mySeite.Dateiname = NewBezeichnung & ".pgx"
         If OldBezeichnung <> NewBezeichnung Then myGeraet.RenamePagenames(OldBezeichnung, NewBezeichnung)
     End Sub
 #End Region

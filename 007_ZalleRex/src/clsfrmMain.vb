@@ -70,9 +70,11 @@ Public Class clsfrmMain
       End If
     Next
     ' in Documents nicht gefunden .. nun in contents .. 
-    ' DockPanes are Windows visible in top-level
+    ' DockPanes are Windows visible in top-level; document panes hold the documents already
+    ' matched by caption above (so a second page designer is shown, not taken for the first).
     If Not Found Then
       For Each Pane As WeifenLuo.WinFormsUI.Docking.DockPane In ctlDockPanel.Panes
+        If Pane.DockState = WeifenLuo.WinFormsUI.Docking.DockState.Document Then Continue For
         For Each Cont In Pane.Controls
           If TypeOf Cont Is WeifenLuo.WinFormsUI.Docking.DockContent Then
             ' A tool window counts as present when its control Name equals the source form's
