@@ -173,7 +173,7 @@ Public Class clsfrmObjekte
 			aktObjektdatei    = e.SelectedObjectPath
 			cmdOK.Enabled = true
 			Select Case CtlObjektliste.ObjektListtyp
-				Case 4
+				Case GlobalKonstsVars.eObjektListTyp.Multimedia
 					CtlAudioPreview.Visible = true
 					ctlObjektvorschau.Visible = false
 					CtlAudioPreview.Soundfile(False) = e.SelectedObjectPath
