@@ -12,6 +12,19 @@ Public Class clsDeviceSystem
   Private myUseIOPorts As GlobalKonstsVars.eJaNein
   Private myDisplayformat As eGALDEVIKDisplayformat
 
+  ''' <summary>
+  ''' The terminal itself: its commands are the internal ones (page change, user macro, variable),
+  ''' and its variables are built here, as neither is stored with the project.
+  ''' </summary>
+  Public Sub New()
+    MyBase.New()
+    myBefehlsart = New clsBefehlsartIntern
+    myKommandoliste.Add(New clsDALRETROSeitenwechsel)
+    myKommandoliste.Add(New clsGALDEVIKMakro)
+    myKommandoliste.Add(New clsGALDEVIKVariable)
+    FillVariablenliste()
+  End Sub
+
 #Region "Public Properties"
   Public Property UseIOPorts() As GlobalKonstsVars.eJaNein
     Get
