@@ -58,24 +58,31 @@ Public Class EditorTests
         Return eintrag.GridItems.Cast(Of GridItem).SelectMany(Function(g) If(g.GridItemType = GridItemType.Category, Unter(g), {g}))
     End Function
 
-    ' The grid entry of a property of the selected object ("TextFormat.Fontname" for one inside another).
-    Private Shared Function Eintrag(objekt As Object, pfad As String) As GridItem
-        frmEigenschaften.ctlEigenschaften.SelectedObject = objekt
-        Dim g = CType(GetType(PropertyGrid).GetField("root_grid_item", BF).GetValue(frmEigenschaften.ctlEigenschaften), GridItem)
+    ' The grid entry of a property of the object shown in a grid ("TextFormat.Fontname" for one inside another).
+    Private Shared Function Eintrag(grid As PropertyGrid, objekt As Object, pfad As String) As GridItem
+        If objekt IsNot Nothing Then grid.SelectedObject = objekt
+        Dim g = CType(GetType(PropertyGrid).GetField("root_grid_item", BF).GetValue(grid), GridItem)
         For Each name In pfad.Split("."c)
             g = Unter(g).First(Function(k) k.PropertyDescriptor IsNot Nothing AndAlso k.PropertyDescriptor.Name = name)
         Next
         Return g
     End Function
 
-    ' Opens the property's editor from the properties window; True when the grid took the new value.
-    Private Shared Function Bearbeiten(objekt As Object, pfad As String, Optional dropdown As Action(Of Control) = Nothing) As Boolean
-        Dim g = Eintrag(objekt, pfad)
+    ' Opens the property's editor from a grid (the properties window's if none is named); True when
+    ' the grid took the new value.
+    Private Shared Function Bearbeiten(objekt As Object, pfad As String, Optional dropdown As Action(Of Control) = Nothing, Optional grid As PropertyGrid = Nothing) As Boolean
+        Dim g = Eintrag(If(grid, frmEigenschaften.ctlEigenschaften), objekt, pfad)
         Return CBool(g.GetType.GetMethod("EditValue", BF).Invoke(g, {New Dienst(dropdown)}))
     End Function
 
+    ' Sets a value in a grid as its own list or text box does.
+    Private Shared Sub Setzen(grid As PropertyGrid, pfad As String, wert As Object)
+        Dim g = Eintrag(grid, Nothing, pfad)
+        Assert.True(CBool(g.GetType.GetMethod("SetValue", BF).Invoke(g, {wert, Nothing})))
+    End Sub
+
     Private Shared Function Teil(Of T As Control)(form As Control, name As String) As T
-        Return CType(form.Controls.Find(name, True).Single, T)
+        Return CType(form.Controls.Find(name, True).First, T)
     End Function
 
     Private Shared Sub Speichern()
@@ -156,5 +163,36 @@ Public Class EditorTests
                                      Next
                                  End Sub
         antwort.Start()
+    End Sub
+
+    <Fact>
+    Public Sub DeviceTimerSetInItsEditorIsWrittenBySaveTimersettings()
+        TestData.AnswerDialog(Of clsfrmDALRETROTimerlistEditor)(
+            Sub(f)
+                Teil(Of Button)(f, "cmdAddTimer").PerformClick()
+                Dim eigenschaften = Teil(Of PropertyGrid)(f, "ctlTimerProperties")
+                Bearbeiten(Nothing, "Schaltzeit", Sub(c) CType(c, DateTimePicker).Value = Today.AddHours(14).AddMinutes(35), eigenschaften)
+                Bearbeiten(Nothing, "Wochentage", Sub(c) CType(c, CheckedListBox).SetItemChecked(1, True), eigenschaften)
+                ' a page change to the start page as its command (the single command's editor)
+                Teil(Of Button)(f, "cmdadd").PerformClick()
+                Setzen(Teil(Of PropertyGrid)(f, "ctlKommando"), "Zielseite", "Start")
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Assert.True(Bearbeiten(geraet, "Timer"))
+        Speichern()
+        Dim gelesen = GeraetGelesen()
+        Dim timer = gelesen.Timer.Cast(Of clsDALRETROTimer).Single
+        Assert.Equal({"Timer1", "_D_____"}, {timer.Bezeichnung, timer.Wochentage})
+        Assert.Equal("Start", CType(CType(timer.Ziele(0), clsSteuerbefehl).Kommando, clsDALRETROSeitenwechsel).Zielseite)
+        ' as the output does it on the opened device: the timers checked (which joins them to it), then
+        ' written into the terminal lists the output starts with (CreateAusgabe itself refuses here, as
+        ' unlicensed and with more than three page list entries)
+        gelesen.Init()
+        Assert.Equal(eValidateResult.ok, gelesen.Timer.validate(New clsLog))
+        GetType(clsDALRETROGeraet).GetField("myTerminalStrings", BF).SetValue(gelesen, New clsTerminalElementList(eTerminalElementListType.Strings))
+        GetType(clsQUAREZO).GetField("myTerminalMakros", BF).SetValue(gelesen, New clsTerminalElementList(eTerminalElementListType.MMACROS))
+        gelesen.Timer.SaveTimersettings(gelesen.Projektausgabepfad, gelesen, eJaNein.Nein)
+        ' not active, Tuesday, 14:35 as minutes (875) and the timer's macro 1001, low bytes first
+        Assert.Equal(New Byte() {0, 2, 107, 3, 233, 3}, File.ReadAllBytes(Path.Combine(gelesen.Projektausgabepfad, "Timer", "T001.tmr")))
     End Sub
 End Class
