@@ -1,0 +1,240 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports ZalleRex
+Imports TE_QUAREZO
+Imports MD = WELRONEX.MetaDraw
+
+' Pages in the running main window (jobs J25, J27, J29-J31; objects drawn into the page's MetaDraw):
+' the main window behind the licence check (unlicensed), a QUAREZO device made from the shipped
+' device-type template and opened as the program opens it (its layout docks the page list, the
+' start page opens in the page designer). Object templates are written by the tests.
+Public Class PageJobsTests
+    Implements IDisposable
+
+    Private ReadOnly data As New TestData
+    Private ReadOnly geraet As clsQUAREZO
+
+    Public Sub New()
+        Directory.CreateDirectory(KonfigLokal.ProjektBasisPfad)
+        Info = New clsInfo
+        Lizenz = New LizenzDialog.frmLizenzDialog("MITSE_V3", Path.Combine(data.Folder, "MITSE4.lic"))
+        Lizenz.checkRegistration(LizenzDialog.frmLizenzDialog.DialogMode.showNever)
+        frmAllgemein = New clsfrmAllgemein
+        frmMain = New clsfrmMain
+        frmEigenschaften = New clsfrmEigenschaften
+        frmMain.Show()
+        Application.DoEvents()
+        geraet = CType(Divers.LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
+        Directory.CreateDirectory(Path.Combine(KonfigLokal.ProjektBasisPfad, "Haus"))
+        geraet.CreateNew("Panel", Path.Combine(KonfigLokal.ProjektBasisPfad, "Haus"))
+        frmMain.InitDelegaten(geraet)
+    End Sub
+
+    ' The main window is disposed without closing it: its closing (J3) loops in RemoveDockForms
+    ' once a page designer is docked.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        frmMain.Dispose()
+        frmMain = Nothing
+        aktGeraet = Nothing
+        Info = Nothing
+        data.Dispose()
+    End Sub
+
+    Private ReadOnly Property Designer As clsfrmSeite
+        Get
+            Return CType(geraet.aktUserform, clsfrmSeite)
+        End Get
+    End Property
+
+    Private Shared Function Zeichnung(f As Control) As MD.MetaDraw
+        Return AlleControls(f).OfType(Of MD.MetaDraw).Single
+    End Function
+
+    Private Shared Function AlleControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AlleControls(x)))
+    End Function
+
+    ' An object template in the device type's template folder, as the templates window offers it.
+    Private Function Vorlage(obj As clsGrafikObjekt, bounds As Rectangle) As String
+        obj.Begrenzung = New clsObjektBegrenzung(geraet.Hardware.Display) With {.Bounds = bounds}
+        obj.Parent = Designer.mySeite
+        Dim datei = geraet.Vorlagenpfad & "\" & obj.GetType.Name & ".stb"
+        SaveObjecttoFile(obj, datei)
+        Return datei
+    End Function
+
+    ' A click as the user makes it: press and release over the node.
+    Private Shared Sub Klicken(baum As TreeView, text As String)
+        Dim knoten = AlleKnoten(baum.Nodes).Single(Function(n) n.Text = text)
+        Dim p = New Point(knoten.Bounds.X + 2, knoten.Bounds.Y + 2)
+        For Each ereignis In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(ereignis, BindingFlags.Instance Or BindingFlags.NonPublic) _
+                .Invoke(baum, {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
+        Next
+    End Sub
+
+    Private Shared Function AlleKnoten(knoten As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return knoten.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(AlleKnoten(n.Nodes)))
+    End Function
+
+    ' Acts on the next visible form with this caption from the message loop (modal dialogs).
+    Private Shared Sub Antworten(titel As String, antwort As Action(Of Form))
+        Dim handler As EventHandler = Nothing
+        handler = Sub(s, e)
+                      Dim dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = titel)
+                      If dlg IsNot Nothing Then
+                          RemoveHandler Application.Idle, handler
+                          antwort(dlg)
+                      End If
+                  End Sub
+        AddHandler Application.Idle, handler
+    End Sub
+
+    ' The file dialog: the file name typed in, then "Open".
+    Private Shared Sub DateiWaehlen(dlg As Form, datei As String)
+        AlleControls(dlg).OfType(Of ComboBox).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType Is GetType(ComboBox)).Text = datei
+        AlleControls(dlg).OfType(Of Button).Single(Function(b) b.Text = "Open").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ButtonLandsInThePagesDrawingWithItsBounds()
+        geraet.Load()
+        geraet.AddObject(Vorlage(New clsDALRETROSteuerbutton, New Rectangle(40, 60, 80, 40)))
+        Dim knopf = Designer.mySeite.TEObjekte.Cast(Of clsGrafikObjekt).Single
+        Dim seite = Zeichnung(Designer)
+        seite.Current = CType(knopf.MDrawID, MD.ObjHandle)
+        Assert.Equal(MD.ObjectTypes.Picture, seite.ObjType)
+        Assert.Equal(New Rectangle(40, 60, 80, 40), seite.ObjGetBounds())
+        Assert.Equal(seite.ObjGetBounds(), knopf.Begrenzung.Bounds)
+    End Sub
+
+    <Fact>
+    Public Sub ButtonImageIsReducedToThePagePalette()
+        ' The button style's picture: a colour gradient, more colours than the terminal shows.
+        Dim stil = Path.Combine(KonfigLokal.DatenBasisPfad, "Styles", geraet.Buttondarstellung.ButtonStyle)
+        Directory.CreateDirectory(stil)
+        Using b As New Bitmap(32, 32)
+            For x = 0 To 31
+                For y = 0 To 31
+                    b.SetPixel(x, y, Color.FromArgb(x * 8, y * 8, 255 - x * 4))
+                Next
+            Next
+            b.Save(Path.Combine(stil, "Button_up.PNG"), Imaging.ImageFormat.Png)
+        End Using
+        geraet.Load()
+        geraet.AddObject(Vorlage(New clsDALRETROSteuerbutton, New Rectangle(0, 0, 80, 40)))
+        Designer.Save()
+        geraet.Seiteladen("Start")
+        Dim palette = Designer.mySeite.Palette.Cast(Of Color).Select(Function(c) c.ToArgb).ToList
+        Using bild = CType(Zeichnung(Designer).Picture.Image, Bitmap)
+            For x = 0 To 79
+                For y = 0 To 39
+                    Assert.Contains(bild.GetPixel(x, y).ToArgb, palette)
+                Next
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EachKindOfObjectIsAddedToAPageAndReadBack()
+        geraet.Load()
+        Dim arten = {New clsDALRETROSteuerbutton, New clsDALRETRONavigationsLeiste, CType(New clsDALRETROBaseMediacontrol, clsGrafikObjekt)}
+        For Each obj In arten
+            geraet.AddObject(Vorlage(obj, New Rectangle(0, 0, 80, 40)))
+        Next
+        Dim typen = arten.Select(Function(o) o.GetType)
+        Assert.Equal(typen, Designer.mySeite.TEObjekte.Cast(Of Object).Select(Function(o) o.GetType))
+        Designer.Save()
+        Dim gelesen = geraet.LoadSeitefromFile("Start", New MD.MetaDraw)
+        Assert.Equal(typen, gelesen.TEObjekte.Cast(Of Object).Select(Function(o) o.GetType))
+    End Sub
+
+    <Fact>
+    Public Sub NewPageOpensBesideTheStartPage()
+        geraet.Load()
+        geraet.NeueSeitevonVorlage(geraet.Vorlagenpfad & "\standard.pgx")
+        Assert.Equal({"Start", Designer.Text}, frmMain.ctlDockPanel.Documents.OfType(Of clsfrmSeite).Select(Function(d) d.Text))
+    End Sub
+
+    <Fact>
+    Public Sub ClickInThePageListShowsThePagesPreview()
+        geraet.Load()
+        geraet.NeueSeitevonVorlage(geraet.Vorlagenpfad & "\standard.pgx")
+        Dim neu = Designer.Text
+        Dim seiten = CType(frmMain.ctlDockPanel.Contents.Single(Function(c) TypeOf c Is clsfrmSeiten), clsfrmSeiten)
+        AlleControls(seiten).OfType(Of Button).Single(Function(b) b.Text = "refresh").PerformClick()
+        Klicken(AlleControls(seiten).OfType(Of TreeView).Single, neu)
+        Dim vorschau = Zeichnung(seiten)
+        Assert.Equal(1, vorschau.ObjCount(MD.ObjHandle.Container))
+        Assert.Equal(New Size(320, 240), New Size(vorschau.PicWidth, vorschau.PicHeight))
+    End Sub
+
+    <Fact>
+    Public Sub RenamedPageIsSavedUnderItsNewNameAndItsReferencesFollow()
+        Dim keller As New clsSeite With {.XMLHintergrund = New clsColorlight(Color.White), .Parent = geraet}
+        keller.TEObjekte.Add(New clsDALRETRONavigationsbutton With {.Zielseite = "Start"})
+        SaveObjecttoFile(keller, geraet.Basispfad & "\Seiten\Keller.pgx")
+        geraet.Load()
+        ' The page is selected in the properties window, its name changed there, then saved.
+        frmEigenschaften.ctlEigenschaften.SelectedObject = Designer.mySeite
+        Designer.mySeite.Bezeichnung = "Wohnen"
+        GetType(PropertyGrid).GetMethod("OnPropertyValueChanged", BindingFlags.Instance Or BindingFlags.NonPublic) _
+            .Invoke(frmEigenschaften.ctlEigenschaften, {New PropertyValueChangedEventArgs(Nothing, "Start")})
+        frmEigenschaften.Activate()
+        Application.DoEvents()
+        frmEigenschaften.cmdSpeichern.PerformClick()
+        Assert.Equal({"Keller.pgx", "Wohnen.jpg", "Wohnen.pgx"}, Directory.GetFiles(geraet.Basispfad & "\Seiten").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+        Assert.Equal("Wohnen", geraet.Startseite)
+        Assert.Equal("Wohnen", Designer.Text)
+        Dim knopf = geraet.LoadSeitefromFile("Keller", New MD.MetaDraw).TEObjekte.Cast(Of clsDALRETRONavigationsbutton).Single
+        Assert.Equal("Wohnen", knopf.Zielseite)
+    End Sub
+
+    <Fact>
+    Public Sub SoundAddedToTheLibraryIsListedPreviewedAndChosen()
+        Dim klang = Path.Combine(data.Folder, "Gong.wav")
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(TestData).Assembly.Location), "Hinweis.wav"), klang)
+        geraet.Load()
+        Dim gewaehlt As String = Nothing
+        Dim vorschau As ctlAudio = Nothing
+        Dim sichtbar As Boolean
+        Antworten("Vorlagen", Sub(dlg)
+                                  Antworten("Objektdatei auswählen", Sub(d) DateiWaehlen(d, klang))
+                                  AlleControls(dlg).OfType(Of Button).Single(Function(b) b.Text = "neu...").PerformClick()
+                                  Klicken(AlleControls(dlg).OfType(Of TreeView).Single, "Gong")
+                                  vorschau = AlleControls(dlg).OfType(Of ctlAudio).Single
+                                  sichtbar = vorschau.Visible
+                                  AlleControls(vorschau).OfType(Of Button).Single(Function(b) b.Text = "Play").PerformClick()
+                                  AlleControls(dlg).OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick()
+                              End Sub)
+        Using objekte As New clsfrmObjekte
+            gewaehlt = objekte.SelectObjekt(eObjektListTyp.Multimedia)
+        End Using
+        Dim bibliothek = Path.Combine(KonfigLokal.VorlagenBasisPfad, "Media", "Gong.wav")
+        Assert.Equal(bibliothek.Replace("\", "/"), gewaehlt.Replace("\", "/"))
+        Assert.True(sichtbar)
+        Assert.Equal(gewaehlt, vorschau.Soundfile(False))
+        Assert.True(File.Exists(geraet.Basispfad & "\Dateien\Gong.wav"))
+    End Sub
+
+    <Fact>
+    Public Sub PictureInTheLibraryIsPreviewed()
+        Using b As New Bitmap(16, 16), ico = Icon.FromHandle(b.GetHicon), s = File.Create(Path.Combine(KonfigLokal.VorlagenBasisPfad, "Icons", "Lampe.ico"))
+            ico.Save(s)
+        End Using
+        geraet.Load()
+        Dim vorschau As MD.MetaDraw = Nothing
+        Dim sichtbar As Boolean
+        Antworten("Vorlagen", Sub(dlg)
+                                  Klicken(AlleControls(dlg).OfType(Of TreeView).Single, "Lampe")
+                                  vorschau = Zeichnung(dlg)
+                                  sichtbar = vorschau.Visible
+                                  AlleControls(dlg).OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick()
+                              End Sub)
+        Using objekte As New clsfrmObjekte
+            Assert.EndsWith("Lampe.ico", objekte.SelectObjekt(eObjektListTyp.Icon))
+        End Using
+        Assert.True(sichtbar)
+        Assert.Equal(New Size(16, 16), New Size(vorschau.PicWidth, vorschau.PicHeight))
+    End Sub
+End Class
