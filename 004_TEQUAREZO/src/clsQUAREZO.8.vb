@@ -359,7 +359,9 @@ Public Class clsDALRETROBild
                         Dim bmp As New Bitmap(myDateiname)
                         ' The width follows the file's aspect ratio at the current height, e.g. a
                         ' 200x100 bitmap at height 50 gives width 100. Disposing releases the lock
-                        ' that Bitmap keeps on the file.
+                        ' that Bitmap keeps on the file. A new picture, still without a height,
+                        ' takes the file's.
+                        If myBegrenzung.Hoehe = 0 Then myBegrenzung.Hoehe = bmp.Height
                         myBegrenzung.Breite = ((bmp.Width * myBegrenzung.Hoehe) / bmp.Height)
                         bmp.Dispose()
                     End If

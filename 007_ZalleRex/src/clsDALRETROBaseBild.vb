@@ -113,20 +113,20 @@ Public Class clsDALRETROBaseBild
 
             Dim ObjPicture As Object
             If Not System.IO.File.Exists(myFilename) Then
-                ObjPicture = New Bitmap(GlobalKonstsVars.KonfigLokal.Anwendungsverzeichnis & _
-                                        "\notfound.bmp")
+                ObjPicture = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(GlobalKonstsVars.KonfigLokal.Anwendungsverzeichnis & _
+                                        "\notfound.bmp")))
             Else
                 Try
                     'Objekt zum Anzeigen initialisieren
-                    ObjPicture = New Bitmap(myFilename)
+                    ObjPicture = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(myFilename)))
                 Catch ex As System.ArgumentException
                     ' Bitmap throws ArgumentException for files it cannot read. The file is then
                     ' retried as an icon, and if that also fails, the exception leaves Preview.
                     ObjPicture = New Icon(myFilename).ToBitmap
                 Catch ex As Exception
                     GlobalKonstsVars.Info.ShowFehler(ex)
-                    ObjPicture = New Bitmap(GlobalKonstsVars.KonfigLokal.Anwendungsverzeichnis & _
-                                            "\notfound.bmp")
+                    ObjPicture = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(GlobalKonstsVars.KonfigLokal.Anwendungsverzeichnis & _
+                                            "\notfound.bmp")))
                 End Try
             End If
 
