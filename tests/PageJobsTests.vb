@@ -137,13 +137,22 @@ Public Class PageJobsTests
 
     <Fact>
     Public Sub EachKindOfObjectIsAddedToAPageAndReadBack()
+        Dim bild = Path.Combine(data.Folder, "Sonne.png")
+        Using b As New Bitmap(30, 20)
+            b.Save(bild, Imaging.ImageFormat.Png)
+        End Using
         geraet.Load()
         Dim arten = {New clsDALRETROSteuerbutton, New clsDALRETRONavigationsLeiste, CType(New clsDALRETROBaseMediacontrol, clsGrafikObjekt)}
         For Each obj In arten
             geraet.AddObject(Vorlage(obj, New Rectangle(0, 0, 80, 40)))
         Next
-        Dim typen = arten.Select(Function(o) o.GetType)
+        ' A picture file from the library becomes an image at the picture's size.
+        geraet.AddObject(bild)
+        Dim typen = arten.Select(Function(o) o.GetType).Concat({GetType(clsDALRETROBild)})
         Assert.Equal(typen, Designer.mySeite.TEObjekte.Cast(Of Object).Select(Function(o) o.GetType))
+        Dim seite = Zeichnung(Designer)
+        seite.Current = CType(Designer.mySeite.TEObjekte.Cast(Of clsGrafikObjekt).Last.MDrawID, MD.ObjHandle)
+        Assert.Equal(New Size(30, 20), seite.ObjGetBounds().Size)
         Designer.Save()
         Dim gelesen = geraet.LoadSeitefromFile("Start", New MD.MetaDraw)
         Assert.Equal(typen, gelesen.TEObjekte.Cast(Of Object).Select(Function(o) o.GetType))
