@@ -74,9 +74,10 @@ Public Module GlobalKonstsVars
         Transparent
     End Enum
 
+    ' Ja is Visual Basic's True: the callers convert Booleans to it (CType(True, eJaNein) is -1).
     Public Enum eJaNein
         Nein = 0
-        Ja = 1
+        Ja = -1
     End Enum
 
     Public Enum eSTBTastenereignis
