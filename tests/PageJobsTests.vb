@@ -142,7 +142,9 @@ Public Class PageJobsTests
             b.Save(bild, Imaging.ImageFormat.Png)
         End Using
         geraet.Load()
-        Dim arten = {New clsDALRETROSteuerbutton, New clsDALRETRONavigationsLeiste, CType(New clsDALRETROBaseMediacontrol, clsGrafikObjekt)}
+        Dim text As New clsDALRETROText
+        text.Format.Underline = eJaNein.Ja
+        Dim arten = {New clsDALRETROSteuerbutton, New clsDALRETRONavigationsLeiste, CType(New clsDALRETROBaseMediacontrol, clsGrafikObjekt), text}
         For Each obj In arten
             geraet.AddObject(Vorlage(obj, New Rectangle(0, 0, 80, 40)))
         Next
@@ -156,6 +158,7 @@ Public Class PageJobsTests
         Designer.Save()
         Dim gelesen = geraet.LoadSeitefromFile("Start", New MD.MetaDraw)
         Assert.Equal(typen, gelesen.TEObjekte.Cast(Of Object).Select(Function(o) o.GetType))
+        Assert.Equal(eJaNein.Ja, gelesen.TEObjekte.OfType(Of clsDALRETROText).Single.Format.Underline)
     End Sub
 
     <Fact>
