@@ -61,7 +61,9 @@ Public Class clsDeserializer
         Next
         Dim Serializer As New XmlSerializer(Objekttyp, weitere.ToArray)
         Dim result As Object
-        Using reader As New XmlNodeReader(doc)
+        ' Read as text: over an XmlNodeReader Mono's serializer makes an xsi:type="xsd:string" entry
+        ' of an ArrayList an XmlNode array instead of a String.
+        Using reader As New XmlTextReader(New StringReader(doc.OuterXml))
             result = Serializer.Deserialize(reader)
         End Using
         ' A loaded object counts as saved; an object from an older version brings itself up to
