@@ -279,7 +279,9 @@ Public Class clsGrafikObjekt
     Public Overridable Sub CreateNewGraphics()
         ' notfound.bmp must exist in the application directory or the Bitmap constructor throws.
         ' MDraw must not be Nothing here.
-        Dim newBitmap As New Bitmap(KonfigLokal.Anwendungsverzeichnis & "notfound.bmp")
+        ' Read through the file API, which finds the backslash path under Mono (MONO_IOMAP); a Bitmap
+        ' made from the path would not.
+        Dim newBitmap As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(KonfigLokal.Anwendungsverzeichnis & "notfound.bmp")))
         With Me.MDraw
             .LoadPicture(CObj(newBitmap), Picture)
             ' The ID now points at the placeholder picture just loaded.
