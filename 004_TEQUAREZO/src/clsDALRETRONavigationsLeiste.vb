@@ -119,7 +119,7 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
         myBegrenzung.Hoehe = Previewsize.Height
     End Select
     Dim retval As Bitmap = New Bitmap(Previewsize.Width, Previewsize.Height)
-    retval.SetResolution(Parent.Hardware.dpi_X, Parent.Hardware.dpi_Y)
+    retval.SetResolution(Parent.Geraet.Hardware.dpi_X, Parent.Geraet.Hardware.dpi_Y)
     Dim gfx As Graphics = Graphics.FromImage(retval)
     Dim count As Integer = myButtonliste.Count
     ' für das gesamte Bild die Größe belegen

@@ -23,8 +23,10 @@ Public Class clsfrmDALRETRONaviButtonEditor
             Me.txtSeitenPIN.Text = Editvalue.seitenPIN
         End If
 
-        For Each aktTerm As clsTerminalElement In Editvalue.seitenliste
-            Me.cboSeitenziel.Items.Add(aktTerm.Text)
+        ' The parent's page list: a page gives the device's pages (elements, shown by their text), a
+        ' navigation bar its chosen page names.
+        For Each aktTerm As Object In Editvalue.seitenliste
+            Me.cboSeitenziel.Items.Add(aktTerm.ToString)
         Next
 
         Me.cboSeitenziel.SelectedItem = Nothing
