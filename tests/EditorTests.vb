@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Reflection
 Imports System.Windows.Forms.Design
 Imports ZalleRex
@@ -18,14 +19,22 @@ Public Class EditorTests
     Private ReadOnly seite As clsSeite
 
     Public Sub New()
+        ' the shipped button style Standard, which a new button names, in the data folder as installed
+        Dim standard = Path.Combine(data.Folder, "Styles", "Standard")
+        Directory.CreateDirectory(standard)
+        For Each f In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(GetType(EditorTests).Assembly.Location), "Styles", "Standard"))
+            File.Copy(f, Path.Combine(standard, Path.GetFileName(f)))
+        Next
         geraet = CType(Divers.LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
         Directory.CreateDirectory(Path.Combine(data.Folder, "Haus"))
         geraet.CreateNew("Flur", Path.Combine(data.Folder, "Haus"))
         geraet.Init()
         aktGeraet = geraet
+        TEClipboard = New clsTEObjektliste ' as the device's Load sets it
         frmEigenschaften = New clsfrmEigenschaften
         frmEigenschaften.Show()
-        seite = geraet.LoadSeitefromFile("Start", Nothing)
+        seite = geraet.LoadSeitefromFile("Start", New WELRONEX.MetaDraw.MetaDraw)
+        seite.UpdateLook(True)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -36,7 +45,8 @@ Public Class EditorTests
         data.Dispose()
     End Sub
 
-    ' The grid's editor service: a drop-down control is answered at once.
+    ' The grid's editor service: a drop-down control is shown in a window of its own, as the grid's
+    ' drop-down shows it, and answered at once.
     Private Class Dienst
         Inherits Control
         Implements IWindowsFormsEditorService
@@ -47,7 +57,12 @@ Public Class EditorTests
         Public Sub CloseDropDown() Implements IWindowsFormsEditorService.CloseDropDown
         End Sub
         Public Sub DropDownControl(control As Control) Implements IWindowsFormsEditorService.DropDownControl
-            antwort(control)
+            Using dropdown As New Form With {.FormBorderStyle = FormBorderStyle.None}
+                dropdown.Controls.Add(control)
+                dropdown.Show()
+                antwort(control)
+                dropdown.Controls.Remove(control)
+            End Using
         End Sub
         Public Function ShowDialog(dialog As Form) As DialogResult Implements IWindowsFormsEditorService.ShowDialog
             Return dialog.ShowDialog()
@@ -68,12 +83,13 @@ Public Class EditorTests
         Return g
     End Function
 
-    ' Opens the property's editor from a grid (the properties window's if none is named); True when
-    ' the grid took the new value.
-    Private Shared Function Bearbeiten(objekt As Object, pfad As String, Optional dropdown As Action(Of Control) = Nothing, Optional grid As PropertyGrid = Nothing) As Boolean
+    ' Opens the property's editor from a grid (the properties window's if none is named). The grid
+    ' sets the returned value; Mono's grid raises PropertyValueChanged only when the property then
+    ' reads back Equal to it (a colour kept as ARGB, a list the setter copies, do not).
+    Private Shared Sub Bearbeiten(objekt As Object, pfad As String, Optional dropdown As Action(Of Control) = Nothing, Optional grid As PropertyGrid = Nothing)
         Dim g = Eintrag(If(grid, frmEigenschaften.ctlEigenschaften), objekt, pfad)
-        Return CBool(g.GetType.GetMethod("EditValue", BF).Invoke(g, {New Dienst(dropdown)}))
-    End Function
+        g.GetType.GetMethod("EditValue", BF).Invoke(g, {New Dienst(dropdown)})
+    End Sub
 
     ' Sets a value in a grid as its own list or text box does.
     Private Shared Sub Setzen(grid As PropertyGrid, pfad As String, wert As Object)
@@ -89,8 +105,11 @@ Public Class EditorTests
         Teil(Of Button)(frmEigenschaften, "cmdSpeichern").PerformClick()
     End Sub
 
+    ' The saved device read back and set up, as opening it does.
     Private Function GeraetGelesen() As clsQUAREZO
-        Return CType(Divers.LoadObjectfromFile(geraet.Dateiname, ""), clsQUAREZO)
+        Dim gelesen = CType(Divers.LoadObjectfromFile(geraet.Dateiname, ""), clsQUAREZO)
+        gelesen.Init()
+        Return gelesen
     End Function
 
     Private Function SeiteGelesen() As clsSeite
@@ -99,7 +118,7 @@ Public Class EditorTests
 
     <Fact>
     Public Sub GridChangeMarksThePageChangedAndSpeichernSavesIt()
-        Assert.True(Bearbeiten(seite, "Tastenquittung", Sub(c) CType(c, ListBox).SelectedItem = CType(c, ListBox).Items.Cast(Of Object).First(Function(i) i.ToString = "optisch")))
+        Bearbeiten(seite, "Tastenquittung", Sub(c) CType(c, ListBox).SelectedItem = CType(c, ListBox).Items.Cast(Of Object).First(Function(i) i.ToString = "optisch"))
         Assert.Equal(eStatus.ischanged, seite.Status)
         Assert.True(Teil(Of Button)(frmEigenschaften, "cmdSpeichern").Enabled)
         Speichern()
@@ -178,7 +197,7 @@ Public Class EditorTests
                 Setzen(Teil(Of PropertyGrid)(f, "ctlKommando"), "Zielseite", "Start")
                 Teil(Of Button)(f, "cmdOK").PerformClick()
             End Sub)
-        Assert.True(Bearbeiten(geraet, "Timer"))
+        Bearbeiten(geraet, "Timer")
         Speichern()
         Dim gelesen = GeraetGelesen()
         Dim timer = gelesen.Timer.Cast(Of clsDALRETROTimer).Single
@@ -187,12 +206,133 @@ Public Class EditorTests
         ' as the output does it on the opened device: the timers checked (which joins them to it), then
         ' written into the terminal lists the output starts with (CreateAusgabe itself refuses here, as
         ' unlicensed and with more than three page list entries)
-        gelesen.Init()
         Assert.Equal(eValidateResult.ok, gelesen.Timer.validate(New clsLog))
         GetType(clsDALRETROGeraet).GetField("myTerminalStrings", BF).SetValue(gelesen, New clsTerminalElementList(eTerminalElementListType.Strings))
         GetType(clsQUAREZO).GetField("myTerminalMakros", BF).SetValue(gelesen, New clsTerminalElementList(eTerminalElementListType.MMACROS))
         gelesen.Timer.SaveTimersettings(gelesen.Projektausgabepfad, gelesen, eJaNein.Nein)
         ' not active, Tuesday, 14:35 as minutes (875) and the timer's macro 1001, low bytes first
         Assert.Equal(New Byte() {0, 2, 107, 3, 233, 3}, File.ReadAllBytes(Path.Combine(gelesen.Projektausgabepfad, "Timer", "T001.tmr")))
+    End Sub
+
+    ' An object added to the start page, as the page designer adds one from a template (with a size).
+    Private Function Neu(Of T As clsGrafikObjekt)(objekt As T) As T
+        objekt.Begrenzung.Bounds = New Rectangle(0, 0, 80, 40)
+        seite.AddObject(objekt)
+        Return objekt
+    End Function
+
+    Private Function Gelesen(Of T)() As T
+        Return SeiteGelesen().TEObjekte.OfType(Of T).Single
+    End Function
+
+    ' Clicks a control that is drawn by the editor (a colour tile, ...), as the mouse does.
+    Private Shared Sub Klick(c As Control)
+        GetType(Control).GetMethod("OnClick", BF).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub CommandListAddsCopiesPastesAndRemovesCommands()
+        Dim taste = Neu(New clsDALRETROSteuerbutton)
+        Info = New clsInfo
+        TestData.AnswerDialog(Of clsfrmBefehlslisteneditor)(
+            Sub(f)
+                Teil(Of Button)(f, "cmdadd").PerformClick()
+                Setzen(Teil(Of PropertyGrid)(f, "ctlKommando"), "Zielseite", "Start")
+                Teil(Of Button)(f, "cmdcopy").PerformClick()
+                Dim menue = Teil(Of Control)(f, "ctlStBZiele").ContextMenuStrip.Items
+                menue("mnucopy").PerformClick()
+                menue("mnuPaste").PerformClick()
+                Ja()
+                Teil(Of Button)(f, "cmdremove").PerformClick()
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(taste, "BefehleKurz")
+        Speichern()
+        Dim befehle = Gelesen(Of clsDALRETROSteuerbutton)().BefehleKurz.Cast(Of clsSteuerbefehl)
+        Assert.Equal({"Start", "Start"}, befehle.Select(Function(b) CType(b.Kommando, clsDALRETROSeitenwechsel).Zielseite))
+    End Sub
+
+    <Fact>
+    Public Sub ColourIsPickedFromTheColourSelector()
+        Bearbeiten(seite, "Hintergrundfarbe", Sub(c)
+                                                                Klick(Alle(c).OfType(Of Panel).First(Function(k) k.BackColor.ToArgb = Color.Red.ToArgb))
+                                                            End Sub)
+        Speichern()
+        Assert.Equal(Color.Red.ToArgb, SeiteGelesen().Hintergrundfarbe.ToArgb)
+    End Sub
+
+    Private Shared Function Alle(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(Alle(k)))
+    End Function
+
+    <Fact>
+    Public Sub CaptionIsTakenFromTheStringList()
+        Dim text = Neu(New clsDALRETROText)
+        TestData.AnswerDialog(Of clsfrmStringlistEditor)(
+            Sub(f)
+                Teil(Of TextBox)(f, "txtTerminalstring").Text = "Willkommen"
+                Teil(Of Button)(f, "cmdAdd").PerformClick()
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(text, "Beschriftung")
+        Speichern()
+        Assert.Equal("Willkommen", Gelesen(Of clsDALRETROText)().Beschriftung)
+        Assert.Contains("Willkommen", GeraetGelesen().Geraetestrings.Cast(Of clsTerminalElement).Select(Function(e) e.Text))
+    End Sub
+
+    <Fact>
+    Public Sub NavigationBarTakesItsPagesAndItsButtonItsTarget()
+        aktUserlevel = eUserLevel.admin
+        Dim leiste = Neu(New clsDALRETRONavigationsLeiste)
+        Bearbeiten(leiste, "Seitenliste", Sub(c) CType(c.Controls.Find("ctlListView", True).First, ListView).Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Start").Checked = True)
+        Dim taste = leiste.Buttonliste.Cast(Of clsDALRETRONavigationsbutton).Single
+        TestData.AnswerDialog(Of clsfrmDALRETRONaviButtonEditor)(
+            Sub(f)
+                Teil(Of RichTextBox)(f, "txtBeschriftung").Text = "Zum Start"
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(leiste, "Buttonliste.Element") ' the editor puts the edited button into the list itself
+        Speichern()
+        Dim geleseneLeiste = Gelesen(Of clsDALRETRONavigationsLeiste)()
+        Assert.Equal({"Start"}, geleseneLeiste.Seitenliste.Cast(Of String))
+        Assert.Equal("Zum Start", geleseneLeiste.Buttonliste.Cast(Of clsDALRETRONavigationsbutton).Single.Beschriftung)
+    End Sub
+
+    <Fact>
+    Public Sub InputOfAPeripheralIsRenamedInTheDictionaryEditor()
+        Dim extron As New clsDeviceExtron
+        geraet.Devices.Add(extron)
+        TestData.AnswerDialog(Of clsfrmDictionaryEditor)(
+            Sub(f)
+                ' the inputs are fixed; the first one is renamed in the list
+                Teil(Of ListView)(f, "ctlListeEintraege").Items(0).Text = "Beamer"
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(extron, "Eingangsliste")
+        frmEigenschaften.ctlEigenschaften.SelectedObject = geraet
+        Speichern()
+        Assert.Contains("Beamer=1", GeraetGelesen().Devices.OfType(Of clsDeviceExtron).Single.Eingangsliste.Cast(Of clsTerminalElement).Select(Function(e) e.Text & "=" & e.Data))
+    End Sub
+
+    ' A QUAREZO keeps no network device (it names none among the devices it stores), so the address
+    ' is read from the device object.
+    <Fact>
+    Public Sub NetworkAddressIsTypedIntoTheIPBox()
+        Dim netz As New clsDeviceNetzwerk With {.Netzwerkbetrieb = clsDeviceNetzwerk.eNetzwerkbetrieb.manuell}
+        Bearbeiten(netz, "IP", Sub(c) CType(c, ctlIPTextBox).IPaddress = "192.0.2.10")
+        Assert.Equal("192.0.2.10", netz.IP)
+    End Sub
+
+    <Fact>
+    Public Sub LockedPropertyStaysLockedAtTheStandardLevel()
+        Dim system = geraet.Hardware
+        Dim dpi = Eintrag(frmEigenschaften.ctlEigenschaften, system, "DPI_X")
+        Assert.True(dpi.PropertyDescriptor.IsReadOnly)
+        Assert.False(CBool(dpi.GetType.GetMethod("SetValue", BF).Invoke(dpi, {150, Nothing})))
+        Assert.Equal(96, system.DPI_X)
+        ' one level up it is open
+        aktUserlevel = eUserLevel.advanced
+        frmEigenschaften.ctlEigenschaften.SelectedObject = Nothing
+        Assert.False(Eintrag(frmEigenschaften.ctlEigenschaften, system, "DPI_X").PropertyDescriptor.IsReadOnly)
     End Sub
 End Class
