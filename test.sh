@@ -10,6 +10,8 @@ export LD_PRELOAD=$PWD/stubs/Terminal/bin/ptymodem.so
 # Windows need a display: without one, the tests run under their own Xvfb on a free display number.
 xvfb=()
 [ -n "${DISPLAY:-}" ] || xvfb=(xvfb-run -a -s "-screen 0 1280x1024x24")
+# Mono's file dialog opens on the desktop folder and refuses a typed path while that folder is missing.
+mkdir -p "$HOME/Desktop"
 status=0
 log=$(mktemp)
 "${xvfb[@]}" timeout 1800 mono tests/bin/Debug/net48/xunit.console.exe tests/bin/Debug/net48/Tests.dll \
