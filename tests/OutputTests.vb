@@ -5,7 +5,7 @@ Imports ZalleRex
 Imports TE_QUAREZO
 Imports LizenzDialog
 
-' The device output and what is done with it (jobs J17, J18, J20, J22, J23, J44), unlicensed, on a
+' The device output and what is done with it (jobs J17-J23, J44), unlicensed, on a
 ' device the program makes from its template. The sample project is the one device the code builds
 ' unlicensed (any other stops at its page count); the memory card is refused unlicensed, so its test
 ' goes on with the calls Transmit makes behind the licence check.
@@ -21,6 +21,13 @@ Public Class OutputTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.OfType(Of clsfrmLog).ToArray
+            f.Dispose()
+        Next
+        If frmMain IsNot Nothing Then frmMain.Dispose()
+        frmMain = Nothing
+        frmAllgemein = Nothing
+        frmEigenschaften = Nothing
         aktGeraet = Nothing
         Info = Nothing
         Lizenz = Nothing
@@ -34,6 +41,20 @@ Public Class OutputTests
         Assert.True(geraet.CreateNew(name, projekt))
         geraet.Init()
         Return geraet
+    End Function
+
+    ' The overview as the program starts it, its device list filled from the device's project, the device chosen.
+    Private Function Uebersicht(geraet As clsQUAREZO) As clsfrmAllgemein
+        Directory.CreateDirectory(KonfigLokal.ProjektBasisPfad)
+        frmAllgemein = New clsfrmAllgemein
+        frmMain = New clsfrmMain
+        frmEigenschaften = New clsfrmEigenschaften
+        frmMain.Show()
+        Application.DoEvents()
+        frmAllgemein.FillGeraeteListe(Path.Combine(data.Folder, "Haus"))
+        frmAllgemein.ctlGeraeteListe.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = geraet.Bezeichnung).Selected = True
+        Application.DoEvents()
+        Return frmAllgemein
     End Function
 
     ' A file by its path below a folder the program names with backslashes.
@@ -126,7 +147,26 @@ Public Class OutputTests
         Assert.True(Divers.ExtractZip(teb, ziel))
         clsDALRETROGeraet.Import(ziel)
         Assert.Equal(Dateien(geraet.Basispfad), Dateien(ziel))
+        Assert.Equal(ziel, CType(Divers.LoadObjectfromFile(Directory.GetFiles(ziel, "*.mod").Single, ""), clsQUAREZO).Basispfad)
         Assert.True(File.Exists(Datei(KonfigLokal.DatenBasisPfad, "Styles/Glänzend/normal.png")))
+    End Sub
+
+    ' Firmwareupdate: the device has none to send (the base is empty); the click shows the update's log.
+    <Fact>
+    Public Sub FirmwareUpdateShowsItsLog()
+        Uebersicht(NeuesGeraet("Flur")).cmdUpdateFirmware.PerformClick()
+        Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Single.Text)
+    End Sub
+
+    ' Support-E-Mail: a backup of the device, its file on the clipboard to attach to the mail (no mail
+    ' program starts here: Mono finds none for mailto:, and the message saying so is not shown).
+    <Fact>
+    Public Sub SupportMailPutsTheDevicesBackupOnTheClipboard()
+        Dim geraet = NeuesGeraet("Flur")
+        Uebersicht(geraet).cmdSupportEmail.PerformClick()
+        Dim teb = Datei(geraet.Basispfad, "Backup/Flur_" & Now.ToString("yyyyMMdd") & ".teb")
+        Assert.True(File.Exists(teb))
+        Assert.Equal(teb, Clipboard.GetFileDropList()(0).Replace("\", "/").Replace("//", "/"))
     End Sub
 
     ' A backup of the Windows program names its entries in code page 850 (no UTF-8 flag).

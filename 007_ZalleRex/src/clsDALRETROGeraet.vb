@@ -492,6 +492,12 @@ Imports BE_Attribute
         End If
         Call CopyDir(IO.Path.Combine(aktGeraeteverzeichnis, "UsedStyles"), _
             IO.Path.Combine(KonfigLokal.DatenBasisPfad, "Styles"), Nothing, True, False, Nothing)
+        ' The device file still names the folder it was exported from: it is the one in this folder now.
+        Dim Datei As String = IO.Directory.GetFiles(aktGeraeteverzeichnis, "*.mod")(0)
+        Dim Geraet As clsGeraet = LoadObjectfromFile(Datei, "")
+        Geraet.Dateiname = aktGeraeteverzeichnis & "\" & IO.Path.GetFileName(Datei)
+        Geraet.Status = eStatus.ischanged
+        Geraet.Save()
         GlobalKonstsVars.Info.ProgressEnd("")
     End Sub
     Public Overrides Function Close(Optional ByVal askSaving As Boolean = True) As Boolean

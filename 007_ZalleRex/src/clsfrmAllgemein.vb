@@ -797,6 +797,8 @@ Public Class clsfrmAllgemein
         cmdUpdateFirmware.Enabled = False
         If ctlGeraeteListe.SelectedItems.Count = 1 Then
             tempGeraet = Global.ZalleRex.Divers.LoadObjectfromFile(ctlGeraeteListe.SelectedItems(0).Tag, "")
+            ' As for a transmission, the update gets a new log, which is the one shown.
+            tempGeraet.myLog = New clsLog
             tempGeraet.UpdateFirmware(Nothing)
             tempGeraet.mylog.show()
         Else
