@@ -43,7 +43,7 @@ Public Class OutputTests
         Return geraet
     End Function
 
-    ' The overview as the program starts it, its device list filled from the device's project, the device chosen.
+    ' The overview as the program starts it, its device list filled as choosing the device's project fills it, the device chosen.
     Private Function Uebersicht(geraet As clsQUAREZO) As clsfrmAllgemein
         Directory.CreateDirectory(KonfigLokal.ProjektBasisPfad)
         frmAllgemein = New clsfrmAllgemein
