@@ -335,4 +335,28 @@ Public Class EditorTests
         frmEigenschaften.ctlEigenschaften.SelectedObject = Nothing
         Assert.False(Eintrag(frmEigenschaften.ctlEigenschaften, system, "DPI_X").PropertyDescriptor.IsReadOnly)
     End Sub
+
+    <Fact>
+    Public Sub ButtonStyleIsSavedRestoredAndLoaded()
+        aktUserlevel = eUserLevel.advanced
+        Dim stile = Path.Combine(data.Folder, "Styles")
+        Directory.CreateDirectory(Path.Combine(stile, "Gross"))
+        SaveObjecttoFile(New clsDALRETROTouchButtonStyle With {.ButtonStyle = "Gross", .Darstellung = eTouchButtonDarstellung.grafiktasten, .TextFormat = New clsFormatText With {.Fontsize = 30}}, Path.Combine(stile, "Gross", "clsQUAREZO.sty"), "Projekt", ".xml", "")
+        geraet.Init() ' the device lists the style folders when it opens
+        TestData.AnswerDialog(Of clsfrmDALRETROBaseTouchbuttonStyleEditor)(
+            Sub(f)
+                Dim stil = Teil(Of ctlTouchbuttonStyleEdit)(f, "CtlTouchbuttonStyle")
+                Teil(Of Button)(f, "cmdSaveButtonStyle").PerformClick()
+                Teil(Of ComboBox)(f, "cboButtonStyle").SelectedItem = "Gross"
+                stil.SelectedObject.TextFormat.Fontsize = 99
+                Teil(Of Button)(f, "cmdRestoreButtonStyle").PerformClick()
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(geraet, "Buttondarstellung")
+        Speichern()
+        Dim gelesen = GeraetGelesen().Buttondarstellung
+        Assert.Equal({"Gross", "30"}, {gelesen.ButtonStyle, gelesen.TextFormat.Fontsize.ToString})
+        Dim gesichert = CType(LoadObjectfromFile(Path.Combine(stile, "Standard", "clsQUAREZO.sty"), "TE_QUAREZO"), clsDALRETROTouchButtonStyle)
+        Assert.Equal({"Standard", "12"}, {gesichert.ButtonStyle, gesichert.TextFormat.Fontsize.ToString})
+    End Sub
 End Class
