@@ -359,4 +359,21 @@ Public Class EditorTests
         Dim gesichert = CType(LoadObjectfromFile(Path.Combine(stile, "Standard", "clsQUAREZO.sty"), "TE_QUAREZO"), clsDALRETROTouchButtonStyle)
         Assert.Equal({"Standard", "12"}, {gesichert.ButtonStyle, gesichert.TextFormat.Fontsize.ToString})
     End Sub
+
+    <Fact>
+    Public Sub StatusAreaIsEditedInTheStatusDisplayEditor()
+        Dim anzeige = Neu(New clsDALRETROStatusanzeige)
+        anzeige.Bereiche.Add(New clsLCNStatusbereich With {.Anzeigeart = eSTAAnzeigeart.Zeit}) ' the area a template brings
+        TestData.AnswerDialog(Of clsfrmDALRETROStatusanzeigeEditor)(
+            Sub(f)
+                Setzen(Teil(Of PropertyGrid)(f, "ctlStatusbereich"), "Zeitformat", clsLCNBaseStatusbereich.eZeitformat.Datum_lang)
+                ' OK checks the display: no device offers its source (date and time), which the log
+                ' shows as a warning; "ignorieren" takes the change
+                TestData.AnswerDialog(Of clsfrmLog)(Sub(l) Teil(Of Button)(l, "cmdCancel").PerformClick())
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(anzeige, "Bereiche")
+        Speichern()
+        Assert.Equal(clsLCNBaseStatusbereich.eZeitformat.Datum_lang, Gelesen(Of clsDALRETROStatusanzeige)().Bereiche.Cast(Of clsLCNBaseStatusbereich).Single.Zeitformat)
+    End Sub
 End Class

@@ -85,7 +85,8 @@ Public Class clsDALRETROBaseStatusanzeige
 			Vorschau = New Bitmap(GraphikRectangle.Width, GraphikRectangle.Height)
 			zeichenMgr = Graphics.FromImage(Vorschau)
 			Dim Zeichnung As String = GlobalKonstsVars.KonfigLokal.Anwendungsverzeichnis & "\notfound.bmp"
-			Dim Bitmap1 As New System.Drawing.Bitmap(Zeichnung)
+			' Read through File, which follows the backslash path on Mono too.
+			Dim Bitmap1 As New System.Drawing.Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(Zeichnung)))
 			' DrawRectangle covers Width+1 by Height+1 pixels, hence the -1. A 40x20 preview
 			' gets a frame from 0,0 to 39,19.
 			zeichenMgr.DrawRectangle(New Pen(Color.Red, 1), 0, 0, (GraphikRectangle.Width - 1), (GraphikRectangle.Height - 1))
@@ -160,7 +161,9 @@ Public Class clsDALRETROBaseStatusanzeige
 		Get
 			' Reading this property has side effects. Every range gets this indicator as
 			' Parent and the source's display types, and ends in status issaved whatever it
-			' was before. myAnzeigeQuelle must not be Nothing here.
+			' was before. Without a source yet (the file is read, the source follows the areas)
+			' the list is returned as it is.
+			If myAnzeigeQuelle Is Nothing Then Return myBereiche
 			myBereiche.AnzeigeartList = myAnzeigeQuelle.AnzeigeArtList
 			For Each akt As clsLCNBaseStatusbereich In myBereiche
 				akt.Parent = Me
