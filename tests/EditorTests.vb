@@ -376,4 +376,34 @@ Public Class EditorTests
         Speichern()
         Assert.Equal(clsLCNBaseStatusbereich.eZeitformat.Datum_lang, Gelesen(Of clsDALRETROStatusanzeige)().Bereiche.Cast(Of clsLCNBaseStatusbereich).Single.Zeitformat)
     End Sub
+
+    ' The page designer opens an object's own editor on a double click.
+    <Fact>
+    Public Sub ObjectIsEditedInItsEditorFromThePageDesigner()
+        Neu(New clsDALRETROShape With {.ShapeTyp = clsDALRETROBaseShape.eShapeTypen.FilledRectangle})
+        Speichern()
+        Dim designer As Form = Nothing, alt = KonstsVars.AddForm2Main
+        KonstsVars.AddForm2Main = Sub(f, modus)
+                                      designer = f
+                                      f.ClientSize = New Size(320, 240)
+                                      f.Show()
+                                  End Sub
+        geraet.Seiteladen("Start")
+        Try
+            TestData.AnswerDialog(Of clsfrmDefaultEditor)(
+                Sub(f)
+                    Setzen(Teil(Of PropertyGrid)(f, "ctlObjectEdit"), "ShapeTyp", clsDALRETROBaseShape.eShapeTypen.Ellipse)
+                    Teil(Of Button)(f, "cmdOK").PerformClick()
+                End Sub)
+            Dim zeichnung = designer.Controls.OfType(Of WELRONEX.MetaDraw.MetaDraw).Single
+            For Each ereignis In {"MouseDown", "MouseUp", "MouseDoubleClick"}
+                GetType(Control).GetMethod("On" & ereignis, BF).Invoke(zeichnung, {New MouseEventArgs(MouseButtons.Left, 1, 40, 20, 0)})
+            Next
+            zeichnung.ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Speichern").PerformClick()
+        Finally
+            designer.Dispose()
+            KonstsVars.AddForm2Main = alt
+        End Try
+        Assert.Equal(clsDALRETROBaseShape.eShapeTypen.Ellipse, Gelesen(Of clsDALRETROShape)().ShapeTyp)
+    End Sub
 End Class
