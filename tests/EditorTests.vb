@@ -335,4 +335,75 @@ Public Class EditorTests
         frmEigenschaften.ctlEigenschaften.SelectedObject = Nothing
         Assert.False(Eintrag(frmEigenschaften.ctlEigenschaften, system, "DPI_X").PropertyDescriptor.IsReadOnly)
     End Sub
+
+    <Fact>
+    Public Sub ButtonStyleIsSavedRestoredAndLoaded()
+        aktUserlevel = eUserLevel.advanced
+        Dim stile = Path.Combine(data.Folder, "Styles")
+        Directory.CreateDirectory(Path.Combine(stile, "Gross"))
+        SaveObjecttoFile(New clsDALRETROTouchButtonStyle With {.ButtonStyle = "Gross", .Darstellung = eTouchButtonDarstellung.grafiktasten, .TextFormat = New clsFormatText With {.Fontsize = 30}}, Path.Combine(stile, "Gross", "clsQUAREZO.sty"), "Projekt", ".xml", "")
+        geraet.Init() ' the device lists the style folders when it opens
+        TestData.AnswerDialog(Of clsfrmDALRETROBaseTouchbuttonStyleEditor)(
+            Sub(f)
+                Dim stil = Teil(Of ctlTouchbuttonStyleEdit)(f, "CtlTouchbuttonStyle")
+                Teil(Of Button)(f, "cmdSaveButtonStyle").PerformClick()
+                Teil(Of ComboBox)(f, "cboButtonStyle").SelectedItem = "Gross"
+                stil.SelectedObject.TextFormat.Fontsize = 99
+                Teil(Of Button)(f, "cmdRestoreButtonStyle").PerformClick()
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(geraet, "Buttondarstellung")
+        Speichern()
+        Dim gelesen = GeraetGelesen().Buttondarstellung
+        Assert.Equal({"Gross", "30"}, {gelesen.ButtonStyle, gelesen.TextFormat.Fontsize.ToString})
+        Dim gesichert = CType(LoadObjectfromFile(Path.Combine(stile, "Standard", "clsQUAREZO.sty"), "TE_QUAREZO"), clsDALRETROTouchButtonStyle)
+        Assert.Equal({"Standard", "12"}, {gesichert.ButtonStyle, gesichert.TextFormat.Fontsize.ToString})
+    End Sub
+
+    <Fact>
+    Public Sub StatusAreaIsEditedInTheStatusDisplayEditor()
+        Dim anzeige = Neu(New clsDALRETROStatusanzeige)
+        anzeige.Bereiche.Add(New clsLCNStatusbereich With {.Anzeigeart = eSTAAnzeigeart.Zeit}) ' the area a template brings
+        TestData.AnswerDialog(Of clsfrmDALRETROStatusanzeigeEditor)(
+            Sub(f)
+                Setzen(Teil(Of PropertyGrid)(f, "ctlStatusbereich"), "Zeitformat", clsLCNBaseStatusbereich.eZeitformat.Datum_lang)
+                ' OK checks the display: no device offers its source (date and time), which the log
+                ' shows as a warning; "ignorieren" takes the change
+                TestData.AnswerDialog(Of clsfrmLog)(Sub(l) Teil(Of Button)(l, "cmdCancel").PerformClick())
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(anzeige, "Bereiche")
+        Speichern()
+        Assert.Equal(clsLCNBaseStatusbereich.eZeitformat.Datum_lang, Gelesen(Of clsDALRETROStatusanzeige)().Bereiche.Cast(Of clsLCNBaseStatusbereich).Single.Zeitformat)
+    End Sub
+
+    ' The page designer opens an object's own editor on a double click.
+    <Fact>
+    Public Sub ObjectIsEditedInItsEditorFromThePageDesigner()
+        Neu(New clsDALRETROShape With {.ShapeTyp = clsDALRETROBaseShape.eShapeTypen.FilledRectangle})
+        Speichern()
+        Dim designer As Form = Nothing, alt = KonstsVars.AddForm2Main
+        KonstsVars.AddForm2Main = Sub(f, modus)
+                                      designer = f
+                                      f.ClientSize = New Size(320, 240)
+                                      f.Show()
+                                  End Sub
+        geraet.Seiteladen("Start")
+        Try
+            TestData.AnswerDialog(Of clsfrmDefaultEditor)(
+                Sub(f)
+                    Setzen(Teil(Of PropertyGrid)(f, "ctlObjectEdit"), "ShapeTyp", clsDALRETROBaseShape.eShapeTypen.Ellipse)
+                    Teil(Of Button)(f, "cmdOK").PerformClick()
+                End Sub)
+            Dim zeichnung = designer.Controls.OfType(Of WELRONEX.MetaDraw.MetaDraw).Single
+            For Each ereignis In {"MouseDown", "MouseUp", "MouseDoubleClick"}
+                GetType(Control).GetMethod("On" & ereignis, BF).Invoke(zeichnung, {New MouseEventArgs(MouseButtons.Left, 1, 40, 20, 0)})
+            Next
+            zeichnung.ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Speichern").PerformClick()
+        Finally
+            designer.Dispose()
+            KonstsVars.AddForm2Main = alt
+        End Try
+        Assert.Equal(clsDALRETROBaseShape.eShapeTypen.Ellipse, Gelesen(Of clsDALRETROShape)().ShapeTyp)
+    End Sub
 End Class
