@@ -54,6 +54,24 @@ Public Class MainWindowTests
         Assert.Equal(New Rectangle(40, 30, 700, 500), New clsKonfigLokal(Cfg).FensterPos)
     End Sub
 
+    ' With a device open its pages and tool windows are docked: they are detached and the program ends.
+    <Fact>
+    Public Sub ExitWithAnOpenDeviceEnds()
+        Hauptfenster()
+        Dim geraet = CType(Divers.LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), TE_QUAREZO.clsQUAREZO)
+        Directory.CreateDirectory(Path.Combine(KonfigLokal.ProjektBasisPfad, "Haus"))
+        geraet.CreateNew("Panel", Path.Combine(KonfigLokal.ProjektBasisPfad, "Haus"))
+        frmMain.InitDelegaten(geraet)
+        geraet.Load()
+        frmMain.Location = New Point(40, 30)
+        Dim fenster = frmMain.ctlDockPanel.Contents.Select(Function(c) c.DockHandler.Form).ToList
+        Menue("mnuFileEnd").PerformClick()
+        ' The detached windows outlive the window here (the program ends with it).
+        fenster.ForEach(Sub(f) f.Dispose())
+        Assert.True(frmMain.IsDisposed)
+        Assert.Equal(New Point(40, 30), New clsKonfigLokal(Cfg).FensterPos.Location)
+    End Sub
+
     <Fact>
     Public Sub AnsichtAdminAndAdvancedBringTheirWindowsToFront()
         aktUserlevel = eUserLevel.admin
@@ -224,6 +242,7 @@ Public Class MainWindowTests
         If frmMain IsNot Nothing AndAlso Not frmMain.IsDisposed Then frmMain.Close()
         frmMain?.Dispose()
         frmMain = Nothing
+        aktGeraet = Nothing
         frmAdmin?.Dispose()
         frmAdmin = Nothing
         frmAdvanced?.Dispose()

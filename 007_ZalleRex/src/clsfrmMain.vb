@@ -567,6 +567,9 @@ Public Class clsfrmMain
   Private Sub clsfrmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
     ' Documents are detached before the dock windows, and the configuration is saved last.
+    ' Detaching makes another document active; its handler would dock QuickInfo again after its own
+    ' detach, and RemoveDockForms would then take it from its pane forever.
+    RemoveHandler ctlDockPanel.ActiveDocumentChanged, AddressOf ctlDockPanel_ActiveDocumentChanged
     RemoveDocumentForms() ' jedes Unterprogramm versuchen zu schliessen
     RemoveDockForms() ' jedes Unterprogramm versuchen zu schliessen
 
