@@ -219,6 +219,28 @@ Public Class MainWindowTests
         End Try
     End Sub
 
+    ' Mono's browser has no print preview: "drucken" shows its error and the log window stays usable.
+    <Fact>
+    Public Sub LogPrintErrorGoesToTheErrorDialog()
+        Info = New clsInfo
+        Dim log As New clsLog(data.Folder & "\Projekte\P\D\Log.txt", "D")
+        log.Show()
+        Dim fenster = Application.OpenForms.OfType(Of clsfrmLog).Single
+        Try
+            Dim fehler As String = Nothing
+            TestData.AnswerDialog(Of ExceptionHandling.frmExceptionInfo)(Sub(f)
+                                                                             fehler = f.Controls.OfType(Of Label).Select(Function(l) l.Text).FirstOrDefault(Function(t) t.Contains("not implemented"))
+                                                                             f.Close()
+                                                                         End Sub)
+            Dim drucken = fenster.Controls.Find("cmdPrint", True)(0)
+            CType(drucken, Button).PerformClick()
+            Assert.NotNull(fehler)
+            Assert.True(drucken.Enabled)
+        Finally
+            fenster.Dispose()
+        End Try
+    End Sub
+
     ' A message the catalogue marks user-selectable offers "show again"; unticked, it is not shown again.
     ' Each message goes to the program log.
     <Fact>

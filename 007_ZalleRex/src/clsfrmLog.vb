@@ -47,7 +47,12 @@ Public Class clsfrmLog
 
     Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click
         Me.cmdPrint.Enabled = False
-        Me.ctlWebBrowser.ShowPrintPreviewDialog()
+        ' Mono's WebBrowser has no print preview: its NotImplementedException goes to the error dialog.
+        Try
+            Me.ctlWebBrowser.ShowPrintPreviewDialog()
+        Catch ex As Exception
+            Info.ShowFehler(ex)
+        End Try
         Me.cmdPrint.Enabled = True
     End Sub
 
