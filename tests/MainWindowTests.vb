@@ -54,6 +54,24 @@ Public Class MainWindowTests
         Assert.Equal(New Rectangle(40, 30, 700, 500), New clsKonfigLokal(Cfg).FensterPos)
     End Sub
 
+    ' With a device open its pages and tool windows are docked: they are detached and the program ends.
+    <Fact>
+    Public Sub ExitWithAnOpenDeviceEnds()
+        Hauptfenster()
+        Dim geraet = CType(Divers.LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), TE_QUAREZO.clsQUAREZO)
+        Directory.CreateDirectory(Path.Combine(KonfigLokal.ProjektBasisPfad, "Haus"))
+        geraet.CreateNew("Panel", Path.Combine(KonfigLokal.ProjektBasisPfad, "Haus"))
+        frmMain.InitDelegaten(geraet)
+        geraet.Load()
+        frmMain.Location = New Point(40, 30)
+        Dim fenster = frmMain.ctlDockPanel.Contents.Select(Function(c) c.DockHandler.Form).ToList
+        Menue("mnuFileEnd").PerformClick()
+        ' The detached windows outlive the window here (the program ends with it).
+        fenster.ForEach(Sub(f) f.Dispose())
+        Assert.True(frmMain.IsDisposed)
+        Assert.Equal(New Point(40, 30), New clsKonfigLokal(Cfg).FensterPos.Location)
+    End Sub
+
     <Fact>
     Public Sub AnsichtAdminAndAdvancedBringTheirWindowsToFront()
         aktUserlevel = eUserLevel.admin
@@ -201,6 +219,28 @@ Public Class MainWindowTests
         End Try
     End Sub
 
+    ' Mono's browser has no print preview: "drucken" shows its error and the log window stays usable.
+    <Fact>
+    Public Sub LogPrintErrorGoesToTheErrorDialog()
+        Info = New clsInfo
+        Dim log As New clsLog(data.Folder & "\Projekte\P\D\Log.txt", "D")
+        log.Show()
+        Dim fenster = Application.OpenForms.OfType(Of clsfrmLog).Single
+        Try
+            Dim fehler As String = Nothing
+            TestData.AnswerDialog(Of ExceptionHandling.frmExceptionInfo)(Sub(f)
+                                                                             fehler = f.Controls.OfType(Of Label).Select(Function(l) l.Text).FirstOrDefault(Function(t) t.Contains("not implemented"))
+                                                                             f.Close()
+                                                                         End Sub)
+            Dim drucken = fenster.Controls.Find("cmdPrint", True)(0)
+            CType(drucken, Button).PerformClick()
+            Assert.NotNull(fehler)
+            Assert.True(drucken.Enabled)
+        Finally
+            fenster.Dispose()
+        End Try
+    End Sub
+
     ' A message the catalogue marks user-selectable offers "show again"; unticked, it is not shown again.
     ' Each message goes to the program log.
     <Fact>
@@ -224,6 +264,7 @@ Public Class MainWindowTests
         If frmMain IsNot Nothing AndAlso Not frmMain.IsDisposed Then frmMain.Close()
         frmMain?.Dispose()
         frmMain = Nothing
+        aktGeraet = Nothing
         frmAdmin?.Dispose()
         frmAdmin = Nothing
         frmAdvanced?.Dispose()
