@@ -335,4 +335,78 @@ Public Class EditorTests
         frmEigenschaften.ctlEigenschaften.SelectedObject = Nothing
         Assert.False(Eintrag(frmEigenschaften.ctlEigenschaften, system, "DPI_X").PropertyDescriptor.IsReadOnly)
     End Sub
+
+    ' A peripheral's command given to a new button in the command list editor (its kind and command
+    ' picked from the editor's lists), its settings edited in the command's grid; the command read back.
+    Private Function Peripheriebefehl(Of T As clsKommando)(peripherie As clsDevice, einstellen As Action(Of PropertyGrid)) As T
+        geraet.Devices.Add(peripherie)
+        Dim taste = Neu(New clsDALRETROSteuerbutton)
+        TestData.AnswerDialog(Of clsfrmBefehlslisteneditor)(
+            Sub(f)
+                Teil(Of Button)(f, "cmdadd").PerformClick()
+                Dim arten = Teil(Of ComboBox)(f, "cboBefehlsartList")
+                arten.SelectedItem = arten.Items.Cast(Of Object).First(Function(a) a.GetType Is peripherie.Befehlsart.GetType)
+                Dim kommandos = Teil(Of ComboBox)(f, "cboKommandoList")
+                kommandos.SelectedItem = kommandos.Items.Cast(Of Object).First(Function(k) TypeOf k Is T)
+                einstellen(Teil(Of PropertyGrid)(f, "ctlKommando"))
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(taste, "BefehleKurz")
+        Speichern()
+        Return CType(Gelesen(Of clsDALRETROSteuerbutton)().BefehleKurz.Cast(Of clsSteuerbefehl).Single.Kommando, T)
+    End Function
+
+    <Fact>
+    Public Sub SmsTextIsWrittenInTheTextEditor()
+        Dim sms = Peripheriebefehl(Of clsGTMsendSMS)(New clsDeviceSMSMC35,
+            Sub(grid)
+                Setzen(grid, "SMSNr", "0123456")
+                TestData.AnswerDialog(Of clsfrmTextEditor)(
+                    Sub(f)
+                        Teil(Of TextBox)(f, "txtEditText").Text = "Alarm im Flur"
+                        Teil(Of Button)(f, "cmdOK").PerformClick()
+                    End Sub)
+                Bearbeiten(Nothing, "SMSText", grid:=grid)
+            End Sub)
+        Assert.Equal("Alarm im Flur", sms.SMSText)
+    End Sub
+
+    <Fact>
+    Public Sub ThresholdsAreCheckedInTheFlagEditor()
+        Dim schwellwerte = Peripheriebefehl(Of clsLCNSchwellwerte)(New clsDeviceLCNKonverter,
+            Sub(grid) Bearbeiten(Nothing, "Schwellen", Sub(c) CType(c, CheckedListBox).SetItemChecked(2, True), grid))
+        Assert.Equal(clsLCNSchwellwerte.eSchwellen.S1 Or clsLCNSchwellwerte.eSchwellen.S3, schwellwerte.Schwellen)
+    End Sub
+
+    <Fact>
+    Public Sub BaudrateIsPickedFromTheDropDown()
+        aktUserlevel = eUserLevel.advanced ' the port settings of a coupler are locked below
+        Dim lcn As New clsDeviceLCNKonverter
+        geraet.Devices.Add(lcn)
+        Bearbeiten(lcn, "ComSettings.Baudrate", Sub(c) CType(c, ListBox).SelectedItem = "57600")
+        frmEigenschaften.ctlEigenschaften.SelectedObject = geraet
+        Speichern()
+        Assert.Equal("57600", GeraetGelesen().Devices.OfType(Of clsDeviceLCNKonverter).Single.ComSettings.Baudrate)
+    End Sub
+
+    <Fact>
+    Public Sub SoundIsChosenFromTheMediaObjects()
+        Dim media = Path.Combine(KonfigLokal.VorlagenBasisPfad, "Media")
+        File.WriteAllBytes(Path.Combine(media, "Gong.wav"), {})
+        Dim feld = Neu(New clsDALRETROBaseMediacontrol With {.Medientyp = clsDALRETROBaseMediacontrol.eMediacontroltyp.Audio})
+        TestData.AnswerDialog(Of clsfrmObjekte)(
+            Sub(f)
+                Dim baum = Teil(Of TreeView)(f, "ctlListeObjekte")
+                Dim knoten = baum.Nodes.Cast(Of TreeNode).Single(Function(k) k.Text = "Gong")
+                Dim mitte = New Point(knoten.Bounds.X + 2, knoten.Bounds.Y + knoten.Bounds.Height \ 2)
+                For Each m In {"OnMouseDown", "OnMouseUp"}
+                    GetType(Control).GetMethod(m, BF).Invoke(baum, {New MouseEventArgs(MouseButtons.Left, 1, mitte.X, mitte.Y, 0)})
+                Next
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(feld, "Mediendatei")
+        Speichern()
+        Assert.Equal("Gong.wav", Gelesen(Of clsDALRETROBaseMediacontrol)().Mediendatei)
+        Assert.True(File.Exists(Path.Combine(geraet.Basispfad, "Dateien", "Gong.wav")))
+    End Sub
 End Class

@@ -184,6 +184,9 @@ Public Class ctlSteuerbefehlEdit
             ' Nix tun
             Exit Sub
         End If
+        ' Mono's combo box clears its selection when the object's command (a clone) is not in the
+        ' new list; Windows keeps the first entry the new data source selected.
+        If cboKommandoList.SelectedItem Is Nothing Then Exit Sub
         ctlKommando.SelectedObject = cboKommandoList.SelectedItem.clone
         myselectedObject.Kommando = ctlKommando.SelectedObject
     End Sub
