@@ -409,4 +409,16 @@ Public Class EditorTests
         Assert.Equal("Gong.wav", Gelesen(Of clsDALRETROBaseMediacontrol)().Mediendatei)
         Assert.True(File.Exists(Path.Combine(geraet.Basispfad, "Dateien", "Gong.wav")))
     End Sub
+
+    ' A text property with the grid's own list (its converter's standard values), dropped down for
+    ' the selected entry: the page's backlight target, from the targets the page offers.
+    <Fact>
+    Public Sub BacklightTargetIsPickedFromTheListTheGridOffers()
+        Dim ziel = Eintrag(frmEigenschaften.ctlEigenschaften, seite, "Zielseite")
+        frmEigenschaften.ctlEigenschaften.SelectedGridItem = ziel
+        Dim angebot = CType(ziel.GetType.GetProperty("AcceptedValues", BF).GetValue(ziel), ICollection).Cast(Of String).ToArray
+        Setzen(frmEigenschaften.ctlEigenschaften, "Zielseite", angebot(0))
+        Speichern()
+        Assert.Equal("<Startseite>", SeiteGelesen().Zielseite)
+    End Sub
 End Class

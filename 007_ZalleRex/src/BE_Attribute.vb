@@ -195,8 +195,10 @@ Public Module BE_Attribute
             Get
                 Dim myPropertyInstance As Object
                 Try
-                    ' This resolves the instance the same way allowtransparent does.
-                    myPropertyInstance = instance(0)
+                    ' Several selected objects come as an array, which gives its first element. A
+                    ' page or container is indexable itself (its default property nextObjektSize)
+                    ' and stays as it is.
+                    myPropertyInstance = If(TypeOf instance Is Array, instance(0), instance)
                 Catch exc As System.MissingMemberException
                     myPropertyInstance = instance
                 End Try
