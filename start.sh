@@ -9,11 +9,11 @@ mkdir -p stubs/Terminal/bin && cc -shared -fPIC -o stubs/Terminal/bin/ptymodem.s
 export LD_PRELOAD=$PWD/stubs/Terminal/bin/ptymodem.so
 out=006_Mitse/src/bin/Debug/net48
 exe=$out/Mitse.exe
-# First start: the shipped catalogues and templates go into the data folder of the default
+# First start: the shipped catalogues, templates, fonts and button styles go into the data folder of the default
 # storage setting (the user's Personal folder \ product name), as an installer would put them.
 data="$HOME/Mitse"
 mkdir -p "$data"
-for dir in System Vorlagen Fonts; do
+for dir in System Vorlagen Fonts Styles; do
   [ -d "$out/$dir" ] && mkdir -p "$data/$dir" && cp -rn "$out/$dir/." "$data/$dir/"
 done
 if [ -n "${DISPLAY:-}" ]; then exec mono "$exe" "$@"; else exec xvfb-run -a mono "$exe" "$@"; fi

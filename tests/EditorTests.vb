@@ -19,12 +19,6 @@ Public Class EditorTests
     Private ReadOnly seite As clsSeite
 
     Public Sub New()
-        ' the shipped button style Standard, which a new button names, in the data folder as installed
-        Dim standard = Path.Combine(data.Folder, "Styles", "Standard")
-        Directory.CreateDirectory(standard)
-        For Each f In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(GetType(EditorTests).Assembly.Location), "Styles", "Standard"))
-            File.Copy(f, Path.Combine(standard, Path.GetFileName(f)))
-        Next
         geraet = CType(Divers.LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
         Directory.CreateDirectory(Path.Combine(data.Folder, "Haus"))
         geraet.CreateNew("Flur", Path.Combine(data.Folder, "Haus"))

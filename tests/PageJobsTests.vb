@@ -30,8 +30,7 @@ Public Class PageJobsTests
         frmMain.InitDelegaten(geraet)
     End Sub
 
-    ' The main window is disposed without closing it: its closing (J3) loops in RemoveDockForms
-    ' once a page designer is docked.
+    ' The main window is disposed without closing it (closing, J3, has a test of its own).
     Public Sub Dispose() Implements IDisposable.Dispose
         frmMain.Dispose()
         frmMain = Nothing

@@ -37,7 +37,7 @@ Public Class ProjectTests
     Public Sub CancelledNameDialogMakesNothing()
         TestData.AnswerDialog(Of clsfrmneuesObjekt)(Sub(dlg) dlg.cmdAbbrechen.PerformClick())
         Assert.False(New clsProjekt().CreateNew("", data.Folder))
-        Assert.Empty(Directory.GetDirectories(data.Folder).Select(Function(d) Path.GetFileName(d)).Except({"System", "Vorlagen", "Fonts"}))
+        Assert.Empty(Directory.GetDirectories(data.Folder).Select(Function(d) Path.GetFileName(d)).Except({"System", "Vorlagen", "Fonts", "Styles"}))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

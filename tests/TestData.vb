@@ -10,7 +10,7 @@ Public Class TestData
 
     Public Sub New()
         Dim shipped = Path.GetDirectoryName(GetType(TestData).Assembly.Location)
-        For Each teil In {"System", "Vorlagen", "Fonts"}
+        For Each teil In {"System", "Vorlagen", "Fonts", "Styles"}
             For Each f In Directory.GetFiles(Path.Combine(shipped, teil), "*", SearchOption.AllDirectories)
                 Dim target = Path.Combine(Folder, f.Substring(shipped.Length + 1))
                 Directory.CreateDirectory(Path.GetDirectoryName(target))
