@@ -2,7 +2,6 @@ Imports System.Drawing
 Imports Mono.Data.Sqlite
 Imports ZalleRex
 Imports TE_QUAREZO
-Imports LizenzDialog
 Imports WELRONEX.MetaDraw
 
 ' J24, Datei→Importieren…: what clsfrmMain.MnuImportTE2Projekt_Click does once its folder dialog has
@@ -16,14 +15,8 @@ Public Class ImportTests
     Private ReadOnly alt As String = Path.Combine(data.Folder, "Alt", "Demo")
 
     Public Sub New()
-        Directory.CreateDirectory(KonfigLokal.ProjektBasisPfad)
-        Info = New clsInfo
-        Lizenz = New frmLizenzDialog("MITSE_V3", Path.Combine(data.Folder, "MITSE4.lic"))
-        Lizenz.checkRegistration(frmLizenzDialog.DialogMode.showNever)
-        frmAllgemein = New clsfrmAllgemein
-        frmEigenschaften = New clsfrmEigenschaften
-        frmMain = New clsfrmMain
-        frmMain.Show()
+        data.Unlizenziert()
+        TestData.Hauptfenster()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

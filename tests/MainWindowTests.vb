@@ -1,6 +1,5 @@
 Imports System.Drawing
 Imports Mono.Data.Sqlite
-Imports LizenzDialog
 Imports ZalleRex
 
 ' The main window's menus (jobs J3-J5, J34, J41-J43, J45-J48): the main window is built behind the
@@ -11,15 +10,8 @@ Public Class MainWindowTests
     Private ReadOnly data As New TestData
 
     Private Sub Hauptfenster()
-        Directory.CreateDirectory(KonfigLokal.ProjektBasisPfad)
-        Info = New clsInfo
-        Lizenz = New frmLizenzDialog("MITSE_V3", Path.Combine(data.Folder, "MITSE4.lic"))
-        Lizenz.checkRegistration(frmLizenzDialog.DialogMode.showNever)
-        frmAllgemein = New clsfrmAllgemein
-        frmMain = New clsfrmMain
-        frmEigenschaften = New clsfrmEigenschaften
-        frmMain.Show()
-        Application.DoEvents()
+        data.Unlizenziert()
+        TestData.Hauptfenster()
     End Sub
 
     Private Function Menue(tag As String, Optional items As Menu.MenuItemCollection = Nothing) As MenuItem

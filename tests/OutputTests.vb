@@ -46,11 +46,7 @@ Public Class OutputTests
     ' The overview as the program starts it, its device list filled as choosing the device's project fills it, the device chosen.
     Private Function Uebersicht(geraet As clsQUAREZO) As clsfrmAllgemein
         Directory.CreateDirectory(KonfigLokal.ProjektBasisPfad)
-        frmAllgemein = New clsfrmAllgemein
-        frmMain = New clsfrmMain
-        frmEigenschaften = New clsfrmEigenschaften
-        frmMain.Show()
-        Application.DoEvents()
+        TestData.Hauptfenster()
         frmAllgemein.FillGeraeteListe(Path.Combine(data.Folder, "Haus"))
         frmAllgemein.ctlGeraeteListe.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = geraet.Bezeichnung).Selected = True
         Application.DoEvents()

@@ -15,15 +15,8 @@ Public Class PageJobsTests
     Private ReadOnly geraet As clsQUAREZO
 
     Public Sub New()
-        Directory.CreateDirectory(KonfigLokal.ProjektBasisPfad)
-        Info = New clsInfo
-        Lizenz = New LizenzDialog.frmLizenzDialog("MITSE_V3", Path.Combine(data.Folder, "MITSE4.lic"))
-        Lizenz.checkRegistration(LizenzDialog.frmLizenzDialog.DialogMode.showNever)
-        frmAllgemein = New clsfrmAllgemein
-        frmMain = New clsfrmMain
-        frmEigenschaften = New clsfrmEigenschaften
-        frmMain.Show()
-        Application.DoEvents()
+        data.Unlizenziert()
+        TestData.Hauptfenster()
         geraet = CType(Divers.LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
         Directory.CreateDirectory(Path.Combine(KonfigLokal.ProjektBasisPfad, "Haus"))
         geraet.CreateNew("Panel", Path.Combine(KonfigLokal.ProjektBasisPfad, "Haus"))

@@ -1,7 +1,6 @@
 Imports System.Reflection
 Imports ZalleRex
 Imports TE_QUAREZO
-Imports LizenzDialog
 
 ' Projects and devices in the overview document clsfrmAllgemein (jobs J7-J16): the main window comes up
 ' unlicensed on a temp data folder, and the tests click its buttons and lists as the user does, answering
@@ -12,10 +11,7 @@ Public Class ProjectDeviceTests
     Private ReadOnly data As New TestData
 
     Public Sub New()
-        Info = New clsInfo
-        Lizenz = New frmLizenzDialog("MITSE_V3", Path.Combine(data.Folder, "MITSE4.lic"))
-        Lizenz.checkRegistration(frmLizenzDialog.DialogMode.showNever)
-        Directory.CreateDirectory(KonfigLokal.ProjektBasisPfad)
+        data.Unlizenziert()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -44,14 +40,6 @@ Public Class ProjectDeviceTests
         Assert.True(New clsProjekt().CreateNew(name, KonfigLokal.ProjektBasisPfad))
         Return Path.Combine(KonfigLokal.ProjektBasisPfad, name)
     End Function
-
-    Private Sub Starten()
-        frmAllgemein = New clsfrmAllgemein
-        frmMain = New clsfrmMain
-        frmEigenschaften = New clsfrmEigenschaften
-        frmMain.Show()
-        Application.DoEvents()
-    End Sub
 
     Private ReadOnly Property Uebersicht As clsfrmAllgemein
         Get
@@ -104,14 +92,14 @@ Public Class ProjectDeviceTests
     Public Sub ProjectListShowsTheFoldersThatHoldAProject()
         Projekt("Haus")
         Directory.CreateDirectory(Path.Combine(KonfigLokal.ProjektBasisPfad, "Ablage"))
-        Starten()
+        TestData.Hauptfenster()
         Assert.Equal({"Haus"}, Zeilen(Uebersicht.ctlProjektliste))
     End Sub
 
     <Fact>
     Public Sub OpenedProjectListsItsDevices()
         Geraet(Projekt("Haus"), "Flur")
-        Starten()
+        TestData.Hauptfenster()
         Waehlen(Uebersicht.ctlProjektliste, "Haus")
         Assert.Equal("Haus", aktProjekt.Bezeichnung)
         Assert.Equal({"Flur"}, Zeilen(Uebersicht.ctlGeraeteListe))
@@ -126,7 +114,7 @@ Public Class ProjectDeviceTests
             con.Open()
             Call New Mono.Data.Sqlite.SqliteCommand("INSERT INTO TEXTE (ID, en) VALUES ('Projektdatei', 'Project')", con).ExecuteNonQuery()
         End Using
-        Starten()
+        TestData.Hauptfenster()
         Info.ShowInfoMessages = False
         TestData.AnswerDialog(Of clsfrmneuesObjekt)(Sub(dlg)
                                                        dlg.txtBezeichnung.Text = "Villa"
@@ -144,7 +132,7 @@ Public Class ProjectDeviceTests
         Dim kopie = Path.Combine(KonfigLokal.ProjektBasisPfad, "Kopie")
         Directory.CreateDirectory(kopie)
         File.Copy(Path.Combine(haus, "Projekt.pjt"), Path.Combine(kopie, "Projekt.pjt"))
-        Starten()
+        TestData.Hauptfenster()
         Waehlen(Uebersicht.ctlProjektliste, "Kopie")
         Uebersicht.cmdDeleteProjekt.PerformClick()
         Assert.False(Directory.Exists(kopie))
@@ -155,7 +143,7 @@ Public Class ProjectDeviceTests
     <Fact>
     Public Sub SelectedDeviceShowsItsOptions()
         Geraet(Projekt("Haus"), "Flur")
-        Starten()
+        TestData.Hauptfenster()
         Waehlen(Uebersicht.ctlProjektliste, "Haus")
         Waehlen(Uebersicht.ctlGeraeteListe, "Flur")
         Dim flur = Assert.IsType(Of clsQUAREZO)(frmEigenschaften.ctlEigenschaften.SelectedObject)
@@ -168,7 +156,7 @@ Public Class ProjectDeviceTests
     <Fact>
     Public Sub OpenedDeviceShowsItsPagesAndTheStartPageInTheDesigner()
         Geraet(Projekt("Haus"), "Flur")
-        Starten()
+        TestData.Hauptfenster()
         Waehlen(Uebersicht.ctlProjektliste, "Haus")
         Waehlen(Uebersicht.ctlGeraeteListe, "Flur")
         Uebersicht.cmdOpenGeraet.PerformClick()
@@ -189,7 +177,7 @@ Public Class ProjectDeviceTests
     <Fact>
     Public Sub NewDeviceFromTheChosenTypeJoinsTheList()
         Dim haus = Projekt("Haus")
-        Starten()
+        TestData.Hauptfenster()
         Waehlen(Uebersicht.ctlProjektliste, "Haus")
         NeuesGeraet("Flur")
         Assert.Equal({"Flur"}, Zeilen(Uebersicht.ctlGeraeteListe))
@@ -201,7 +189,7 @@ Public Class ProjectDeviceTests
         Dim haus = Projekt("Haus")
         Geraet(haus, "Flur")
         Geraet(haus, "Bad")
-        Starten()
+        TestData.Hauptfenster()
         Waehlen(Uebersicht.ctlProjektliste, "Haus")
         Waehlen(Uebersicht.ctlGeraeteListe, "Bad")
         Uebersicht.cmdDeleteGeraet.PerformClick()
@@ -213,7 +201,7 @@ Public Class ProjectDeviceTests
     Public Sub OpenDeviceIsNotDeleted()
         Dim haus = Projekt("Haus")
         Geraet(haus, "Flur")
-        Starten()
+        TestData.Hauptfenster()
         Waehlen(Uebersicht.ctlProjektliste, "Haus")
         Waehlen(Uebersicht.ctlGeraeteListe, "Flur")
         Uebersicht.cmdOpenGeraet.PerformClick()
@@ -231,7 +219,7 @@ Public Class ProjectDeviceTests
     Public Sub ColumnClickTurnsTheOrder()
         Projekt("Neubau")
         Projekt("Altbau")
-        Starten()
+        TestData.Hauptfenster()
         Assert.Equal({"Altbau", "Neubau"}, Zeilen(Uebersicht.ctlProjektliste))
         Klick(Uebersicht.ctlProjektliste, "ColumnClick", New ColumnClickEventArgs(0))
         Assert.Equal({"Neubau", "Altbau"}, Zeilen(Uebersicht.ctlProjektliste))
@@ -247,7 +235,7 @@ Public Class ProjectDeviceTests
         Dim alt = OEMURL
         OEMURL = skript
         Try
-            Starten()
+            TestData.Hauptfenster()
             Klick(Uebersicht.lblOEMURL, "LinkClicked", New LinkLabelLinkClickedEventArgs(Uebersicht.lblOEMURL.Links(0)))
             For i = 1 To 50
                 If File.Exists(marke) Then Exit For

@@ -40,6 +40,23 @@ Public Class TestData
         AddHandler Application.Idle, handler
     End Sub
 
+    ' The program behind its licence check, unlicensed (the dialog is not shown), with its projects folder.
+    Public Sub Unlizenziert()
+        Info = New clsInfo
+        Lizenz = New LizenzDialog.frmLizenzDialog("MITSE_V3", Path.Combine(Folder, "MITSE4.lic"))
+        Lizenz.checkRegistration(LizenzDialog.frmLizenzDialog.DialogMode.showNever)
+        Directory.CreateDirectory(KonfigLokal.ProjektBasisPfad)
+    End Sub
+
+    ' The main window with its overview and properties documents, made in the order of Sub main and shown.
+    Public Shared Sub Hauptfenster()
+        frmAllgemein = New clsfrmAllgemein
+        frmMain = New clsfrmMain
+        frmEigenschaften = New clsfrmEigenschaften
+        frmMain.Show()
+        Application.DoEvents()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         KonfigLokal = Nothing
         Localizers.Clear()
