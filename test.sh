@@ -4,6 +4,9 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Mitse.slnx -c Debug -nologo -v q
 export MONO_IOMAP=all
+# As on the German Windows the program is written for: German culture (Mono carries its own culture data)
+# and the forms' font "Microsoft Sans Serif" mapped to a metric-close one (fonts.conf).
+export LANG=de_DE.UTF-8 FONTCONFIG_FILE=$PWD/fonts.conf
 # Lets Mono open the terminal stand-in's pseudo-terminal as a serial port (stubs/Terminal).
 mkdir -p stubs/Terminal/bin && cc -shared -fPIC -o stubs/Terminal/bin/ptymodem.so stubs/Terminal/ptymodem.c -ldl
 export LD_PRELOAD=$PWD/stubs/Terminal/bin/ptymodem.so

@@ -3,6 +3,7 @@ Imports System.Reflection
 Imports ZalleRex
 Imports TE_QUAREZO
 Imports MD = WELRONEX.MetaDraw
+Imports Tests.TestData
 
 ' Pages in the running main window (jobs J25, J27, J29-J31; objects drawn into the page's MetaDraw):
 ' the main window behind the licence check (unlicensed), a QUAREZO device made from the shipped
@@ -42,10 +43,6 @@ Public Class PageJobsTests
         Return AlleControls(f).OfType(Of MD.MetaDraw).Single
     End Function
 
-    Private Shared Function AlleControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AlleControls(x)))
-    End Function
-
     ' An object template in the device type's template folder, as the templates window offers it.
     Private Function Vorlage(obj As clsGrafikObjekt, bounds As Rectangle) As String
         obj.Begrenzung = New clsObjektBegrenzung(geraet.Hardware.Display) With {.Bounds = bounds}
@@ -68,25 +65,6 @@ Public Class PageJobsTests
     Private Shared Function AlleKnoten(knoten As TreeNodeCollection) As IEnumerable(Of TreeNode)
         Return knoten.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(AlleKnoten(n.Nodes)))
     End Function
-
-    ' Acts on the next visible form with this caption from the message loop (modal dialogs).
-    Private Shared Sub Antworten(titel As String, antwort As Action(Of Form))
-        Dim handler As EventHandler = Nothing
-        handler = Sub(s, e)
-                      Dim dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = titel)
-                      If dlg IsNot Nothing Then
-                          RemoveHandler Application.Idle, handler
-                          antwort(dlg)
-                      End If
-                  End Sub
-        AddHandler Application.Idle, handler
-    End Sub
-
-    ' The file dialog: the file name typed in, then "Open".
-    Private Shared Sub DateiWaehlen(dlg As Form, datei As String)
-        AlleControls(dlg).OfType(Of ComboBox).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType Is GetType(ComboBox)).Text = datei
-        AlleControls(dlg).OfType(Of Button).Single(Function(b) b.Text = "Open").PerformClick()
-    End Sub
 
     <Fact>
     Public Sub ButtonLandsInThePagesDrawingWithItsBounds()

@@ -184,6 +184,48 @@ Public Class ProjectDeviceTests
         Assert.True(File.Exists(Path.Combine(haus, "Flur", "Seiten", "Start.pgx")))
     End Sub
 
+    ' The name proposed by the name dialog, "Projekt_" and the date as the German culture writes it, is one folder.
+    <Fact>
+    Public Sub NewProjectUnderItsProposedNameIsListed()
+        TestData.Hauptfenster()
+        Dim vorschlag As String = Nothing
+        TestData.AnswerDialog(Of clsfrmneuesObjekt)(Sub(dlg)
+                                                       vorschlag = dlg.txtBezeichnung.Text
+                                                       dlg.cmdOK.PerformClick()
+                                                   End Sub)
+        Uebersicht.cmdneuesProjekt.PerformClick()
+        Assert.StartsWith("Projekt_", vorschlag)
+        Assert.Equal({vorschlag}, Zeilen(Uebersicht.ctlProjektliste))
+    End Sub
+
+    ' Datei→Gerät importieren: the backup chosen in the file dialog and the name confirmed, the device is
+    ' unzipped into the open project, listed, and named by its folder.
+    <Fact>
+    Public Sub ImportedDeviceIsListedAndNamedByItsFolder()
+        Geraet(Projekt("Alt"), "Bad")
+        Dim teb = Path.Combine(data.Folder, "Bad.teb")
+        CType(Divers.LoadObjectfromFile(Path.Combine(KonfigLokal.ProjektBasisPfad, "Alt", "Bad", "clsQUAREZO.mod"), ""), clsGeraet).Backup(teb, True)
+        Projekt("Haus")
+        TestData.Hauptfenster()
+        Waehlen(Uebersicht.ctlProjektliste, "Haus")
+        TestData.Antworten("Import ", Sub(dlg)
+                                          ' then the name, proposed in an input box, is confirmed
+                                          Dim handler As EventHandler = Nothing
+                                          handler = Sub(s, e)
+                                                        Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso TestData.AlleControls(f).OfType(Of TextBox).Any(Function(t) t.Text = "Bad"))
+                                                        If box IsNot Nothing Then
+                                                            RemoveHandler Application.Idle, handler
+                                                            CType(box.AcceptButton, Button).PerformClick()
+                                                        End If
+                                                    End Sub
+                                          AddHandler Application.Idle, handler
+                                          TestData.DateiWaehlen(dlg, teb)
+                                      End Sub)
+        Uebersicht.ImportGeraet()
+        Assert.Equal({"Bad"}, Zeilen(Uebersicht.ctlGeraeteListe))
+        Assert.Equal("Bad", CType(Divers.LoadObjectfromFile(CStr(Uebersicht.ctlGeraeteListe.Items(0).Tag), ""), clsGeraet).Bezeichnung)
+    End Sub
+
     <Fact>
     Public Sub DeletedDeviceLeavesTheList()
         Dim haus = Projekt("Haus")

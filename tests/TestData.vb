@@ -57,6 +57,29 @@ Public Class TestData
         Application.DoEvents()
     End Sub
 
+    Public Shared Function AlleControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AlleControls(x)))
+    End Function
+
+    ' Acts on the next visible form with this caption from the message loop (modal dialogs).
+    Public Shared Sub Antworten(titel As String, antwort As Action(Of Form))
+        Dim handler As EventHandler = Nothing
+        handler = Sub(s, e)
+                      Dim dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = titel)
+                      If dlg IsNot Nothing Then
+                          RemoveHandler Application.Idle, handler
+                          antwort(dlg)
+                      End If
+                  End Sub
+        AddHandler Application.Idle, handler
+    End Sub
+
+    ' The file dialog: the file name typed in, then "Open".
+    Public Shared Sub DateiWaehlen(dlg As Form, datei As String)
+        AlleControls(dlg).OfType(Of ComboBox).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType Is GetType(ComboBox)).Text = datei
+        AlleControls(dlg).OfType(Of Button).Single(Function(b) b.Text = "Open").PerformClick()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         KonfigLokal = Nothing
         Localizers.Clear()

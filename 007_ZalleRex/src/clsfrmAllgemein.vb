@@ -104,7 +104,7 @@ Public Class clsfrmAllgemein
                 ' current project; an existing folder is reused.
                 Geraetename = IO.Path.GetFileNameWithoutExtension(Dateiname)
                 If Info.ask("M_1124", Geraetename) = MsgBoxResult.Ok Then
-                    Zielpfad = IO.Path.Combine(aktProjekt.Basispfad, Geraetename)
+                    Zielpfad = aktProjekt.Basispfad & "\" & Geraetename
                     If Not IO.Directory.Exists(Zielpfad) Then IO.Directory.CreateDirectory(Zielpfad)
                     Me.Cursor = Cursors.WaitCursor
                     Divers.ExtractZip(Dateiname, Zielpfad)
