@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Reflection
 Imports Mono.Data.Sqlite
 Imports ZalleRex
 
@@ -80,8 +81,24 @@ Public Class MainWindowTests
         Next
     End Sub
 
-    ' Under Mono the dock panel tells of a new active document when its layout changes (a window
-    ' added or closed), not when a tab is clicked.
+    ' A press on the document strip (the theme's tab strip) at the window's tab or at the X, and the
+    ' release there or, held, at the X.
+    Private Shared Sub Klicken(fenster As WeifenLuo.WinFormsUI.Docking.DockContent, Optional vonX As Boolean = False, Optional bisX As Boolean = False)
+        Dim strip = fenster.Pane.Controls.OfType(Of WeifenLuo.WinFormsUI.Docking.DockPaneStripBase).Single
+        Dim y = strip.Height \ 2
+        Dim hitTest = GetType(WeifenLuo.WinFormsUI.Docking.DockPaneStripBase).GetMethod("HitTest", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(Point)}, Nothing)
+        Dim tab = Enumerable.Range(0, strip.Width).First(Function(i) CInt(hitTest.Invoke(strip, {New Point(i, y)})) = fenster.Pane.DisplayingContents.IndexOf(fenster)) + 2
+        Dim x = If(vonX, strip.Width - y, tab)
+        Cursor.Position = strip.PointToScreen(New Point(x, y))
+        For Each ereignis In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(ereignis, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(strip, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+            If bisX Then x = strip.Width - y
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ' Quick info is shown for an active page and hidden for any other document, as a window is added
+    ' or closed and as a tab is clicked. Closing the page with the strip's X hides it too.
     <Fact>
     Public Sub QuickInfoFollowsTheActivePage()
         Hauptfenster()
@@ -95,9 +112,19 @@ Public Class MainWindowTests
         frmMain.AddForm2Main(frmAdmin, eAddFormMode.asDocumentWindow)
         Application.DoEvents()
         Assert.True(frmQuickInfo.IsHidden)
-        frmMain.AddForm2Main(New TE_QUAREZO.clsfrmSeite(KonfigLokal.VorlagenBasisPfad & "\clsQUAREZO\Start.pgx", geraet), eAddFormMode.NewForm)
+        Dim seite As New TE_QUAREZO.clsfrmSeite(KonfigLokal.VorlagenBasisPfad & "\clsQUAREZO\Start.pgx", geraet)
+        frmMain.AddForm2Main(seite, eAddFormMode.NewForm)
         Application.DoEvents()
         Assert.False(frmQuickInfo.IsHidden)
+        Klicken(frmAllgemein)
+        Assert.True(frmQuickInfo.IsHidden)
+        Klicken(seite)
+        Assert.False(frmQuickInfo.IsHidden)
+        Klicken(seite, bisX:=True)
+        Assert.False(seite.IsDisposed)
+        Klicken(seite, vonX:=True, bisX:=True)
+        Assert.True(seite.IsDisposed)
+        Assert.True(frmQuickInfo.IsHidden)
     End Sub
 
     ' The panel keeps the stylesheet's path: "Reload Stylesheet" reads the file again.

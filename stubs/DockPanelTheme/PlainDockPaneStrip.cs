@@ -101,16 +101,25 @@ namespace DockPanelTheme
             return IsDocument && PlainTheme.ButtonRect(this, 0).Contains(p);
         }
 
+        // The close button acts only when pressed and released on it, not on a press held from a tab.
+        private bool closePressed;
+
         protected override void OnMouseDown(MouseEventArgs e)
         {
-            if (!OnCloseButton(e.Location)) base.OnMouseDown(e);
+            closePressed = OnCloseButton(e.Location);
+            if (closePressed) return;
+            // Mono has no focus hook: the panel takes a clicked tab as its active document only when
+            // its focus tracking resumes, which raises ActiveDocumentChanged.
+            DockPane.DockPanel.SuspendLayout(true);
+            base.OnMouseDown(e);
+            DockPane.DockPanel.ResumeLayout(true, true);
         }
 
         protected override void OnMouseUp(MouseEventArgs e)
         {
-            if (e.Button == MouseButtons.Left && OnCloseButton(e.Location))
+            if (e.Button == MouseButtons.Left && closePressed && OnCloseButton(e.Location))
             {
-                if (ActiveIndex >= 0 && DockPane.ActiveContent.DockHandler.CloseButton) TryCloseTab(ActiveIndex);
+                if (ActiveIndex >= 0 && DockPane.ActiveContent.DockHandler.CloseButton) DockPane.CloseActiveContent();
             }
             else
                 base.OnMouseUp(e);
