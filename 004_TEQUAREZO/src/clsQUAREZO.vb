@@ -190,7 +190,8 @@ Partial Public Class clsQUAREZO
         ' frmQuickInfo must exist and be initialised before Layoutladen, which adds it to the
         ' container.
         frmQuickInfo.Init(KonfigLokal.HardwarePfad & "\" & myDocStylesheetname)
-        frmVorlagen = New clsfrmVorlagen
+        frmVorlagen = New clsfrmObjekte
+        frmVorlagen.SetObjektlistTyp(eObjektListTyp.Buttons)
 
         ShowStatusinfo(1, "Pfade prüfen.....")
 

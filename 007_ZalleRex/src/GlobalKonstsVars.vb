@@ -210,7 +210,7 @@ Public Module GlobalKonstsVars
     Public frmAllgemein As clsfrmAllgemein
     Public frmEigenschaften As clsfrmEigenschaften
     Public frmQuickInfo As clsfrmQuickInfo
-    Public frmVorlagen As clsfrmVorlagen
+    Public frmVorlagen As clsfrmObjekte
     Public frmAdmin As clsfrmAdmin
     Public frmAdvanced As WeifenLuo.WinFormsUI.Docking.DockContent
     Public aktUserlevel As eUserLevel = eUserLevel.user

@@ -231,7 +231,7 @@ Public Class clsfrmMain
         ' ProgLayoutladen adds it afterwards according to the user level.
         Case GetType(clsfrmAdmin).FullName
         Case GetType(clsfrmQuickInfo).FullName : DummyDockcontent = frmQuickInfo
-        Case GetType(clsfrmVorlagen).FullName : DummyDockcontent = frmVorlagen
+        Case GetType(clsfrmObjekte).FullName : DummyDockcontent = frmVorlagen
 
         Case Else
       End Select

@@ -167,6 +167,7 @@ Partial Class clsfrmObjekte
 		Me.Controls.Add(Me.Panel1)
 		Me.Controls.Add(Me.Splitter1)
 		Me.Controls.Add(Me.frObjekte)
+		Me.HideOnClose = true
 		Me.Name = "clsfrmObjekte"
 		Me.Text = "Vorlagen"
 		Me.frObjekte.ResumeLayout(false)
