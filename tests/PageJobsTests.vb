@@ -8,7 +8,8 @@ Imports Tests.TestData
 ' Pages in the running main window (jobs J25, J27, J29-J31; objects drawn into the page's MetaDraw):
 ' the main window behind the licence check (unlicensed), a QUAREZO device made from the shipped
 ' device-type template and opened as the program opens it (its layout docks the page list, the
-' start page opens in the page designer). Object templates are written by the tests.
+' start page opens in the page designer). Objects come from the shipped templates through the templates
+' window's tree, as the user double-clicks them.
 Public Class PageJobsTests
     Implements IDisposable
 
@@ -43,14 +44,18 @@ Public Class PageJobsTests
         Return AlleControls(f).OfType(Of MD.MetaDraw).Single
     End Function
 
-    ' An object template in the device type's template folder, as the templates window offers it.
-    Private Function Vorlage(obj As clsGrafikObjekt, bounds As Rectangle) As String
-        obj.Begrenzung = New clsObjektBegrenzung(geraet.Hardware.Display) With {.Bounds = bounds}
-        obj.Parent = Designer.mySeite
-        Dim datei = geraet.Vorlagenpfad & "\" & obj.GetType.Name & ".stb"
-        SaveObjecttoFile(obj, datei)
-        Return datei
+    ' The templates window's tree, its tab chosen in the main window.
+    Private Shared Function Vorlagenbaum() As TreeView
+        frmVorlagen.Activate()
+        Application.DoEvents()
+        Return AlleControls(frmVorlagen).OfType(Of TreeView).Single
     End Function
+
+    ' A double click as the user makes it: the node clicked, then the double click.
+    Private Shared Sub Doppelklicken(baum As TreeView, text As String)
+        Klicken(baum, text)
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(baum, {EventArgs.Empty})
+    End Sub
 
     ' A click as the user makes it: press and release over the node.
     Private Shared Sub Klicken(baum As TreeView, text As String)
@@ -69,12 +74,12 @@ Public Class PageJobsTests
     <Fact>
     Public Sub ButtonLandsInThePagesDrawingWithItsBounds()
         geraet.Load()
-        geraet.AddObject(Vorlage(New clsDALRETROSteuerbutton, New Rectangle(40, 60, 80, 40)))
+        Doppelklicken(Vorlagenbaum, "Steuerbutton")
         Dim knopf = Designer.mySeite.TEObjekte.Cast(Of clsGrafikObjekt).Single
         Dim seite = Zeichnung(Designer)
         seite.Current = CType(knopf.MDrawID, MD.ObjHandle)
         Assert.Equal(MD.ObjectTypes.Picture, seite.ObjType)
-        Assert.Equal(New Rectangle(40, 60, 80, 40), seite.ObjGetBounds())
+        Assert.Equal(New Rectangle(10, 10, 80, 40), seite.ObjGetBounds())
         Assert.Equal(seite.ObjGetBounds(), knopf.Begrenzung.Bounds)
     End Sub
 
@@ -92,13 +97,13 @@ Public Class PageJobsTests
             b.Save(Path.Combine(stil, "Button_up.PNG"), Imaging.ImageFormat.Png)
         End Using
         geraet.Load()
-        geraet.AddObject(Vorlage(New clsDALRETROSteuerbutton, New Rectangle(0, 0, 80, 40)))
+        Doppelklicken(Vorlagenbaum, "Steuerbutton")
         Designer.Save()
         geraet.Seiteladen("Start")
         Dim palette = Designer.mySeite.Palette.Cast(Of Color).Select(Function(c) c.ToArgb).ToList
         Using bild = CType(Zeichnung(Designer).Picture.Image, Bitmap)
-            For x = 0 To 79
-                For y = 0 To 39
+            For x = 10 To 89
+                For y = 10 To 49
                     Assert.Contains(bild.GetPixel(x, y).ToArgb, palette)
                 Next
             Next
@@ -106,29 +111,57 @@ Public Class PageJobsTests
     End Sub
 
     <Fact>
-    Public Sub EachKindOfObjectIsAddedToAPageAndReadBack()
+    Public Sub EachShippedTemplateIsAddedToThePageAndReadBack()
+        geraet.Load()
+        Dim baum = Vorlagenbaum()
+        Dim vorlagen = baum.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Buttons").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToList
+        For Each vorlage In vorlagen
+            Doppelklicken(baum, vorlage)
+        Next
+        Dim typen = Designer.mySeite.TEObjekte.Cast(Of Object).Select(Function(o) o.GetType).ToList
+        Assert.Equal({GetType(clsDALRETROBaseMediacontrol), GetType(clsDALRETRONavigationsbutton), GetType(clsDALRETRONavigationsLeiste),
+                      GetType(clsDALRETROShape), GetType(clsDALRETROSlider), GetType(clsDALRETROStatusAnzeige), GetType(clsDALRETROSteuerbutton),
+                      GetType(clsDALRETROText), GetType(clsDALRETROTimerbutton)}, typen.OrderBy(Function(t) t.Name))
+        Assert.Equal(typen.Count, Zeichnung(Designer).ObjCount(MD.ObjHandle.Container))
+        Designer.mySeite.TEObjekte.OfType(Of clsDALRETROText).Single.Format.Underline = eJaNein.Ja
+        Designer.Save()
+        Dim gelesen = geraet.LoadSeitefromFile("Start", New MD.MetaDraw)
+        Assert.Equal(typen, gelesen.TEObjekte.Cast(Of Object).Select(Function(o) o.GetType))
+        Assert.Equal(eJaNein.Ja, gelesen.TEObjekte.OfType(Of clsDALRETROText).Single.Format.Underline)
+    End Sub
+
+    <Fact>
+    Public Sub PictureAddedToTheLibraryIsListedPreviewedAndPutOnThePage()
         Dim bild = Path.Combine(data.Folder, "Sonne.png")
         Using b As New Bitmap(30, 20)
             b.Save(bild, Imaging.ImageFormat.Png)
         End Using
         geraet.Load()
-        Dim text As New clsDALRETROText
-        text.Format.Underline = eJaNein.Ja
-        Dim arten = {New clsDALRETROSteuerbutton, New clsDALRETRONavigationsLeiste, CType(New clsDALRETROBaseMediacontrol, clsGrafikObjekt), text}
-        For Each obj In arten
-            geraet.AddObject(Vorlage(obj, New Rectangle(0, 0, 80, 40)))
-        Next
-        ' A picture file from the library becomes an image at the picture's size.
-        geraet.AddObject(bild)
-        Dim typen = arten.Select(Function(o) o.GetType).Concat({GetType(clsDALRETROBild)})
-        Assert.Equal(typen, Designer.mySeite.TEObjekte.Cast(Of Object).Select(Function(o) o.GetType))
+        Dim baum = Vorlagenbaum()
+        AlleControls(frmVorlagen).OfType(Of ComboBox).Single.SelectedItem = eObjektListTyp.Bilder
+        Antworten("Objektdatei auswählen", Sub(d) DateiWaehlen(d, bild))
+        AlleControls(frmVorlagen).OfType(Of Button).Single(Function(b) b.Text = "neu...").PerformClick()
+        Doppelklicken(baum, "Sonne")
+        Dim vorschau = Zeichnung(frmVorlagen)
+        Assert.True(vorschau.Visible)
+        Assert.Equal(New Size(30, 20), New Size(vorschau.PicWidth, vorschau.PicHeight))
+        Dim neu = Designer.mySeite.TEObjekte.Cast(Of clsGrafikObjekt).Single
+        Assert.IsType(Of clsDALRETROBild)(neu)
         Dim seite = Zeichnung(Designer)
-        seite.Current = CType(Designer.mySeite.TEObjekte.Cast(Of clsGrafikObjekt).Last.MDrawID, MD.ObjHandle)
+        seite.Current = CType(neu.MDrawID, MD.ObjHandle)
         Assert.Equal(New Size(30, 20), seite.ObjGetBounds().Size)
-        Designer.Save()
-        Dim gelesen = geraet.LoadSeitefromFile("Start", New MD.MetaDraw)
-        Assert.Equal(typen, gelesen.TEObjekte.Cast(Of Object).Select(Function(o) o.GetType))
-        Assert.Equal(eJaNein.Ja, gelesen.TEObjekte.OfType(Of clsDALRETROText).Single.Format.Underline)
+    End Sub
+
+    <Fact>
+    Public Sub ClosedTemplatesWindowComesBackFromTheViewMenu()
+        geraet.Load()
+        ' the close button of its pane, on the active tab
+        Vorlagenbaum()
+        frmVorlagen.Pane.CloseActiveContent()
+        Assert.True(frmVorlagen.IsHidden)
+        frmMain.mnuAnsicht.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Vorlagen").PerformClick()
+        Assert.False(frmVorlagen.IsHidden)
+        Assert.Contains(frmVorlagen, frmMain.ctlDockPanel.Contents.Cast(Of Object))
     End Sub
 
     <Fact>
@@ -197,26 +230,5 @@ Public Class PageJobsTests
         Assert.True(sichtbar)
         Assert.Equal(gewaehlt, vorschau.Soundfile(False))
         Assert.True(File.Exists(geraet.Basispfad & "\Dateien\Gong.wav"))
-    End Sub
-
-    <Fact>
-    Public Sub PictureInTheLibraryIsPreviewed()
-        Using b As New Bitmap(16, 16), ico = Icon.FromHandle(b.GetHicon), s = File.Create(Path.Combine(KonfigLokal.VorlagenBasisPfad, "Icons", "Lampe.ico"))
-            ico.Save(s)
-        End Using
-        geraet.Load()
-        Dim vorschau As MD.MetaDraw = Nothing
-        Dim sichtbar As Boolean
-        Antworten("Vorlagen", Sub(dlg)
-                                  Klicken(AlleControls(dlg).OfType(Of TreeView).Single, "Lampe")
-                                  vorschau = Zeichnung(dlg)
-                                  sichtbar = vorschau.Visible
-                                  AlleControls(dlg).OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick()
-                              End Sub)
-        Using objekte As New clsfrmObjekte
-            Assert.EndsWith("Lampe.ico", objekte.SelectObjekt(eObjektListTyp.Icon))
-        End Using
-        Assert.True(sichtbar)
-        Assert.Equal(New Size(16, 16), New Size(vorschau.PicWidth, vorschau.PicHeight))
     End Sub
 End Class
