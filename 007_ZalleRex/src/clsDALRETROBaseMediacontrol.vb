@@ -438,7 +438,7 @@ Public Class clsDALRETROBaseMediacontrol
         Knoten.AppendChild(Neuknoten)
         'Medientyp
         Neuknoten = XMLDoc.CreateElement("Medientyp")
-        Dim mtc As clsTC_Enum = CType(TypeDescriptor.GetConverter(GetType(eSTAAnzeigeart)), clsTC_Enum)
+        Dim mtc As clsTC_Enum = CType(TypeDescriptor.GetConverter(GetType(eMediacontroltyp)), clsTC_Enum)
         AddAttribute2XMLNode(Neuknoten, "local", myLocalizer.localize(Bezeichnung & ".Medientyp", ""))
         Neuknoten.InnerText = mtc.ToLocalString(myMedientyp, False) & " / " & myMediendatei
         Knoten.AppendChild(Neuknoten)
