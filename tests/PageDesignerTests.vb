@@ -7,6 +7,7 @@ Imports TE_QUAREZO
 ' Pages and the page designer clsfrmSeite (jobs J26-J28, J30) on a QUAREZO device in a temp folder that
 ' a MITSE.cfg there names (free choice), with the catalogues the build ships. The device opens and makes
 ' pages itself; the test stands in for the main window only in showing the designer (AddForm2Main).
+' The quick info shows each selection through the device's stylesheet, as with the device opened.
 ' Mouse and context menu act on the designer's MetaDraw as the user does. The page's objects are
 ' rectangles, which draw without picture files.
 Public Class PageDesignerTests
@@ -28,6 +29,8 @@ Public Class PageDesignerTests
             File.Copy(katalog, Path.Combine(folder, "System", Path.GetFileName(katalog)))
         Next
         frmEigenschaften = New clsfrmEigenschaften
+        frmQuickInfo = New clsfrmQuickInfo
+        frmQuickInfo.Init(KonfigLokal.HardwarePfad & "\QUAREZO_MITSE_DOC.xsl")
         geraet = New clsQUAREZO
         geraet.Devices.Add(New clsDeviceSystem With {.Devicetyp = clsDevicelist.eDevicetype.system, .Display = New Size(320, 240)})
         geraet.Dateiname = folder & "\Projekt\Test\QUAREZO.mod"
@@ -48,6 +51,8 @@ Public Class PageDesignerTests
             f.Dispose()
         Next
         frmEigenschaften.Dispose()
+        frmQuickInfo.Dispose()
+        frmQuickInfo = Nothing
         aktGeraet = Nothing
         Info = Nothing
         Directory.Delete(folder, True)

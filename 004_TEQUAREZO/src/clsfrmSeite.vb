@@ -171,18 +171,25 @@ Public Class clsfrmSeite
         If MDraw.Current > MD.ObjHandle.Valid Then MDraw.ObjSelected = True
     End Sub
 
-    ''' <summary>Zeigt die Auswahl im Eigenschaftenfenster: ein Objekt, mehrere als Liste, sonst die Seite.</summary>
+    ''' <summary>Zeigt die Auswahl im Eigenschaftenfenster und in der Schnellinfo: ein Objekt, mehrere als Liste, sonst die Seite.</summary>
     Private Sub AuswahlAnzeigen()
         Dim auswahl As ArrayList = Me.Auswahl()
         Dim anzeige As Object = mySeite
+        Dim doc As New Xml.XmlDocument
+        Dim knoten As Xml.XmlNode = Nothing
         If auswahl.Count = 1 Then
             anzeige = auswahl(0)
         ElseIf auswahl.Count > 1 Then
             Dim liste As New clsTEObjektliste
             liste.AddRange(auswahl)
             anzeige = liste
+            knoten = doc.CreateElement(liste.ToString)
+            For Each obj As clsGrafikObjekt In auswahl
+                knoten.AppendChild(obj.toXMLDoc(doc, Nothing))
+            Next
         End If
         ShowObjektProps(anzeige, False)
+        If frmQuickInfo IsNot Nothing Then frmQuickInfo.ShowQuickInfoXML(If(knoten, CType(anzeige, clsTEObjekt).toXMLDoc(doc, Nothing)))
     End Sub
 
     ''' <summary>Das gewählte, in der Größe änderbare Objekt, dessen rechte untere Ecke bei p liegt.</summary>

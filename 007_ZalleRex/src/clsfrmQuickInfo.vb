@@ -35,10 +35,7 @@ Public Class clsfrmQuickInfo
 
             myXSLtransform.Transform(CType(XMLdoc, IXPathNavigable), Nothing, CType(strOutStream, TextWriter))
             With Me.ctlWebBrowser
-                If .Document Is Nothing Then .Navigate("about:blank")
-                .Document.OpenNew(True)
-
-                .Document.Write(strOutStream.ToString)
+                .DocumentText = strOutStream.ToString
                 ' The browser's own menu is switched off in Load, so this menu supplies the reload
                 ' entry.
                 .ContextMenu = Me.ctlContextmenue
