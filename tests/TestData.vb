@@ -74,8 +74,15 @@ Public Class TestData
         AddHandler Application.Idle, handler
     End Sub
 
-    ' The file dialog: the file name typed in, then "Open".
+    ' The file dialog: the file name typed in, then "Open". Mono's dialog makes thumbnails of the pictures it
+    ' lists on a thread that waits for the message loop; "Open" while that thread is at work deadlocks, so the
+    ' test first lets it finish, as a user's pause does.
     Public Shared Sub DateiWaehlen(dlg As Form, datei As String)
+        Dim bis = Now.AddSeconds(1)
+        Do While Now < bis
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
         AlleControls(dlg).OfType(Of ComboBox).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType Is GetType(ComboBox)).Text = datei
         AlleControls(dlg).OfType(Of Button).Single(Function(b) b.Text = "Open").PerformClick()
     End Sub
