@@ -119,16 +119,23 @@ Public Class EditorTests
         Assert.Equal(clsDALRETROBaseSeite.eTastenquittung.optisch, SeiteGelesen().Tastenquittung)
     End Sub
 
-    ' The macro editor opened from the device's UserMakros; each step acts on its dialog, then OK.
+    ' The macro editor opened from the device's UserMakros; each step acts on its dialog, then OK (a
+    ' step's fault cancels the dialog and is thrown once it is closed).
     Private Sub Makroeditor(ParamArray schritte() As Action(Of Form))
+        Dim fehler As Exception = Nothing
         TestData.AnswerDialog(Of clsfrmGALDEVIKMakroEditor)(
             Sub(f)
                 For Each schritt In schritte
-                    schritt(f)
+                    Try
+                        schritt(f)
+                    Catch ex As Exception
+                        fehler = ex
+                    End Try
                 Next
-                Teil(Of Button)(f, "cmdOK").PerformClick()
+                Teil(Of Button)(f, If(fehler Is Nothing, "cmdOK", "cmdAbbruch")).PerformClick()
             End Sub)
         Bearbeiten(geraet, "UserMakros")
+        If fehler IsNot Nothing Then Throw fehler
         Speichern()
     End Sub
 
@@ -156,11 +163,15 @@ Public Class EditorTests
         Assert.Equal({"Licht=L1an"}, Makros())
         Makroeditor(Makro("Licht", "L1aus"), Makro("Tuer", "T1"))
         Assert.Equal({"Licht=L1aus", "Tuer=T1"}, Makros())
+        ' each new macro is proposed a number of its own
+        Assert.Equal({5000, 5001}, GeraetGelesen().UserMakros.Cast(Of clsTerminalElement).Select(Function(m) m.TerminalID))
         Info = New clsInfo
+        ' "übernehmen" with no macro shown, after "löschen"
         Makroeditor(Sub(f)
                         Teil(Of ComboBox)(f, "cboMakroname").SelectedItem = "Licht"
                         Ja()
                         Teil(Of Button)(f, "cmdMakroLoeschen").PerformClick()
+                        Teil(Of Button)(f, "cmdzwischenspeichern").PerformClick()
                         Teil(Of ComboBox)(f, "cboMakroname").SelectedItem = "Tuer"
                     End Sub)
         Assert.Equal({"Tuer=T1"}, Makros())

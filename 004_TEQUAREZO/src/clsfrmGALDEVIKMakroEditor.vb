@@ -84,10 +84,11 @@ Public Class clsfrmGALDEVIKMakroEditor
     End Sub
 
     ''' <summary>
-    ''' Requires aktmakro to be set. The trimmed name and text are written straight into the
-    ''' element.
+    ''' Without aktmakro (after löschen) there is nothing to read. The trimmed name and text are
+    ''' written straight into the element.
     ''' </summary>
     Public Overrides Sub ReadProperties()
+        If aktmakro Is Nothing Then Exit Sub
         aktmakro.Data = txtMakrotext.Text.Trim
         aktmakro.Text = txtMakroname.Text.Trim
         aktmakro.TerminalID = ctlMakronummer.Value
@@ -205,8 +206,14 @@ Public Class clsfrmGALDEVIKMakroEditor
         aktmakro = New clsTerminalElement
         aktmakro.Data = ""
         aktmakro.Text = "<Makroname>"
-        ' Proposes a free number. The new element only joins the list when it is saved.
-        aktmakro.TerminalID = CType(Editvalue, clsTerminalElementList).nextTerminalID
+        ' Proposes a free number: nextTerminalID moves past the numbers in use. The new element only
+        ' joins the list when it is saved.
+        With CType(Editvalue, clsTerminalElementList)
+            Do While .Find(CStr(.nextTerminalID), clsTerminalElementList.eFindMode.TerminalID) IsNot Nothing
+                .nextTerminalID += 1
+            Loop
+            aktmakro.TerminalID = .nextTerminalID
+        End With
 
         ShowMakroproperties()
     End Sub
