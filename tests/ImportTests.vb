@@ -110,6 +110,13 @@ Public Class ImportTests
         Assert.IsType(Of clsDALRETROShape)(Assert.Single(geraet.LoadSeitefromFile("Licht", New MetaDraw).TEObjekte.Cast(Of Object)))
         Assert.Equal("Alles aus", Assert.Single(geraet.UserMakros.Cast(Of clsTerminalElement)).Text)
         Assert.Contains("Import von V3.1.2", geraet.Beschreibung)
+        ' opened as the overview opens it: its start page, with the texts, drawn in the page designer
+        aktGeraet = geraet
+        frmMain.InitDelegaten(geraet)
+        geraet.Load()
+        Dim designer = CType(geraet.aktUserform, clsfrmSeite)
+        Assert.Equal("Start", designer.Text)
+        Assert.Equal(3, TestData.AlleControls(designer).OfType(Of MetaDraw).Single.ObjCount(ObjHandle.Container))
     End Sub
 
     <Fact>

@@ -165,10 +165,11 @@ Partial Public Class clsFormatRasterText
     ''' one after another, each made of rows of (width + 7) \ 8 bytes, highest bit leftmost, as the
     ''' font routines in Divers write them. The file holds no size: a name such as "Font 16x24"
     ''' gives the width, otherwise a character is 8 pixels wide, and the height follows from the
-    ''' file length. The image holds the characters side by side, black on white.
+    ''' file length. The image holds the characters side by side, black on white. A font the device
+    ''' does not hold (an imported project's "FontN") is drawn with the device's first font.
     ''' </summary>
     Private Sub LoadRasterfontImagefromFNT()
-        Dim Datei As String = ""
+        Dim Datei As String = CType(RasterFontliste(0), clsTerminalElement).Data
         For Each Eintrag As clsTerminalElement In RasterFontliste
             If Eintrag.Text = myFontname Then Datei = Eintrag.Data
         Next

@@ -7,6 +7,8 @@
         <Width>320</Width>
         <Height>240</Height>
       </Display>
+      <DPI_X>96</DPI_X>
+      <DPI_Y>96</DPI_Y>
     </anyType>
   </Devices>
 </clsQUAREZO>
