@@ -119,6 +119,20 @@ Public Class EditorTests
         Assert.Equal(clsDALRETROBaseSeite.eTastenquittung.optisch, SeiteGelesen().Tastenquittung)
     End Sub
 
+    ' The device's Startseite offers its pages (not the page list's fixed targets); the one chosen is saved.
+    <Fact>
+    Public Sub StartseiteIsChosenFromTheDevicesPages()
+        Dim seiten = Path.Combine(geraet.Basispfad.Replace("\", "/"), "Seiten")
+        File.Copy(Path.Combine(seiten, "Start.pgx"), Path.Combine(seiten, "Licht.pgx"))
+        geraet.Fillseitenliste()
+        Dim kontext = CType(Eintrag(frmEigenschaften.ctlEigenschaften, geraet, "Startseite"), ComponentModel.ITypeDescriptorContext)
+        Assert.True(kontext.PropertyDescriptor.Converter.GetStandardValuesExclusive(kontext))
+        Assert.Equal({"Licht", "Start"}, kontext.PropertyDescriptor.Converter.GetStandardValues(kontext).Cast(Of String).OrderBy(Function(s) s))
+        Setzen(frmEigenschaften.ctlEigenschaften, "Startseite", "Licht")
+        Speichern()
+        Assert.Equal("Licht", GeraetGelesen().Startseite)
+    End Sub
+
     ' The macro editor opened from the device's UserMakros; each step acts on its dialog, then OK (a
     ' step's fault cancels the dialog and is thrown once it is closed).
     Private Sub Makroeditor(ParamArray schritte() As Action(Of Form))

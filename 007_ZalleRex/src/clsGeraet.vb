@@ -173,8 +173,15 @@ Public Class clsGeraet
     Overridable Property SeitenlisteBasis() As clsHierarchicalElementlist
     Get
       ' Parent is set on every access, so a list assigned or deserialized without a parent is
-      ' linked before use.
+      ' linked before use. It lists the device's pages: the page list without its built-in
+      ' targets in angle brackets.
       mySeitenlisteBasis.Parent = Me
+      mySeitenlisteBasis.Clear()
+      If mySeitenliste IsNot Nothing Then
+        For Each seite As clsTerminalElement In mySeitenliste
+          If Left(seite.Text, 1) <> "<" Then mySeitenlisteBasis.Add(seite.Text)
+        Next
+      End If
       Return mySeitenlisteBasis
     End Get
     Set(ByVal value As clsHierarchicalElementlist)
