@@ -23,8 +23,12 @@ Public Class ImportTests
         For Each f In Application.OpenForms.OfType(Of clsfrmLog).ToArray
             f.Dispose()
         Next
+        ' An opened device's windows are detached as the window closes and outlive it (its page list would
+        ' still read the device's folder).
+        Dim fenster = frmMain.ctlDockPanel.Contents.Select(Function(c) c.DockHandler.Form).ToList
         frmMain.Close()
         frmMain.Dispose()
+        fenster.ForEach(Sub(f) f.Dispose())
         frmMain = Nothing
         frmAllgemein = Nothing
         frmEigenschaften = Nothing
