@@ -23,8 +23,12 @@ Public Class ImportTests
         For Each f In Application.OpenForms.OfType(Of clsfrmLog).ToArray
             f.Dispose()
         Next
+        ' An opened device's windows are detached as the window closes and outlive it (its page list would
+        ' still read the device's folder).
+        Dim fenster = frmMain.ctlDockPanel.Contents.Select(Function(c) c.DockHandler.Form).ToList
         frmMain.Close()
         frmMain.Dispose()
+        fenster.ForEach(Sub(f) f.Dispose())
         frmMain = Nothing
         frmAllgemein = Nothing
         frmEigenschaften = Nothing
@@ -110,6 +114,13 @@ Public Class ImportTests
         Assert.IsType(Of clsDALRETROShape)(Assert.Single(geraet.LoadSeitefromFile("Licht", New MetaDraw).TEObjekte.Cast(Of Object)))
         Assert.Equal("Alles aus", Assert.Single(geraet.UserMakros.Cast(Of clsTerminalElement)).Text)
         Assert.Contains("Import von V3.1.2", geraet.Beschreibung)
+        ' opened as the overview opens it: its start page, with the texts, drawn in the page designer
+        aktGeraet = geraet
+        frmMain.InitDelegaten(geraet)
+        geraet.Load()
+        Dim designer = CType(geraet.aktUserform, clsfrmSeite)
+        Assert.Equal("Start", designer.Text)
+        Assert.Equal(3, TestData.AlleControls(designer).OfType(Of MetaDraw).Single.ObjCount(ObjHandle.Container))
     End Sub
 
     <Fact>
