@@ -18,6 +18,8 @@ Public Class clsDeviceSystem
   ''' </summary>
   Public Sub New()
     MyBase.New()
+    ' The terminal's three serial ports (user port 1, output 2, in/output 3), as its commands address them.
+    MaxSerialDevices = 3
     myBefehlsart = New clsBefehlsartIntern
     myKommandoliste.Add(New clsDALRETROSeitenwechsel)
     myKommandoliste.Add(New clsGALDEVIKMakro)

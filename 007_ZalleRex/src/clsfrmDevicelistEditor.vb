@@ -10,6 +10,7 @@ Public Class clsfrmDevicelistEditor
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        PropertyGridVerbs.Befehle.Anzeigen(ctlEigenschaften)
     End Sub
 
     Public Overrides Sub ShowProperties()
@@ -272,9 +273,12 @@ Public Class clsfrmDevicelistEditor
             ' This writes the port on DragObjekt itself. For a drag from the source column, that
             ' object is the AvailableDevices entry.
             DragObjekt.ComSettings.Port = newComport + 1
-            ' Only a clone is added, so the AvailableDevices entry can be dropped again. A device
-            ' that is already assigned is not re-added; only its port changes.
-            If CType(Editvalue, clsDevicelist).Contains(DragObjekt) = False Then CType(Editvalue, clsDevicelist).Add(DragObjekt.Clone)
+            ' Only a clone is added, so the AvailableDevices entry can be dropped again; the grid
+            ' below shows the clone. A device that is already assigned is not re-added; only its port changes.
+            If CType(Editvalue, clsDevicelist).Contains(DragObjekt) = False Then
+                DragObjekt = DragObjekt.Clone
+                CType(Editvalue, clsDevicelist).Add(DragObjekt)
+            End If
             ShowAvailableDevices()
             ShowAssignedDevices()
 
