@@ -1,10 +1,9 @@
-Imports System.ComponentModel.Design
 Imports TE_QUAREZO
 Imports ZalleRex
 
 ' The tools on the serial line (J36-J38): the IR and serial command libraries (clsfrmSerKommando,
-' opened by the devices' grid verbs) and the expert serial window (clsfrmAdvanced), driven through
-' their controls against the stand-in (stubs/Terminal/terminal.py on a pseudo-terminal; mono runs
+' opened by the devices' verbs in the device list editor) and the expert serial window (clsfrmAdvanced),
+' driven through their controls against the stand-in (stubs/Terminal/terminal.py on a pseudo-terminal; mono runs
 ' with stubs/Terminal/bin/ptymodem.so preloaded). Mono opens a port name as a path relative to the
 ' working folder, which the data location of free choice sets to the program folder: the stand-in
 ' links its port there.
@@ -93,6 +92,21 @@ Public Class SerialToolsTests
         dlg.cmdAddKommando.PerformClick()
     End Sub
 
+    ' Opens the device's verb as the user does: the device list editor on a list holding the device on Com1,
+    ' its slot clicked, the verb's link below the grid clicked (Mono's grid shows no verbs).
+    Private Shared Sub Verb(device As clsDeviceSerial, verbText As String)
+        Dim geraet = CType(LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
+        geraet.Devices.Add(device)
+        TestData.AnswerDialog(Of clsfrmDevicelistEditor)(
+            Sub(frm)
+                PeripheralTests.Feld(frm, "Dest1")
+                Dim link = TestData.AlleControls(frm.ctlEigenschaften).OfType(Of LinkLabel).Single(Function(l) l.Visible AndAlso l.Text = verbText)
+                GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+                frm.cmdAbbruch.PerformClick()
+            End Sub)
+        Call New clsfrmDevicelistEditor().Edit(geraet.Devices)
+    End Sub
+
     ' J36: "IR einlernen" on the IRTrans device; the box learns a code, which is saved to the IR
     ' library and sent back to the box, whose checksum test passes it.
     <Fact>
@@ -108,7 +122,7 @@ Public Class SerialToolsTests
                 dlg.cmdTestIRBefehl.PerformClick()
                 dlg.cmdOK.PerformClick()
             End Sub)
-        Call New clsDeviceIRTrans().Verbs.Cast(Of DesignerVerb).Single().Invoke()
+        Verb(New clsDeviceIRTrans, "IR einlernen")
         ' Frame length 14, checksum of 6, 0, FF, FF and the code, then those bytes.
         Assert.Equal(Chr(14) & Chr(&HA4) & Chr(6) & Chr(0) & Chr(255) & Chr(255) & Chr(&H1A) & Chr(&H2B) & Chr(&H3C) & Chr(&H4D) & Chr(&H5E) & Chr(&H6F) & Chr(&H7A) & Chr(&H8B),
                      ConvertFromDecimalview(gelernt))
@@ -132,7 +146,7 @@ Public Class SerialToolsTests
                 dlg.cmdTestIRBefehl.PerformClick()
                 dlg.cmdOK.PerformClick()
             End Sub)
-        Call New clsDeviceSerial().Verbs.Cast(Of DesignerVerb).Single().Invoke()
+        Verb(New clsDeviceSerial, "Kommandos")
         Dim liste = CType(LoadObjectfromFile(GetType(clsTEBaseObjektliste), Path.Combine(data.Folder, "SerCommand", "Kramer", "VS88.xml")), clsTEBaseObjektliste)
         Assert.Equal("<ESC>R", Assert.IsType(Of clsDALRETROSerKommando)(liste.Cast(Of Object).Single()).Kommandosequenz)
         Assert.True(StandInSah("command 'R'"))
