@@ -486,12 +486,7 @@ Public Class EditorTests
         Dim feld = Neu(New clsDALRETROBaseMediacontrol With {.Medientyp = clsDALRETROBaseMediacontrol.eMediacontroltyp.Audio})
         TestData.AnswerDialog(Of clsfrmObjekte)(
             Sub(f)
-                Dim baum = Teil(Of TreeView)(f, "ctlListeObjekte")
-                Dim knoten = baum.Nodes.Cast(Of TreeNode).Single(Function(k) k.Text = "Gong")
-                Dim mitte = New Point(knoten.Bounds.X + 2, knoten.Bounds.Y + knoten.Bounds.Height \ 2)
-                For Each m In {"OnMouseDown", "OnMouseUp"}
-                    GetType(Control).GetMethod(m, BF).Invoke(baum, {New MouseEventArgs(MouseButtons.Left, 1, mitte.X, mitte.Y, 0)})
-                Next
+                TestData.Klicken(Teil(Of TreeView)(f, "ctlListeObjekte"), "Gong")
                 Teil(Of Button)(f, "cmdOK").PerformClick()
             End Sub)
         Bearbeiten(feld, "Mediendatei")

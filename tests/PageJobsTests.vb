@@ -57,20 +57,6 @@ Public Class PageJobsTests
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(baum, {EventArgs.Empty})
     End Sub
 
-    ' A click as the user makes it: press and release over the node.
-    Private Shared Sub Klicken(baum As TreeView, text As String)
-        Dim knoten = AlleKnoten(baum.Nodes).Single(Function(n) n.Text = text)
-        Dim p = New Point(knoten.Bounds.X + 2, knoten.Bounds.Y + 2)
-        For Each ereignis In {"OnMouseDown", "OnMouseUp"}
-            GetType(Control).GetMethod(ereignis, BindingFlags.Instance Or BindingFlags.NonPublic) _
-                .Invoke(baum, {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
-        Next
-    End Sub
-
-    Private Shared Function AlleKnoten(knoten As TreeNodeCollection) As IEnumerable(Of TreeNode)
-        Return knoten.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(AlleKnoten(n.Nodes)))
-    End Function
-
     <Fact>
     Public Sub ButtonLandsInThePagesDrawingWithItsBounds()
         geraet.Load()

@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Reflection
 Imports ZalleRex
 
 ' A data folder for one test: a MITSE.cfg that points DatenBasisPfad at a temp folder (free choice),
@@ -59,6 +60,20 @@ Public Class TestData
 
     Public Shared Function AlleControls(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AlleControls(x)))
+    End Function
+
+    ' A click as the user makes it: press and release over the node.
+    Public Shared Sub Klicken(baum As TreeView, text As String)
+        Dim knoten = AlleKnoten(baum.Nodes).Single(Function(n) n.Text = text)
+        Dim p = New Point(knoten.Bounds.X + 2, knoten.Bounds.Y + 2)
+        For Each ereignis In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(ereignis, BindingFlags.Instance Or BindingFlags.NonPublic) _
+                .Invoke(baum, {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
+        Next
+    End Sub
+
+    Public Shared Function AlleKnoten(knoten As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return knoten.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(AlleKnoten(n.Nodes)))
     End Function
 
     ' Acts on the next visible form with this caption from the message loop (modal dialogs).
