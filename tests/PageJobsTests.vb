@@ -117,6 +117,19 @@ Public Class PageJobsTests
     End Sub
 
     <Fact>
+    Public Sub TemplateGoesToTheOpenPageAfterThePageListOpensItAgain()
+        geraet.Load()
+        Dim offen = Designer
+        Dim seiten = CType(frmMain.ctlDockPanel.Contents.Single(Function(c) TypeOf c Is clsfrmSeiten), clsfrmSeiten)
+        Doppelklicken(AlleControls(seiten).OfType(Of TreeView).Single, "Start")
+        Doppelklicken(Vorlagenbaum, "Steuerbutton")
+        Assert.Single(offen.mySeite.TEObjekte)
+        Assert.Equal(1, Zeichnung(offen).ObjCount(MD.ObjHandle.Container))
+        offen.Save()
+        Assert.Single(geraet.LoadSeitefromFile("Start", New MD.MetaDraw).TEObjekte)
+    End Sub
+
+    <Fact>
     Public Sub PictureAddedToTheLibraryIsListedPreviewedAndPutOnThePage()
         Dim bild = Path.Combine(data.Folder, "Sonne.png")
         Using b As New Bitmap(30, 20)

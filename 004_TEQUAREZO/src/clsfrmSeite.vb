@@ -68,6 +68,14 @@ Public Class clsfrmSeite
     ''' sonst das in der Datei gespeicherte Objekt (oder die Objektliste).
     ''' </summary>
     Public Sub AddObjectFromFile(ByVal Objektdatei As String)
+        ' Das Objekt geht an das Seitenfenster, das der Benutzer sieht: eine schon offene Seite wird
+        ' beim Laden nur aktiviert, und unter Mono meldet kein Enter den Wechsel der Reiter.
+        Dim gezeigt As clsfrmSeite = TryCast(frmEigenschaften.DockPanel?.ActiveDocument, clsfrmSeite)
+        If gezeigt IsNot Nothing AndAlso gezeigt IsNot Me Then
+            myGeraet.aktUserform = gezeigt
+            gezeigt.AddObjectFromFile(Objektdatei)
+            Exit Sub
+        End If
         Dim neu As Object
         Select Case IO.Path.GetExtension(Objektdatei).ToLower
             Case ".bmp", ".jpg", ".gif", ".png", ".wmf", ".ico"
