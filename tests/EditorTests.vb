@@ -415,8 +415,9 @@ Public Class EditorTests
                     Teil(Of Button)(f, "cmdOK").PerformClick()
                 End Sub)
             Dim zeichnung = designer.Controls.OfType(Of WELRONEX.MetaDraw.MetaDraw).Single
+            ' the shape is drawn at its bounds (Neu's box, which lands at the display's bottom)
             For Each ereignis In {"MouseDown", "MouseUp", "MouseDoubleClick"}
-                GetType(Control).GetMethod("On" & ereignis, BF).Invoke(zeichnung, {New MouseEventArgs(MouseButtons.Left, 1, 40, 20, 0)})
+                GetType(Control).GetMethod("On" & ereignis, BF).Invoke(zeichnung, {New MouseEventArgs(MouseButtons.Left, 1, 40, 220, 0)})
             Next
             zeichnung.ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Speichern").PerformClick()
         Finally

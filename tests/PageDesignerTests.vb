@@ -58,11 +58,11 @@ Public Class PageDesignerTests
         Directory.Delete(folder, True)
     End Sub
 
-    ' A page file holding one rectangle at 0,0,100,50 (where MetaDraw puts a new rectangle).
-    Private Sub SeiteSchreiben(datei As String)
+    ' A page file holding one shape (a rectangle unless given) at 0,0,100,50.
+    Private Sub SeiteSchreiben(datei As String, Optional form As clsDALRETROShape = Nothing)
         Dim seite As New clsSeite With {.XMLHintergrund = New clsColorlight(Color.White)}
         seite.Parent = geraet
-        seite.TEObjekte.Add(Rechteck())
+        seite.TEObjekte.Add(If(form, Rechteck()))
         SaveObjecttoFile(seite, datei)
     End Sub
 
@@ -180,6 +180,23 @@ Public Class PageDesignerTests
         Maus("MouseUp", 50, 25)
         Ziehen(New Point(100, 50), New Point(120, 70))
         Assert.Equal(New Rectangle(0, 0, 120, 70), rechteck.Begrenzung.Bounds)
+    End Sub
+
+    <Fact>
+    Public Sub MovedLineIsDrawnAtItsSavedPlaceAndOutputAtItsNewPoints()
+        Dim linie = Rechteck()
+        linie.ShapeTyp = clsDALRETROBaseShape.eShapeTypen.Line
+        SeiteSchreiben(geraet.Basispfad & "\Seiten\Wohnen.pgx", linie)
+        geraet.Seiteladen("Wohnen")
+        Ziehen(New Point(50, 25), New Point(80, 45))
+        Designer.Save()
+        geraet.Seiteladen("Wohnen")
+        linie = CType(Objekte(Designer.mySeite).Single, clsDALRETROShape)
+        Zeichnung.Current = CType(linie.MDrawID, WELRONEX.MetaDraw.ObjHandle)
+        Assert.Equal(New Rectangle(30, 20, 100, 50), Zeichnung.ObjGetBounds())
+        ' as the output makes it (the terminal counts Y from the display's bottom, 240)
+        geraet.GALDEVIKColorAttribute = New clsQUAREZO.clsGALDEVIKColorAttribute
+        Assert.EndsWith(Chr(27) & "GP30,220;" & Chr(27) & "GL130,170;", linie.toGALDEVIKMacro(0, geraet))
     End Sub
 
     <Fact>

@@ -280,10 +280,11 @@ Public Class clsfrmSeite
         If p <> ZiehStart Then
             For i As Integer = 0 To ZiehObjekte.Count - 1
                 Dim obj As clsGrafikObjekt = CType(ZiehObjekte(i), clsGrafikObjekt)
-                obj.Begrenzung.Bounds = Gezogen(ZiehBounds(i), p)
+                Markieren(obj)
+                ' Über den Setter: eine Linie liest dabei ihre Punkte aus dem gezogenen Element.
+                obj.Begrenzung = New clsObjektBegrenzung(obj.Begrenzung.Displaysize) With {.Bounds = Gezogen(ZiehBounds(i), p)}
                 obj.Status = eStatus.ischanged
                 obj.UpdateLook()
-                Markieren(obj)
             Next
             AuswahlAnzeigen()
         End If

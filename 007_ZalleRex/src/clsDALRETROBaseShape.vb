@@ -391,9 +391,9 @@ Public Class clsDALRETROBaseShape
     ''' <remarks></remarks>
     Public Overrides Sub CreateNewGraphics()
         With myMDraw
-            ' Adds a 100 by 50 element at the origin and records MetaDraw's current element as
+            ' Adds the element at the object's bounds and records MetaDraw's current element as
             ' this object's ID. myMDraw must be set, or this throws.
-            .AddObject(myShapeTyp, New Rectangle(0, 0, 100, 50))
+            .AddObject(myShapeTyp, myBegrenzung.Bounds)
             myMDrawID = .Current
         End With
     End Sub
