@@ -130,6 +130,30 @@ Public Class PageJobsTests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickedSoundEndsInNoErrorBox()
+        Dim media = Path.Combine(KonfigLokal.VorlagenBasisPfad, "Media")
+        Directory.CreateDirectory(media)
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(TestData).Assembly.Location), "Hinweis.wav"), Path.Combine(media, "Gong.wav"))
+        geraet.Load()
+        Dim baum = Vorlagenbaum()
+        AlleControls(frmVorlagen).OfType(Of ComboBox).Single.SelectedItem = eObjektListTyp.Multimedia
+        Dim fehler As String = Nothing
+        ' an error box would be closed from this timer's ticks (it stops with the test)
+        Using antwort As New Timer With {.Interval = 100}
+            AddHandler antwort.Tick, Sub()
+                                         For Each f In Application.OpenForms.OfType(Of ExceptionHandling.frmExceptionInfo).ToList
+                                             fehler = String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text))
+                                             f.Close()
+                                         Next
+                                     End Sub
+            antwort.Start()
+            Doppelklicken(baum, "Gong")
+        End Using
+        Assert.Null(fehler)
+        Assert.Empty(Designer.mySeite.TEObjekte)
+    End Sub
+
+    <Fact>
     Public Sub PictureAddedToTheLibraryIsListedPreviewedAndPutOnThePage()
         Dim bild = Path.Combine(data.Folder, "Sonne.png")
         Using b As New Bitmap(30, 20)

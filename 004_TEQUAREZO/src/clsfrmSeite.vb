@@ -65,7 +65,8 @@ Public Class clsfrmSeite
 #Region "Aufrufe von außen"
     ''' <summary>
     ''' Fügt das Objekt einer Vorlagendatei ein: Bilder als neues Bild, Seiten mit ihren Objekten,
-    ''' sonst das in der Datei gespeicherte Objekt (oder die Objektliste).
+    ''' sonst das in der Datei gespeicherte Objekt (oder die Objektliste). Klänge sind keine
+    ''' Seitenobjekte: sie nimmt ein Mediacontrol über seine Mediendatei auf.
     ''' </summary>
     Public Sub AddObjectFromFile(ByVal Objektdatei As String)
         ' Das Objekt geht an das Seitenfenster, das der Benutzer sieht: eine schon offene Seite wird
@@ -80,6 +81,8 @@ Public Class clsfrmSeite
         Select Case IO.Path.GetExtension(Objektdatei).ToLower
             Case ".bmp", ".jpg", ".gif", ".png", ".wmf", ".ico"
                 neu = New clsDALRETROBild(Objektdatei)
+            Case ".wav"
+                Exit Sub
             Case Else
                 neu = LoadObjectfromFile(Objektdatei, myGeraet.GetType.Namespace)
         End Select
