@@ -65,13 +65,24 @@ Public Class clsfrmSeite
 #Region "Aufrufe von außen"
     ''' <summary>
     ''' Fügt das Objekt einer Vorlagendatei ein: Bilder als neues Bild, Seiten mit ihren Objekten,
-    ''' sonst das in der Datei gespeicherte Objekt (oder die Objektliste).
+    ''' sonst das in der Datei gespeicherte Objekt (oder die Objektliste). Klänge sind keine
+    ''' Seitenobjekte: sie nimmt ein Mediacontrol über seine Mediendatei auf.
     ''' </summary>
     Public Sub AddObjectFromFile(ByVal Objektdatei As String)
+        ' Das Objekt geht an das Seitenfenster, das der Benutzer sieht: eine schon offene Seite wird
+        ' beim Laden nur aktiviert, und unter Mono meldet kein Enter den Wechsel der Reiter.
+        Dim gezeigt As clsfrmSeite = TryCast(frmEigenschaften.DockPanel?.ActiveDocument, clsfrmSeite)
+        If gezeigt IsNot Nothing AndAlso gezeigt IsNot Me Then
+            myGeraet.aktUserform = gezeigt
+            gezeigt.AddObjectFromFile(Objektdatei)
+            Exit Sub
+        End If
         Dim neu As Object
         Select Case IO.Path.GetExtension(Objektdatei).ToLower
             Case ".bmp", ".jpg", ".gif", ".png", ".wmf", ".ico"
                 neu = New clsDALRETROBild(Objektdatei)
+            Case ".wav"
+                Exit Sub
             Case Else
                 neu = LoadObjectfromFile(Objektdatei, myGeraet.GetType.Namespace)
         End Select
@@ -272,10 +283,11 @@ Public Class clsfrmSeite
         If p <> ZiehStart Then
             For i As Integer = 0 To ZiehObjekte.Count - 1
                 Dim obj As clsGrafikObjekt = CType(ZiehObjekte(i), clsGrafikObjekt)
-                obj.Begrenzung.Bounds = Gezogen(ZiehBounds(i), p)
+                Markieren(obj)
+                ' Über den Setter: eine Linie liest dabei ihre Punkte aus dem gezogenen Element.
+                obj.Begrenzung = New clsObjektBegrenzung(obj.Begrenzung.Displaysize) With {.Bounds = Gezogen(ZiehBounds(i), p)}
                 obj.Status = eStatus.ischanged
                 obj.UpdateLook()
-                Markieren(obj)
             Next
             AuswahlAnzeigen()
         End If
