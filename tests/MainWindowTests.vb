@@ -97,8 +97,9 @@ Public Class MainWindowTests
         Application.DoEvents()
     End Sub
 
-    ' Quick info is shown for an active page and hidden for any other document, as a window is added
-    ' or closed and as a tab is clicked. Closing the page with the strip's X hides it too.
+    ' Quick info, docked by the device's shipped layout, is shown for an active page and hidden for any
+    ' other document, as a window is added or closed and as a tab is clicked; the page stays the
+    ' active document. Closing the page with the strip's X hides it too.
     <Fact>
     Public Sub QuickInfoFollowsTheActivePage()
         Hauptfenster()
@@ -107,6 +108,7 @@ Public Class MainWindowTests
         geraet.Dateiname = data.Folder & "\Projekte\P\D\QUAREZO.mod"
         frmQuickInfo = New clsfrmQuickInfo
         frmQuickInfo.Init(KonfigLokal.HardwarePfad & "\QUAREZO_MITSE_DOC.xsl")
+        frmMain.ProgLayoutladen(Path.Combine(KonfigLokal.SystemBasisPfad, "QUAREZO.layout"))
         frmMain.AddForm2Main(frmQuickInfo, eAddFormMode.addincontainer)
         frmAdmin = New clsfrmAdmin
         frmMain.AddForm2Main(frmAdmin, eAddFormMode.asDocumentWindow)
@@ -116,10 +118,12 @@ Public Class MainWindowTests
         frmMain.AddForm2Main(seite, eAddFormMode.NewForm)
         Application.DoEvents()
         Assert.False(frmQuickInfo.IsHidden)
+        Assert.Same(seite, seite.Pane.ActiveContent)
         Klicken(frmAllgemein)
         Assert.True(frmQuickInfo.IsHidden)
         Klicken(seite)
         Assert.False(frmQuickInfo.IsHidden)
+        Assert.Same(seite, seite.Pane.ActiveContent)
         Klicken(seite, bisX:=True)
         Assert.False(seite.IsDisposed)
         Klicken(seite, vonX:=True, bisX:=True)
@@ -290,6 +294,8 @@ Public Class MainWindowTests
         frmAdvanced = Nothing
         frmQuickInfo?.Dispose()
         frmQuickInfo = Nothing
+        frmVorlagen?.Dispose()
+        frmVorlagen = Nothing
         frmAllgemein?.Dispose()
         frmAllgemein = Nothing
         frmEigenschaften?.Dispose()
