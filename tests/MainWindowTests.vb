@@ -131,6 +131,15 @@ Public Class MainWindowTests
         Assert.True(frmQuickInfo.IsHidden)
     End Sub
 
+    ' The overview hides its close button: a click where the X sits leaves it open.
+    <Fact>
+    Public Sub OverviewWithoutCloseButtonStaysOpen()
+        Hauptfenster()
+        Klicken(frmAllgemein, vonX:=True, bisX:=True)
+        Assert.False(frmAllgemein.IsDisposed)
+        Assert.Same(frmAllgemein, frmMain.ctlDockPanel.ActiveDocument)
+    End Sub
+
     ' The panel keeps the stylesheet's path: "Reload Stylesheet" reads the file again.
     <Fact>
     Public Sub ReloadStylesheetReadsTheFileAgain()

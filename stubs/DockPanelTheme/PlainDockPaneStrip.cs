@@ -119,7 +119,7 @@ namespace DockPanelTheme
         {
             if (e.Button == MouseButtons.Left && closePressed && OnCloseButton(e.Location))
             {
-                if (ActiveIndex >= 0 && DockPane.ActiveContent.DockHandler.CloseButton) DockPane.CloseActiveContent();
+                if (ActiveIndex >= 0 && DockPane.ActiveContent.DockHandler.CloseButtonVisible && DockPane.ActiveContent.DockHandler.CloseButton) DockPane.CloseActiveContent();
             }
             else
                 base.OnMouseUp(e);
