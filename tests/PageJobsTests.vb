@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.Reflection
+Imports System.Runtime.InteropServices
 Imports ZalleRex
 Imports TE_QUAREZO
 Imports MD = WELRONEX.MetaDraw
@@ -148,6 +149,34 @@ Public Class PageJobsTests
         frmMain.mnuAnsicht.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Vorlagen").PerformClick()
         Assert.False(frmVorlagen.IsHidden)
         Assert.Contains(frmVorlagen, frmMain.ctlDockPanel.Contents.Cast(Of Object))
+    End Sub
+
+    <DllImport("libX11")>
+    Private Shared Function XTranslateCoordinates(d As IntPtr, von As IntPtr, nach As IntPtr, x As Integer, y As Integer, ByRef nx As Integer, ByRef ny As Integer, ByRef kind As IntPtr) As Boolean
+    End Function
+
+    ' The control whose window the pointer reaches at a screen point, through the X server's stacking of the windows.
+    Private Shared Function ControlAn(punkt As Point) As Control
+        Dim x11 As Func(Of String, IntPtr) = Function(feld) CType(GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11") _
+            .GetField(feld, BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), IntPtr)
+        Dim d = x11("DisplayHandle"), wurzel = x11("RootWindow")
+        Dim fenster As IntPtr, kind = wurzel, x, y As Integer
+        Do While kind <> IntPtr.Zero
+            fenster = kind
+            XTranslateCoordinates(d, wurzel, fenster, punkt.X, punkt.Y, x, y, kind)
+        Loop
+        Return Control.FromHandle(fenster)
+    End Function
+
+    <Fact>
+    Public Sub TemplatesWindowsNewButtonTakesTheClickAfterTheDeviceIsOpenedAgain()
+        KonfigLokal.FensterPos = New Rectangle(0, 0, 1280, 1000) ' the main window as large as the screen: "neu..." beside the preview
+        geraet.Load()
+        Vorlagenbaum()
+        geraet.Load()
+        Vorlagenbaum()
+        Dim neu = AlleControls(frmVorlagen).OfType(Of Button).Single(Function(b) b.Text = "neu...")
+        Assert.Same(neu, ControlAn(neu.PointToScreen(New Point(5, 5))))
     End Sub
 
     <Fact>

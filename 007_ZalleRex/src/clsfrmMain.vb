@@ -240,7 +240,9 @@ Public Class clsfrmMain
     If DummyDockcontent IsNot Nothing Then
       Debug.Print("Dockcontent : " & DummyDockcontent.Name & "/ " & DummyDockcontent.DockState.ToString)
 
-      Debug.Print("Dockcontent : " & DummyDockcontent.Name & "/ " & DummyDockcontent.Handle.ToString)
+      ' Its Handle is not read here: that made the window of the still hidden form, whose child windows
+      ' Mono then may stack in the order they were made (after a second device open the templates
+      ' window's splitter lay over its lower panel with "neu...").
     End If
     Return (DummyDockcontent)
   End Function
