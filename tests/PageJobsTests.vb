@@ -172,11 +172,14 @@ Public Class PageJobsTests
     Public Sub TemplatesWindowsNewButtonTakesTheClickAfterTheDeviceIsOpenedAgain()
         KonfigLokal.FensterPos = New Rectangle(0, 0, 1280, 1000) ' the main window as large as the screen: "neu..." beside the preview
         geraet.Load()
-        Vorlagenbaum()
-        geraet.Load()
-        Vorlagenbaum()
-        Dim neu = AlleControls(frmVorlagen).OfType(Of Button).Single(Function(b) b.Text = "neu...")
-        Assert.Same(neu, ControlAn(neu.PointToScreen(New Point(5, 5))))
+        ' the first open's windows stay hidden; disposed, they read no deleted data folder in a later test
+        Using vorlagen = frmVorlagen, seiten = KonstsVars.frmSeiten
+            Vorlagenbaum()
+            geraet.Load()
+            Vorlagenbaum()
+            Dim neu = AlleControls(frmVorlagen).OfType(Of Button).Single(Function(b) b.Text = "neu...")
+            Assert.Same(neu, ControlAn(neu.PointToScreen(New Point(5, 5))))
+        End Using
     End Sub
 
     <Fact>
