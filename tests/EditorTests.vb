@@ -379,21 +379,37 @@ Public Class EditorTests
         Assert.Equal({"Standard", "12"}, {gesichert.ButtonStyle, gesichert.TextFormat.Fontsize.ToString})
     End Sub
 
+    ' The status display as its shipped template brings it, its source set to the LCN converter's: in the
+    ' Bereiche editor "+" splits its area at the sample value and the upper one becomes a text; saved, the
+    ' page read back holds both areas and draws the display from them.
     <Fact>
-    Public Sub StatusAreaIsEditedInTheStatusDisplayEditor()
-        Dim anzeige = Neu(New clsDALRETROStatusanzeige)
-        anzeige.Bereiche.Add(New clsLCNStatusbereich With {.Anzeigeart = eSTAAnzeigeart.Zeit}) ' the area a template brings
+    Public Sub StatusDisplayFromItsTemplateGetsAreasInTheEditorThatAreSavedAndDrawn()
+        geraet.Devices.Add(New clsDeviceLCNKonverter)
+        Dim anzeige = Neu(CType(LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "Buttons", "Statusanzeige.sta"), "TE_QUAREZO"), clsDALRETROStatusanzeige))
+        Bearbeiten(anzeige, "AnzeigeQuelle", Sub(c) CType(c, ListBox).SelectedItem = CType(c, ListBox).Items.OfType(Of clsQuelleLCN).Single)
+        Dim fehler As Exception = Nothing
         TestData.AnswerDialog(Of clsfrmDALRETROStatusanzeigeEditor)(
             Sub(f)
-                Setzen(Teil(Of PropertyGrid)(f, "ctlStatusbereich"), "Zeitformat", clsLCNBaseStatusbereich.eZeitformat.Datum_lang)
-                ' OK checks the display: no device offers its source (date and time), which the log
-                ' shows as a warning; "ignorieren" takes the change
-                TestData.AnswerDialog(Of clsfrmLog)(Sub(l) Teil(Of Button)(l, "cmdCancel").PerformClick())
-                Teil(Of Button)(f, "cmdOK").PerformClick()
+                Try
+                    Teil(Of Button)(f, "cmdAddBereich").PerformClick()
+                    Setzen(Teil(Of PropertyGrid)(f, "ctlStatusbereich"), "Anzeigeart", eSTAAnzeigeart.Text)
+                    Teil(Of Button)(f, "cmdOK").PerformClick()
+                Catch ex As Exception
+                    fehler = ex
+                    Teil(Of Button)(f, "cmdAbbruch").PerformClick()
+                End Try
             End Sub)
         Bearbeiten(anzeige, "Bereiche")
+        If fehler IsNot Nothing Then Throw fehler
         Speichern()
-        Assert.Equal(clsLCNBaseStatusbereich.eZeitformat.Datum_lang, Gelesen(Of clsDALRETROStatusanzeige)().Bereiche.Cast(Of clsLCNBaseStatusbereich).Single.Zeitformat)
+        Dim zeichnung As New WELRONEX.MetaDraw.MetaDraw
+        Dim wieder = geraet.LoadSeitefromFile("Start", zeichnung)
+        wieder.UpdateLook(True)
+        Dim gelesen = wieder.TEObjekte.OfType(Of clsDALRETROStatusanzeige).Single
+        Assert.IsType(Of clsQuelleLCN)(gelesen.AnzeigeQuelle)
+        Assert.Equal({"als Zahl von 0 bis 38", "als Text von 40 bis 100"}, gelesen.Bereiche.Cast(Of Object).Select(Function(b) b.ToString))
+        zeichnung.Current = CType(gelesen.MDrawID, WELRONEX.MetaDraw.ObjHandle)
+        Assert.Equal(WELRONEX.MetaDraw.ObjectTypes.Picture, zeichnung.ObjType)
     End Sub
 
     ' The page designer opens an object's own editor on a double click.

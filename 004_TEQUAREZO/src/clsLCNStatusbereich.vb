@@ -92,7 +92,7 @@ Public Class clsLCNStatusbereich
             ' kind and settings. Kinds not listed below get "".
             MyBase.myFormatstring = "" 'Default
             Select Case myAnzeigeArt
-                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
+                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
                     If CType(myParent, ZalleRex.clsGrafikObjekt).Ebene = ZalleRex.clsTEObjekt.eEbenen.Hintergrund Then
                         ' On the Bild layer the format is Anzeigestellen spaces inside braces.
                         ' With 3 positions it is "{0:   }".
@@ -141,7 +141,7 @@ Public Class clsLCNStatusbereich
         Get
             myVorschau = "" 'Default
             Select Case myAnzeigeArt
-                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
+                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
                     Try
                         myVorschau = String.Format(Formatstring, CSng(Beispielwertskaliert))
                         ' The number is right-padded to Anzeigestellen before the unit is
@@ -289,7 +289,7 @@ Public Class clsLCNStatusbereich
                     .Add("Aktion")
             End Select
             Select Case Me.myAnzeigeArt
-                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog
+                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog
                     .Add("Faktor")
                     .Add("Offset")
                     .Add("Anzeigestellen")
@@ -337,7 +337,7 @@ Public Class clsLCNStatusbereich
         If Me.Status <> ZalleRex.GlobalKonstsVars.eStatus.loading Then
             Select Case Me.myAnzeigeArt
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Nicht_Angezeigt
-                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog
+                Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog
                     myAnzeigestellen = 6
                     myNachkommastellen = 0
                     myRahmen = 0
@@ -388,7 +388,7 @@ Public Class clsLCNStatusbereich
 
         Select Case myAnzeigeArt
 
-            Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
+            Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
                 Me.myFormatText.Parent = Me
                 myBitmap = Me.GetPreviewbitmap(Me.myFormatText.GetTextsize(Me.Vorschau, ZalleRex.clsFormatRasterText.eRastertextsizeMode.asPixel))
                 GraphicsObj = Graphics.FromImage(myBitmap)
@@ -510,7 +510,7 @@ Public Class clsLCNStatusbereich
         Dim oGraphicsObj As Graphics = Graphics.FromImage(returnBitmap)
 
         Select Case myAnzeigeArt
-            Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, _
+            Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, _
                 ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital, _
                 ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Text, _
                 ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zeit, _
@@ -560,7 +560,7 @@ Public Class clsLCNStatusbereich
                 ' The object takes the bitmap's size, so text kinds resize to their rendered text.
                 .ObjSetBounds(New Rectangle(CType(Me.myParent.Begrenzung.bounds.location, System.Drawing.Point), aktBitmap.Size), WELRONEX.MetaDraw.CoordType.Logic)
                 Select Case myAnzeigeArt
-                    Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, _
+                    Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, _
                         ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital, _
                         ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Text, _
                         ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zeit, _
@@ -654,7 +654,7 @@ Public Class clsLCNStatusbereich
         Dim aktVal As Object
         Select Case Me.myAnzeigeArt
 
-            Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
+            Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zahl, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Analog, ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Digital
                 If Me.myFormatText.hAusrichtung <> ZalleRex.clsFormat.eHorizontalalign.right Then
                     aktlog.log("Derzeit nur rechtsbündige Ausrichtung unterstützt - wurde umgestellt", ZalleRex.clsLog.eLogEintragsTyp.Info, Me)
                     Me.myFormatText.hAusrichtung = ZalleRex.clsFormat.eHorizontalalign.right
@@ -703,13 +703,13 @@ Public Class clsLCNStatusbereich
          ZalleRex.GlobalKonstsVars.eValidateResult.Bearbeitet, aktlog, Me, True)
         myUntergrenze = CType(aktVal, Single)
 
-        ' The order check runs on Untergrenze after it has been limited and before Obergrenze is
-        ' limited.
+        ' The order check (Untergrenze above Obergrenze is reported) runs on Untergrenze after it has
+        ' been limited and before Obergrenze is limited.
         res = res Or ZalleRex.Divers.CheckWert( _
         CType(Me.myUntergrenze, Object), _
         CType(Me.myObergrenze, Object), _
         "Untergrenze", "Obergrenze", _
-         ZalleRex.GlobalKonstsVars.eCheckwertVergleich.kleiner, _
+         ZalleRex.GlobalKonstsVars.eCheckwertVergleich.größer, _
          ZalleRex.GlobalKonstsVars.eValidateResult.Bearbeitet, aktlog, Me)
 
         aktVal = Me.myObergrenze
@@ -720,12 +720,12 @@ Public Class clsLCNStatusbereich
         "Obergrenze", _
          ZalleRex.GlobalKonstsVars.eValidateResult.Bearbeitet, aktlog, Me, True)
         myObergrenze = CType(aktVal, Single)
-        ' Min is compared with Max before either is limited to the allowed range below.
+        ' Min above Max is reported before either is limited to the allowed range below.
         res = res Or ZalleRex.Divers.CheckWert( _
         CType(Me.myMin, Object), _
         CType(Me.myMax, Object), _
         "Min", "Max", _
-         ZalleRex.GlobalKonstsVars.eCheckwertVergleich.Kleiner, _
+         ZalleRex.GlobalKonstsVars.eCheckwertVergleich.größer, _
          ZalleRex.GlobalKonstsVars.eValidateResult.Bearbeitet, aktlog, Me)
 
         aktVal = Me.myRahmen
