@@ -219,10 +219,14 @@ Public Class PageJobsTests
         End Using
     End Sub
 
+    ' "neu... > Seite" from the page list's menu, picked while the right-click's press is pumped (where Mono shows the menu).
     <Fact>
     Public Sub NewPageOpensBesideTheStartPage()
         geraet.Load()
-        geraet.NeueSeitevonVorlage(geraet.Vorlagenpfad & "\standard.pgx")
+        Dim baum = AlleControls(frmMain.ctlDockPanel.Contents.OfType(Of clsfrmSeiten).Single).OfType(Of TreeView).Single
+        Dim wurzel = baum.Nodes(0).Bounds.Location
+        baum.BeginInvoke(Sub() baum.ContextMenu.MenuItems(0).MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Seite").PerformClick())
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(baum, {New MouseEventArgs(MouseButtons.Right, 1, wurzel.X + 2, wurzel.Y + 2, 0)})
         Assert.Equal({"Start", Designer.Text}, frmMain.ctlDockPanel.Documents.OfType(Of clsfrmSeite).Select(Function(d) d.Text))
     End Sub
 

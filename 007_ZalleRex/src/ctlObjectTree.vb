@@ -517,7 +517,6 @@ Imports System.ComponentModel
         Debug.WriteLine("ObjectTree.Mousedown")
         Mousedownposition.X = e.X
         Mousedownposition.Y = e.Y
-        Application.DoEvents()
         ' aktNode is the node under the last mouse-down, or the last node selected by keyboard.
         ' The menu, MouseUp and drag handlers all read this value instead of SelectedNode. It is
         ' Nothing when the click hit empty space.
@@ -541,7 +540,8 @@ Imports System.ComponentModel
             mnuDeleteObjekt.Enabled = False
             mnuRenameObjekt.Enabled = False
         End If
-
+        ' Pumped once node and menu are set: under Mono a quick right-click shows the menu in here.
+        Application.DoEvents()
     End Sub
 
     Private Sub mnuDeleteObjekt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteObjekt.Click
