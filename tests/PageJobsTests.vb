@@ -121,7 +121,7 @@ Public Class PageJobsTests
     Public Sub TemplateGoesToTheOpenPageAfterThePageListOpensItAgain()
         geraet.Load()
         Dim offen = Designer
-        Dim seiten = CType(frmMain.ctlDockPanel.Contents.Single(Function(c) TypeOf c Is clsfrmSeiten), clsfrmSeiten)
+        Dim seiten = KonstsVars.frmSeiten
         Doppelklicken(AlleControls(seiten).OfType(Of TreeView).Single, "Start")
         Doppelklicken(Vorlagenbaum, "Steuerbutton")
         Assert.Single(offen.mySeite.TEObjekte)
@@ -223,7 +223,7 @@ Public Class PageJobsTests
     <Fact>
     Public Sub NewPageOpensBesideTheStartPage()
         geraet.Load()
-        Dim baum = AlleControls(frmMain.ctlDockPanel.Contents.OfType(Of clsfrmSeiten).Single).OfType(Of TreeView).Single
+        Dim baum = AlleControls(KonstsVars.frmSeiten).OfType(Of TreeView).Single
         Dim wurzel = baum.Nodes(0).Bounds.Location
         baum.BeginInvoke(Sub() baum.ContextMenu.MenuItems(0).MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Seite").PerformClick())
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(baum, {New MouseEventArgs(MouseButtons.Right, 1, wurzel.X + 2, wurzel.Y + 2, 0)})
@@ -235,7 +235,7 @@ Public Class PageJobsTests
         geraet.Load()
         geraet.NeueSeitevonVorlage(geraet.Vorlagenpfad & "\standard.pgx")
         Dim neu = Designer.Text
-        Dim seiten = CType(frmMain.ctlDockPanel.Contents.Single(Function(c) TypeOf c Is clsfrmSeiten), clsfrmSeiten)
+        Dim seiten = KonstsVars.frmSeiten
         AlleControls(seiten).OfType(Of Button).Single(Function(b) b.Text = "refresh").PerformClick()
         Klicken(AlleControls(seiten).OfType(Of TreeView).Single, neu)
         Dim vorschau = Zeichnung(seiten)
