@@ -130,6 +130,41 @@ Public Class PageJobsTests
         Assert.Single(geraet.LoadSeitefromFile("Start", New MD.MetaDraw).TEObjekte)
     End Sub
 
+    ' The page list opens the start page again (its tab only comes to front); the user then moves the button on the tab shown.
+    <Fact>
+    Public Sub OutputSavesThePageTheUserWorksOnAfterThePageListOpensItAgain()
+        geraet.Load()
+        Dim offen = Designer
+        Doppelklicken(Vorlagenbaum, "Steuerbutton")
+        offen.Save()
+        Doppelklicken(AlleControls(KonstsVars.frmSeiten).OfType(Of TreeView).Single, "Start")
+        Dim seite = Zeichnung(offen)
+        seite.Focus()
+        Dim knopf = Enumerable.Range(0, 100).Select(Function(i) New Point(i * 5, i * 5)).First(Function(p) seite.ObjectAt(seite.ClientToDrawing(p)) <> MD.ObjHandle.Null)
+        For Each ereignis In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
+            Dim p = If(ereignis = "OnMouseDown", knopf, knopf + New Size(40, 30))
+            GetType(Control).GetMethod(ereignis, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(seite, {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
+        Next
+        Dim verschoben = offen.mySeite.TEObjekte.Cast(Of clsGrafikObjekt).Single.Begrenzung.Bounds
+        Assert.NotEqual(New Rectangle(10, 10, 80, 40), verschoben)
+        ' as "Gerät erstellen", "Gerät übertragen" and the documentation do first
+        geraet.aktUserform.save()
+        Assert.Equal(verschoben, geraet.LoadSeitefromFile("Start", New MD.MetaDraw).TEObjekte.Cast(Of clsGrafikObjekt).Single.Begrenzung.Bounds)
+    End Sub
+
+    ' A new device offers its terminal's System source, and a display showing it finds its device (no M_1074 when it is built).
+    <Fact>
+    Public Sub StatusDisplayOffersTheSystemSourceAndFindsTheTerminal()
+        geraet.Load()
+        Doppelklicken(Vorlagenbaum, "Statusanzeige")
+        Dim anzeige = Designer.mySeite.TEObjekte.OfType(Of clsDALRETROStatusAnzeige).Single
+        Assert.IsType(Of clsQuelleSystem)(anzeige.AnzeigeQuelleList.Cast(Of clsQuelle).Single)
+        Dim log As New clsLog
+        anzeige.validate(log)
+        Assert.Empty(log.LogEintraege)
+        Assert.IsType(Of clsDeviceSystem)(anzeige.Device)
+    End Sub
+
     <Fact>
     Public Sub DoubleClickedSoundEndsInNoErrorBox()
         Dim media = Path.Combine(KonfigLokal.VorlagenBasisPfad, "Media")

@@ -14,13 +14,15 @@ Public Class clsDeviceSystem
 
   ''' <summary>
   ''' The terminal itself: its commands are the internal ones (page change, user macro, variable),
-  ''' and its variables are built here, as neither is stored with the project.
+  ''' its displays' source is the System one, and its variables are built here, as none of these is
+  ''' stored with the project.
   ''' </summary>
   Public Sub New()
     MyBase.New()
     ' The terminal's three serial ports (user port 1, output 2, in/output 3), as its commands address them.
     MaxSerialDevices = 3
     myBefehlsart = New clsBefehlsartIntern
+    myDatenquelle = New clsQuelleSystem
     myKommandoliste.Add(New clsDALRETROSeitenwechsel)
     myKommandoliste.Add(New clsGALDEVIKMakro)
     myKommandoliste.Add(New clsGALDEVIKVariable)

@@ -311,8 +311,12 @@ Public Class clsfrmSeite
 #End Region
 
 #Region "Fenster"
-    ''' <summary>Das aktive Seitenfenster nimmt neue Objekte des Geräts auf.</summary>
-    Private Sub clsfrmSeite_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Enter
+    ''' <summary>
+    ''' Das aktive Seitenfenster nimmt neue Objekte des Geräts auf und wird vor Ausgabe, Übertragung und
+    ''' Dokumentation gespeichert. Unter Mono meldet kein Enter den Klick auf den Reiter oder in die Seite;
+    ''' die Zeichnung erhält dabei den Fokus.
+    ''' </summary>
+    Private Sub clsfrmSeite_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Enter, MDraw.GotFocus
         myGeraet.aktUserform = Me
     End Sub
 
