@@ -70,7 +70,8 @@ Public Class clsfrmSeite
     ''' </summary>
     Public Sub AddObjectFromFile(ByVal Objektdatei As String)
         ' Das Objekt geht an das Seitenfenster, das der Benutzer sieht: eine schon offene Seite wird
-        ' beim Laden nur aktiviert, und unter Mono meldet kein Enter den Wechsel der Reiter.
+        ' beim Laden nur aktiviert. Steht ihr Reiter schon vorn, erhält ihre Zeichnung unter Mono dabei
+        ' keinen Fokus, und der nie gezeigte neue Designer bleibt aktUserform.
         Dim gezeigt As clsfrmSeite = TryCast(frmEigenschaften.DockPanel?.ActiveDocument, clsfrmSeite)
         If gezeigt IsNot Nothing AndAlso gezeigt IsNot Me Then
             myGeraet.aktUserform = gezeigt
