@@ -985,8 +985,32 @@ namespace QuataRel
 
         public void Dispose()
         {
-            this.Finalize();
+            this.UnadviseAllSinks();
             GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            Monitor.Enter(this);
+            try
+            {
+                if (this.m_ConnectionPoint != null)
+                {
+                    int num = this.m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < num; i++)
+                    {
+                        _IDocumentWindowFormEvents_SinkHelper helper = (_IDocumentWindowFormEvents_SinkHelper) this.m_aEventSinkHelpers[i];
+                        this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally
+            {
+                Monitor.Exit(this);
+            }
         }
     }
 }
