@@ -892,11 +892,27 @@ namespace QuataRel {
             this.m_ConnectionPointContainer = (IConnectionPointContainer) container;
         }
         public void Dispose() {
-            // The cleanup runs through Finalize on this path.
-            this.Finalize();
-            // Suppressing finalization stops the runtime from calling the finalizer again once
-            // Dispose has already called it.
+            // The cleanup runs through UnadviseAllSinks on this path.
+            this.UnadviseAllSinks();
+            // Suppressing finalization stops the runtime from calling the finalizer once
+            // Dispose has already done the cleanup.
             GC.SuppressFinalize(this);
+        }
+        private void UnadviseAllSinks() {
+            lock (this) {
+                if (this.m_ConnectionPoint != null) {
+                    int helpers = this.m_aEventSinkHelpers.Count;
+                    int index = 0;
+                    while (index < helpers) {
+                        _IDockWindowFormEvents_SinkHelper item = (_IDockWindowFormEvents_SinkHelper) this.m_aEventSinkHelpers[index];
+                        this.m_ConnectionPoint.Unadvise(item.m_dwCookie);
+                        index++;
+                    }
+                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
 }
