@@ -19,33 +19,56 @@ namespace ZalleRex
 		private static extern IntPtr SelectObject(IntPtr hdc, IntPtr hgdiobj);
 		[DllImport("GDI32.dll")]
 		private static extern IntPtr CreateCompatibleDC(IntPtr hdc);
+		[DllImport("GDI32.dll")]
+		private static extern bool DeleteDC(IntPtr hdc);
+		[DllImport("GDI32.dll")]
+		private static extern bool DeleteObject(IntPtr hObject);
 		
 		public static System.Drawing.Image getImage(System.Windows.Forms.Control Vorlage)
 		{
-			IntPtr hdcsrc=Vorlage.CreateGraphics().GetHdc(); 
+			Graphics gsrc=Vorlage.CreateGraphics();
+			IntPtr hdcsrc=gsrc.GetHdc(); 
 			IntPtr hdcdest=Control2Image.CreateCompatibleBitmap(hdcsrc, Vorlage.ClientRectangle.Width, Vorlage.ClientRectangle.Height); 
 			IntPtr hMemDC=Control2Image.CreateCompatibleDC(hdcsrc);
-			Control2Image.SelectObject(hMemDC, hdcdest);
-			if (Control2Image.BitBlt(hMemDC, 0, 0, Vorlage.ClientRectangle.Width, Vorlage.ClientRectangle.Height, hdcsrc, 0, 0, 0xCC0020) == true )
-				return System.Drawing.Image.FromHbitmap(hdcdest);
-			else 
-				return null;
+			try
+			{
+				Control2Image.SelectObject(hMemDC, hdcdest);
+				if (Control2Image.BitBlt(hMemDC, 0, 0, Vorlage.ClientRectangle.Width, Vorlage.ClientRectangle.Height, hdcsrc, 0, 0, 0xCC0020) == true )
+					return System.Drawing.Image.FromHbitmap(hdcdest);
+				else 
+					return null;
+			}
+			finally
+			{
+				Control2Image.DeleteDC(hMemDC);
+				Control2Image.DeleteObject(hdcdest);
+				gsrc.ReleaseHdc(hdcsrc);
+				gsrc.Dispose();
+			}
 		}
 		public static System.Drawing.Image getImage(Graphics Vorlage)
 		{
 			IntPtr hdcsrc=Vorlage.GetHdc(); 
 			IntPtr hdcdest=Control2Image.CreateCompatibleBitmap(hdcsrc, (int)Vorlage.ClipBounds.Width, (int)Vorlage.ClipBounds.Height); 
 			IntPtr hMemDC=Control2Image.CreateCompatibleDC(hdcsrc);
-			Control2Image.SelectObject(hMemDC, hdcdest);
-			if (Control2Image.BitBlt(hMemDC, 0, 0, (int)Vorlage.ClipBounds.Width, (int)Vorlage.ClipBounds.Height, hdcsrc, 0, 0, 0xCC0020) == true ) 
+			try
 			{
-				Vorlage.ReleaseHdc(hdcsrc);
-				return System.Drawing.Image.FromHbitmap(hdcdest);
+				Control2Image.SelectObject(hMemDC, hdcdest);
+				if (Control2Image.BitBlt(hMemDC, 0, 0, (int)Vorlage.ClipBounds.Width, (int)Vorlage.ClipBounds.Height, hdcsrc, 0, 0, 0xCC0020) == true ) 
+				{
+					Vorlage.ReleaseHdc(hdcsrc);
+					return System.Drawing.Image.FromHbitmap(hdcdest);
+				}
+				else 
+				{
+					Vorlage.ReleaseHdc(hdcsrc);
+					return null;
+				}
 			}
-			else 
+			finally
 			{
-				Vorlage.ReleaseHdc(hdcsrc);
-				return null;
+				Control2Image.DeleteDC(hMemDC);
+				Control2Image.DeleteObject(hdcdest);
 			}
 		}
 	}
