@@ -900,8 +900,23 @@ namespace QuataRel
 		#region IDisposable Interface
 		public void Dispose()
 		{
-			Finalize();
+			UnadviseAllSinks();
             GC.SuppressFinalize(this);
+		}
+
+		private void UnadviseAllSinks()
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint != null)
+				{
+					foreach (_IPopupWindowFormEvents_SinkHelper sink in m_aEventSinkHelpers)
+						m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+					Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 		}
 		#endregion
 	};

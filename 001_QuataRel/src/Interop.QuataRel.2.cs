@@ -7,13 +7,27 @@ internal sealed partial class _ICommandSplitPopupMenuEvents_EventProvider: _ICom
 {
   # region " IDisposable Implementation  "
   /// <summary>
-  /// Disposal runs the finalizer body directly and then stops the collector from running it a
-  /// second time.
+  /// Disposal unadvises every sink and releases the connection point.
   /// </summary>
   public void Dispose()
   {
-    this.Finalize();
+    this.UnadviseAllSinks();
     GC.SuppressFinalize(this);
+  }
+
+  private void UnadviseAllSinks()
+  {
+    lock (this)
+    {
+      if (m_ConnectionPoint != null)
+      {
+        foreach (_ICommandSplitPopupMenuEvents_SinkHelper sink in m_aEventSinkHelpers)
+          m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+        Marshal.ReleaseComObject(m_ConnectionPoint);
+        m_ConnectionPoint = null;
+        m_aEventSinkHelpers = null;
+      }
+    }
   }
   # endregion
   /// <summary>
@@ -473,12 +487,27 @@ internal sealed partial class _ICommandBarPopupBarEvents_EventProvider: _IComman
 {
   # region " IDisposable Implementation  "
   /// <summary>
-  /// Disposal runs the finalizer body directly and suppresses the second run.
+  /// Disposal unadvises every sink and releases the connection point.
   /// </summary>
   public void Dispose()
   {
-    this.Finalize();
+    this.UnadviseAllSinks();
     GC.SuppressFinalize(this);
+  }
+
+  private void UnadviseAllSinks()
+  {
+    lock (this)
+    {
+      if (m_ConnectionPoint != null)
+      {
+        foreach (_ICommandBarPopupBarEvents_SinkHelper sink in m_aEventSinkHelpers)
+          m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+        Marshal.ReleaseComObject(m_ConnectionPoint);
+        m_ConnectionPoint = null;
+        m_aEventSinkHelpers = null;
+      }
+    }
   }
   # endregion
   private System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;
@@ -637,12 +666,27 @@ internal sealed partial class _ICommandWindowListEvents_EventProvider: _ICommand
 {
   # region " IDisposable Implementation  "
   /// <summary>
-  /// Disposal runs the finalizer body directly and suppresses the second run.
+  /// Disposal unadvises every sink and releases the connection point.
   /// </summary>
   public void Dispose()
   {
-    this.Finalize();
+    this.UnadviseAllSinks();
     GC.SuppressFinalize(this);
+  }
+
+  private void UnadviseAllSinks()
+  {
+    lock (this)
+    {
+      if (m_ConnectionPoint != null)
+      {
+        foreach (_ICommandWindowListEvents_SinkHelper sink in m_aEventSinkHelpers)
+          m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+        Marshal.ReleaseComObject(m_ConnectionPoint);
+        m_ConnectionPoint = null;
+        m_aEventSinkHelpers = null;
+      }
+    }
   }
   # endregion
   private System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;
@@ -931,12 +975,27 @@ internal sealed partial class _ICustomizeCategoriesListEvents_EventProvider: _IC
 {
   # region " IDisposable Implementation  "
   /// <summary>
-  /// Disposal runs the finalizer body directly and suppresses the second run.
+  /// Disposal unadvises every sink and releases the connection point.
   /// </summary>
   public void Dispose()
   {
-    this.Finalize();
+    this.UnadviseAllSinks();
     GC.SuppressFinalize(this);
+  }
+
+  private void UnadviseAllSinks()
+  {
+    lock (this)
+    {
+      if (m_ConnectionPoint != null)
+      {
+        foreach (_ICustomizeCategoriesListEvents_SinkHelper sink in m_aEventSinkHelpers)
+          m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+        Marshal.ReleaseComObject(m_ConnectionPoint);
+        m_ConnectionPoint = null;
+        m_aEventSinkHelpers = null;
+      }
+    }
   }
   # endregion
   private System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;

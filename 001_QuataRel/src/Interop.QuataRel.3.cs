@@ -153,8 +153,23 @@ namespace QuataRel
         
         public void Dispose()
         {
-            Finalize();
+            UnadviseAllSinks();
             System.GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICustomizeHotKeysEditEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
     
@@ -911,8 +926,23 @@ namespace QuataRel
         
         public void Dispose()
         {
-            Finalize();
+            UnadviseAllSinks();
             System.GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICommandBarMenuBarEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
     
@@ -1072,8 +1102,23 @@ namespace QuataRel
         
         public void Dispose()
         {
-            Finalize();
+            UnadviseAllSinks();
             System.GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICustomizeCommandsListEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
     
@@ -1228,8 +1273,23 @@ namespace QuataRel
         
         public void Dispose()
         {
-            Finalize();
+            UnadviseAllSinks();
             System.GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICustomizeToolBarsListEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
 }

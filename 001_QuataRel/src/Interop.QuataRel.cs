@@ -170,8 +170,20 @@ namespace QuataRel {
         }
 
         public void Dispose() {
-            this.Finalize();
+            this.UnadviseAllSinks();
             System.GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks() {
+            lock (this) {
+                if (m_ConnectionPoint != null) {
+                    foreach (_ICustomizeImageEditEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
 
@@ -506,8 +518,20 @@ namespace QuataRel {
         }
 
         public void Dispose() {
-            this.Finalize();
+            this.UnadviseAllSinks();
             System.GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks() {
+            lock (this) {
+                if (m_ConnectionPoint != null) {
+                    foreach (_ICommandMRUFileListEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
 
@@ -887,8 +911,20 @@ namespace QuataRel {
         }
 
         public void Dispose() {
-            this.Finalize();
+            this.UnadviseAllSinks();
             System.GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks() {
+            lock (this) {
+                if (m_ConnectionPoint != null) {
+                    foreach (_ICommandToolButtonEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
 

@@ -298,10 +298,24 @@ namespace QuataRel
         
         public void Dispose()
         {
-            // Dispose runs the same cleanup as the finalizer and then suppresses finalization, so
-            // the cleanup does not run twice.
-            this.Finalize();
+            // Dispose unadvises every sink and releases the connection point.
+            this.UnadviseAllSinks();
             System.GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_IClientEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
 
@@ -919,10 +933,24 @@ namespace QuataRel
         
         public void Dispose()
         {
-            // Finalize holds the release of the remaining connections, and suppressing
-            // finalization afterwards stops the garbage collector from running it again.
-            this.Finalize();
+            // UnadviseAllSinks releases the remaining connections.
+            this.UnadviseAllSinks();
             GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICommandComboBoxEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
     }
 }

@@ -366,10 +366,24 @@ namespace QuataRel
 
         public void Dispose()
         {
-            // Runs this type's Finalize through reflection, then suppresses the runtime's later
-            // finalizer call, so the finalizer's work happens at most once.
-            GetType().GetMethod("Finalize", global::System.Reflection.BindingFlags.Instance | global::System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            // Unadvises every sink and releases the connection point.
+            UnadviseAllSinks();
             global::System.GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICommandBarPopupMenuBarEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
 
         private global::System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;
@@ -661,13 +675,27 @@ namespace QuataRel
         }
 
         /// <summary>
-        /// Same pattern as the other provider: Finalize is run through reflection, then the
-        /// runtime's finalizer call is suppressed.
+        /// Same pattern as the other provider: every sink is unadvised and the connection point released.
         /// </summary>
         public void Dispose()
         {
-            GetType().GetMethod("Finalize", global::System.Reflection.BindingFlags.Instance | global::System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            UnadviseAllSinks();
             global::System.GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICommandSplitCustomPopupEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
 
         private global::System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;

@@ -716,12 +716,27 @@ namespace QuataRel
 		}
 
 		/// <summary>
-		/// Runs this class's Finalize, then stops the runtime from finalizing the object again.
+		/// Unadvises every sink and releases the connection point.
 		/// </summary>
 		public void Dispose()
 		{
-			Finalize();
+			UnadviseAllSinks();
 			GC.SuppressFinalize(this);
+		}
+
+		private void UnadviseAllSinks()
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint != null)
+				{
+					foreach (_ICommandBarToolBarEvents_SinkHelper sink in m_aEventSinkHelpers)
+						m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+					Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 		}
 	}
 }

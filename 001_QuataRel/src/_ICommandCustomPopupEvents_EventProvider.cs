@@ -407,11 +407,25 @@ using System.Runtime.InteropServices.ComTypes;
             
             public void Dispose()
             {
-                // Calls the Finalize inherited from object through reflection, then suppresses
-                // finalization so it is not run a second time by the collector.
-                typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+                // Unadvises every sink and releases the connection point.
+                UnadviseAllSinks();
                 System.GC.SuppressFinalize(this);
                 return;
+            }
+
+            private void UnadviseAllSinks()
+            {
+                lock (this)
+                {
+                    if (m_ConnectionPoint != null)
+                    {
+                        foreach (_ICommandCustomPopupEvents_SinkHelper sink in m_aEventSinkHelpers)
+                            m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                        Marshal.ReleaseComObject(m_ConnectionPoint);
+                        m_ConnectionPoint = null;
+                        m_aEventSinkHelpers = null;
+                    }
+                }
             }
         }
     }

@@ -488,13 +488,27 @@ namespace QuataRel
         }
 
         /// <summary>
-        /// Dispose runs the finalizer logic directly and then suppresses finalization, so that
-        /// cleanup is not repeated when the object is collected.
+        /// Dispose unadvises every sink and releases the connection point.
         /// </summary>
         public void Dispose()
         {
-            Finalize();
+            UnadviseAllSinks();
             GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ICommandPopupEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
 
     }

@@ -544,12 +544,27 @@ namespace QuataRel
 		}
 
     /// <summary>
-    /// Runs Finalize directly, then suppresses the runtime's own finalization of this object.
+    /// Unadvises every sink and releases the connection point.
     /// </summary>
     public void Dispose()
     {
-      Finalize ();
+      UnadviseAllSinks();
       GC.SuppressFinalize(this);
+		}
+
+		private void UnadviseAllSinks()
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint != null)
+				{
+					foreach (_ICommandPopupMenuEvents_SinkHelper sink in m_aEventSinkHelpers)
+						m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+					Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 		}
 	}
 }

@@ -5771,8 +5771,23 @@ namespace QuataRel
         // IDisposable.Dispose
         public void Dispose()
         {
-            Finalize();
+            UnadviseAllSinks();
             GC.SuppressFinalize(this);
+        }
+
+        private void UnadviseAllSinks()
+        {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_IDockStudioEvents_SinkHelper sink in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
         }
 
     }
