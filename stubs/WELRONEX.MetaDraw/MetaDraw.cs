@@ -1,5 +1,5 @@
 // Stand-in for the drawing control WELRONEX.MetaDraw.MetaDraw (outside code that can't be had), written from its
-// callers in 007_ZalleRex and 004_TEQUAREZO: a retained-object canvas. Objects are kept in a list in drawing order
+// callers in ZalleRex and TE_QUAREZO: a retained-object canvas. Objects are kept in a list in drawing order
 // (first = bottom) under integer handles above ObjHandle.Valid; one of them is Current. Picture objects come from
 // LoadPicture, shapes (line, rectangle, ellipse) from AddObject. The control paints them, renders them into a
 // bitmap (Picture, SavePicture) and saves/loads them in its own drawing file (MetaDrawFile.cs).
