@@ -28,20 +28,20 @@ namespace ZalleRex
 		{
 			Graphics gsrc=Vorlage.CreateGraphics();
 			IntPtr hdcsrc=gsrc.GetHdc(); 
-			IntPtr hdcdest=Control2Image.CreateCompatibleBitmap(hdcsrc, Vorlage.ClientRectangle.Width, Vorlage.ClientRectangle.Height); 
+			IntPtr hBitmap=Control2Image.CreateCompatibleBitmap(hdcsrc, Vorlage.ClientRectangle.Width, Vorlage.ClientRectangle.Height); 
 			IntPtr hMemDC=Control2Image.CreateCompatibleDC(hdcsrc);
 			try
 			{
-				Control2Image.SelectObject(hMemDC, hdcdest);
+				Control2Image.SelectObject(hMemDC, hBitmap);
 				if (Control2Image.BitBlt(hMemDC, 0, 0, Vorlage.ClientRectangle.Width, Vorlage.ClientRectangle.Height, hdcsrc, 0, 0, 0xCC0020) == true )
-					return System.Drawing.Image.FromHbitmap(hdcdest);
+					return System.Drawing.Image.FromHbitmap(hBitmap);
 				else 
 					return null;
 			}
 			finally
 			{
 				Control2Image.DeleteDC(hMemDC);
-				Control2Image.DeleteObject(hdcdest);
+				Control2Image.DeleteObject(hBitmap);
 				gsrc.ReleaseHdc(hdcsrc);
 				gsrc.Dispose();
 			}
@@ -49,15 +49,15 @@ namespace ZalleRex
 		public static System.Drawing.Image getImage(Graphics Vorlage)
 		{
 			IntPtr hdcsrc=Vorlage.GetHdc(); 
-			IntPtr hdcdest=Control2Image.CreateCompatibleBitmap(hdcsrc, (int)Vorlage.ClipBounds.Width, (int)Vorlage.ClipBounds.Height); 
+			IntPtr hBitmap=Control2Image.CreateCompatibleBitmap(hdcsrc, (int)Vorlage.ClipBounds.Width, (int)Vorlage.ClipBounds.Height); 
 			IntPtr hMemDC=Control2Image.CreateCompatibleDC(hdcsrc);
 			try
 			{
-				Control2Image.SelectObject(hMemDC, hdcdest);
+				Control2Image.SelectObject(hMemDC, hBitmap);
 				if (Control2Image.BitBlt(hMemDC, 0, 0, (int)Vorlage.ClipBounds.Width, (int)Vorlage.ClipBounds.Height, hdcsrc, 0, 0, 0xCC0020) == true ) 
 				{
 					Vorlage.ReleaseHdc(hdcsrc);
-					return System.Drawing.Image.FromHbitmap(hdcdest);
+					return System.Drawing.Image.FromHbitmap(hBitmap);
 				}
 				else 
 				{
@@ -68,7 +68,7 @@ namespace ZalleRex
 			finally
 			{
 				Control2Image.DeleteDC(hMemDC);
-				Control2Image.DeleteObject(hdcdest);
+				Control2Image.DeleteObject(hBitmap);
 			}
 		}
 	}
