@@ -9,7 +9,7 @@ device through its own port setting: the options' COM port (KonfigLokal.ComPort,
 the terminal, "Com<n>" (the IR dialog's port number) for the IRTrans. Mono needs bin/ptymodem.so
 beside this file preloaded (see ptymodem.c). Nothing is sent anywhere but to the pseudo-terminal.
 
-The protocol is the one the program's code speaks (004 clsQUAREZO, 007 clsSerialCom, clsfrmSerKommando):
+The protocol is the one the program's code speaks (TE_QUAREZO clsQUAREZO, ZalleRex clsSerialCom, clsfrmSerKommando):
 terminal  ESC "?V"                    -> ESC "?V" and the firmware version digits (FindTerminal reads "V...")
           ESC "#Fp" path EOT           -> file opened on the next ENQ: SYN, then ACK (NAK if it can't be)
           n "," n bytes "," hhhh ","   -> block appended, ACK if hhhh is the low 16 bits of 65535 + the

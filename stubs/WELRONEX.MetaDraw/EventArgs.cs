@@ -1,5 +1,5 @@
 // Stand-in for the drawing component WELRONEX.MetaDraw (outside code that can't be had):
-// the event-args classes that the component's delegates (003, CMetaDrawException.cs) name.
+// the event-args classes that the component's delegates (WELRONEX.MetaDraw/CMetaDrawException.cs) name.
 // No caller reads their members.
 using System;
 
