@@ -4,7 +4,7 @@ Imports System.Windows.Forms.Design
 Imports ZalleRex
 Imports TE_QUAREZO
 
-' The properties window and the editors its grid opens (J32, J33), device timers (J39) and macros (J40),
+' The properties window and the editors its grid opens, device timers and macros,
 ' on a device the program made from its template and on that device's start page. An editor is opened
 ' as a click on its grid button opens it: Mono's grid entry hands it the entry as context and a service
 ' container as provider, and sets the returned value, which raises the window's PropertyValueChanged.

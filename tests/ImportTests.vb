@@ -4,7 +4,7 @@ Imports ZalleRex
 Imports TE_QUAREZO
 Imports WELRONEX.MetaDraw
 
-' J24, Datei→Importieren…: what clsfrmMain.MnuImportTE2Projekt_Click does once its folder dialog has
+' Datei→Importieren…: what clsfrmMain.MnuImportTE2Projekt_Click does once its folder dialog has
 ' named the old project's folder (Demo\Demo.mdb): the template "TTC 320x240.mod" through the program's
 ' loader, CreateNew, ImportTE2Projekt. The old project is made here: its database with Mono.Data.Sqlite,
 ' its page drawings with the drawing control, which tags an object of the database "ID/Type".

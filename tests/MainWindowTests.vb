@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports Mono.Data.Sqlite
 Imports ZalleRex
 
-' The main window's menus (jobs J3-J5, J34, J41-J43, J45-J48): the main window is built behind the
+' The main window's menus: the main window is built behind the
 ' licence check as at the start (see StartTests), shown, and driven through its menu items.
 Public Class MainWindowTests
     Implements IDisposable

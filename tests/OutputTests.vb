@@ -5,7 +5,7 @@ Imports ZalleRex
 Imports TE_QUAREZO
 Imports LizenzDialog
 
-' The device output and what is done with it (jobs J17-J23, J44), unlicensed, on a
+' The device output and what is done with it, unlicensed, on a
 ' device the program makes from its template. The sample project is the one device the code builds
 ' unlicensed (any other stops at its page count); the memory card is refused unlicensed, so its test
 ' goes on with the calls Transmit makes behind the licence check.

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports ZalleRex
 Imports TE_QUAREZO
 
-' Pages and the page designer clsfrmSeite (jobs J26-J28, J30) on a QUAREZO device in a temp folder that
+' Pages and the page designer clsfrmSeite on a QUAREZO device in a temp folder that
 ' a MITSE.cfg there names (free choice), with the catalogues the build ships. The device opens and makes
 ' pages itself; the test stands in for the main window only in showing the designer (AddForm2Main).
 ' The quick info shows each selection through the device's stylesheet, as with the device opened.

@@ -6,7 +6,7 @@ Imports TE_QUAREZO
 Imports MD = WELRONEX.MetaDraw
 Imports Tests.TestData
 
-' Pages in the running main window (jobs J25, J27, J29-J31; objects drawn into the page's MetaDraw):
+' Pages in the running main window (objects drawn into the page's MetaDraw):
 ' the main window behind the licence check (unlicensed), a QUAREZO device made from the shipped
 ' device-type template and opened as the program opens it (its layout docks the page list, the
 ' start page opens in the page designer). Objects come from the shipped templates through the templates
@@ -26,7 +26,7 @@ Public Class PageJobsTests
         frmMain.InitDelegaten(geraet)
     End Sub
 
-    ' The main window is disposed without closing it (closing, J3, has a test of its own).
+    ' The main window is disposed without closing it (closing has a test of its own).
     Public Sub Dispose() Implements IDisposable.Dispose
         frmMain.Dispose()
         frmMain = Nothing

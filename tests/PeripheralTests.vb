@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports TE_QUAREZO
 Imports ZalleRex
 
-' J35: the peripherals of a device in the device list editor (Devices "..." -> clsfrmDevicelistEditor), which
+' The peripherals of a device in the device list editor (Devices "..." -> clsfrmDevicelistEditor), which
 ' offers what Hardware\clsQUAREZO.dev lists, pictured by the device_<Devicetyp>.ico beside the program.
 Public Class PeripheralTests
     Implements IDisposable

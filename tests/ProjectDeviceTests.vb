@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports ZalleRex
 Imports TE_QUAREZO
 
-' Projects and devices in the overview document clsfrmAllgemein (jobs J7-J16): the main window comes up
+' Projects and devices in the overview document clsfrmAllgemein: the main window comes up
 ' unlicensed on a temp data folder, and the tests click its buttons and lists as the user does, answering
 ' its dialogs from the message loop.
 Public Class ProjectDeviceTests

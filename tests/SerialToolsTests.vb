@@ -1,7 +1,7 @@
 Imports TE_QUAREZO
 Imports ZalleRex
 
-' The tools on the serial line (J36-J38): the IR and serial command libraries (clsfrmSerKommando,
+' The tools on the serial line: the IR and serial command libraries (clsfrmSerKommando,
 ' opened by the devices' verbs in the device list editor) and the expert serial window (clsfrmAdvanced),
 ' driven through their controls against the stand-in (stubs/Terminal/terminal.py on a pseudo-terminal; mono runs
 ' with stubs/Terminal/bin/ptymodem.so preloaded). Mono opens a port name as a path relative to the
@@ -107,7 +107,7 @@ Public Class SerialToolsTests
         Call New clsfrmDevicelistEditor().Edit(geraet.Devices)
     End Sub
 
-    ' J36: "IR einlernen" on the IRTrans device; the box learns a code, which is saved to the IR
+    ' "IR einlernen" on the IRTrans device; the box learns a code, which is saved to the IR
     ' library and sent back to the box, whose checksum test passes it.
     <Fact>
     Public Sub IRCodeIsLearnedSavedAndTestSent()
@@ -133,7 +133,7 @@ Public Class SerialToolsTests
         Assert.True(StandInSah("sent 0ea40600ffff1a2b3c4d5e6f7a8b"))
     End Sub
 
-    ' J37: "Kommandos" on a serial device; a command written in the decimal view is saved to the
+    ' "Kommandos" on a serial device; a command written in the decimal view is saved to the
     ' serial library and test-sent, and reaches the terminal as the command it stands for.
     <Fact>
     Public Sub SerialCommandIsSavedAndTestSent()
@@ -167,7 +167,7 @@ Public Class SerialToolsTests
         Return frm
     End Function
 
-    ' J38: the terminal chosen as source, the port opened, a text with <ESC> sent; the receive view
+    ' The terminal chosen as source, the port opened, a text with <ESC> sent; the receive view
     ' shows the terminal's answer in the same notation.
     <Fact>
     Public Sub ExpertWindowSendsTextWithEscAndShowsTheAnswer()
@@ -181,7 +181,7 @@ Public Class SerialToolsTests
         Assert.Equal("", frm.txtComReceive.Text)
     End Sub
 
-    ' J38: "suchen" finds the terminal and shows its version, which enables reset and clearing the
+    ' "suchen" finds the terminal and shows its version, which enables reset and clearing the
     ' EEPROM; both reach the terminal.
     <Fact>
     Public Sub ExpertWindowFindsTheTerminalThenResetsAndClearsEE()
@@ -196,7 +196,7 @@ Public Class SerialToolsTests
         Assert.True(StandInSah("command 'EWC'"))
     End Sub
 
-    ' J38: the data-source test request sends the source's telegram for the test value plus delta,
+    ' The data-source test request sends the source's telegram for the test value plus delta,
     ' held to the source's range (an LCN A1 output, 0..50: 45 + 10 is sent as 50).
     <Fact>
     Public Sub TestRequestSendsTheSourceTelegramWithinItsRange()
@@ -214,7 +214,7 @@ Public Class SerialToolsTests
         Assert.True(StandInSah("other 312420202020202721202342"))
     End Sub
 
-    ' J38: a text file sent line by line: <REM> lines are only shown, <PAUSE> waits, <LOG> writes what
+    ' A text file sent line by line: <REM> lines are only shown, <PAUSE> waits, <LOG> writes what
     ' was received into the log beside the file, other lines go out in the decimal notation.
     <Fact>
     Public Sub TextFileIsSentLineByLine()
