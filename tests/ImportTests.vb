@@ -74,16 +74,16 @@ Public Class ImportTests
             Sql(con, "INSERT INTO Texte VALUES (3, 'Willkommen', 1, 1, 1, 0, 0)")
         End Using
         Using md As New MetaDraw
-            md.AddObject(2, New Rectangle(10, 10, 100, 50))
-            md.AddObject(1, New Rectangle(200, 20, 80, 30))
+            md.AddObject(clsDALRETROBaseShape.eShapeTypen.FilledRectangle, New Rectangle(10, 10, 100, 50))
+            md.AddObject(clsDALRETROBaseShape.eShapeTypen.Rectangle, New Rectangle(200, 20, 80, 30))
             md.ObjTag = "1/Navigationsbutton"
-            md.AddObject(1, New Rectangle(210, 25, 40, 12))
+            md.AddObject(clsDALRETROBaseShape.eShapeTypen.Rectangle, New Rectangle(210, 25, 40, 12))
             md.ObjTag = "2/Textfeld"
-            md.AddObject(1, New Rectangle(10, 100, 120, 16))
+            md.AddObject(clsDALRETROBaseShape.eShapeTypen.Rectangle, New Rectangle(10, 100, 120, 16))
             md.ObjTag = "3/Textfeld"
             md.SavePicture(Path.Combine(alt, "Start.pge"), PictureSource.Picture, PictureType.MetaDraw)
             md.Clear()
-            md.AddObject(0, New Rectangle(0, 120, 320, 1))
+            md.AddObject(clsDALRETROBaseShape.eShapeTypen.Line, New Rectangle(0, 120, 320, 1))
             md.SavePicture(Path.Combine(alt, "Licht.pge"), PictureSource.Picture, PictureType.MetaDraw)
         End Using
     End Sub
