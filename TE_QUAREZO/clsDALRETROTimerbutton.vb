@@ -28,8 +28,7 @@ Imports ZalleRex
     End Sub
 
     Public Overrides Function Clone() As Object
-        Dim aktobjekt As Object = MyBase.Clone
-        Return aktobjekt
+        Return MyBase.Clone
     End Function
 
     Public Overrides Function toXMLDoc(ByRef XMLDoc As System.Xml.XmlDocument, ByRef Knoten As XmlNode) As XmlNode

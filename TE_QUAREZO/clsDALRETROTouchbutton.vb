@@ -41,8 +41,7 @@ Public Class clsDALRETROTouchbutton
         ' so the designer keeps its own setting.
         buttonTextTransparenz = Me.Buttondarstellung.SymbolischeTransparenz
         Me.Buttondarstellung.SymbolischeTransparenz = False
-        Dim lokp As Bitmap = Me.Buttondarstellung.Preview(buttonarea.Size, myBeschriftung, Zustand)
-        bmpButtondarstellung = lokp
+        bmpButtondarstellung = Me.Buttondarstellung.Preview(buttonarea.Size, myBeschriftung, Zustand)
         Buttondarstellung.SymbolischeTransparenz = buttonTextTransparenz
 
         quantizer = New ImageManipulation.PaletteQuantizer(myParent.Palette)

@@ -79,8 +79,7 @@ Partial Public Class clsQUAREZO
     End Property
 
     Public Overrides Function CreateNew(ByVal Bezeichnung As String, ByVal Speicherort As String) As Boolean
-        Dim res As Boolean = MyBase.CreateNew(Bezeichnung, Speicherort)
-        Return res
+        Return MyBase.CreateNew(Bezeichnung, Speicherort)
     End Function
 
     Public Overrides Function Update(ByRef Quelle As System.Xml.XmlNode) As Boolean
