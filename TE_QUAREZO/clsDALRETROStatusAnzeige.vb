@@ -449,7 +449,7 @@
         ' The area's action commands are stored once as a terminal macro. The returned ID goes
         ' into both macro slots of VM, so the actions run at the lower and at the upper threshold.
         Dim lTerminalELement As New ZalleRex.clsTerminalElement(myBezeichnung & aktBereich.ToString, aktBereich.Aktion.CollectBefehleGALDEVIK)
-        With CType(Geraet, Object)
+        With Geraet
             lObjektID = .Terminalmakros.add(lTerminalELement)
         End With
 

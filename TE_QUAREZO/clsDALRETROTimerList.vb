@@ -118,7 +118,7 @@ Imports System.Xml.Serialization
             ' the high-byte CByte throw OverflowException.
             With OutStream
                 .Write(CByte(0))                        'Timerzustand = nicht aktiv
-                .Write(CByte(Wochentage))               'Wochentage, an denen der Timer ausgelöst werden soll
+                .Write(Wochentage)                      'Wochentage, an denen der Timer ausgelöst werden soll
                 .Write(CByte(schaltzeit Mod 256))       'Schaltzeit Low Byte
                 .Write(CByte(schaltzeit \ 256))         'Schaltzeit High Byte
                 .Write(CByte(Timeradresse Mod 256))     'Sende-Makro-Nummer Low Byte

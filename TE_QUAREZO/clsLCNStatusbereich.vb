@@ -194,14 +194,14 @@ Public Class clsLCNStatusbereich
                     Dim i As ZalleRex.clsTerminalElement
                     Dim ti As ZalleRex.clsSimpleTerminalelementList
                     'bei variablen Status: Optionen hinzufügen
-                    If CType(Me.Parent, Object).device IsNot Nothing Then
+                    If Me.Parent.device IsNot Nothing Then
 
                         ti = Nothing
-                        Select Case CType(CType(Me.Parent, Object).AnzeigeQuelle, ZalleRex.clsQuelleExtron).Signalart
+                        Select Case CType(Me.Parent.AnzeigeQuelle, ZalleRex.clsQuelleExtron).Signalart
                             Case ZalleRex.clsQuelleExtron.eExtronQuellsignalart.Audio
-                                ti = CType(CType(Me.Parent, Object).Device, ZalleRex.clsDeviceBaseExtron).EingangslisteAudio
+                                ti = CType(Me.Parent.Device, ZalleRex.clsDeviceBaseExtron).EingangslisteAudio
                             Case ZalleRex.clsQuelleExtron.eExtronQuellsignalart.Video
-                                ti = CType(CType(Me.Parent, Object).Device, ZalleRex.clsDeviceBaseExtron).Eingangsliste
+                                ti = CType(Me.Parent.Device, ZalleRex.clsDeviceBaseExtron).Eingangsliste
                             Case ZalleRex.clsQuelleExtron.eExtronQuellsignalart.Volume
                                 ' Volume gets an empty list, so the loop below finds nothing and
                                 ' this message stays as the preview.
@@ -350,13 +350,13 @@ Public Class clsLCNStatusbereich
                     myRahmen = 0
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Zeit
                     If Not IsNothing(Me.myParent) Then
-                        CType(Me.myParent, Object).Intervall = 20 'default 2 Sekunden fuer TS
+                        Me.myParent.Intervall = 20 'default 2 Sekunden fuer TS
                     End If
                     myRahmen = 0
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Bargraph
                     If IsNothing(Me.myParent) Then Exit Sub
                     Dim aktQuelle As ZalleRex.clsQuelle
-                    aktQuelle = CType(Me.myParent, Object).anzeigequelle
+                    aktQuelle = Me.myParent.anzeigequelle
                     ' Min and Max are derived from the source's scaled input range and rounded to
                     ' integers.
                     aktQuelle.minBereiche = 1
@@ -408,7 +408,7 @@ Public Class clsLCNStatusbereich
                 With aktBild
                     .Parent = Me.myParent
                     .Bezeichnung = Me.myBezeichnung
-                    .Begrenzung = CType(Me.myParent, Object).Begrenzung 'Set this first for ratio calculation
+                    .Begrenzung = Me.myParent.Begrenzung 'Set this first for ratio calculation
                     .Dateiname = myBild
                     .Bildformat = Me.myFormatImage 'Setting this directly because the propertie's setmethod also changes the parent's Begrenzug due to the scaling
                     .ReduceColors = True

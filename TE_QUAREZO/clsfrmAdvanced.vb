@@ -152,7 +152,7 @@ Public Class clsfrmAdvanced
 
                         Case Else
                             ' The enum member's name is used directly as the port name.
-                            serialCom.Port = CType(KonfigLokal.ComPort, eComPorts).ToString
+                            serialCom.Port = KonfigLokal.ComPort.ToString
                             myDevice = CType(cboQuellenauswahl.SelectedItem, clsDeviceSerial)
                             serialCom.Com.BaudRate = CInt(myDevice.ComSettings.Baudrate)
                             serialCom.Com.Handshake = myDevice.ComSettings.Handshake
