@@ -1293,7 +1293,7 @@
     ''' <summary>
     ''' Defaults to -1, which drawEmpty starts with until it is set.
     ''' </summary>
-    Dim mydrawEmpty As ZalleRex.GlobalKonstsVars.eJaNein = CType(-1, ZalleRex.GlobalKonstsVars.eJaNein)
+    Dim mydrawEmpty As ZalleRex.GlobalKonstsVars.eJaNein = ZalleRex.GlobalKonstsVars.eJaNein.Ja
 
     'hier nicht zulassen
     <System.ComponentModel.Browsable(False)> _

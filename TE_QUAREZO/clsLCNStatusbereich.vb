@@ -732,7 +732,7 @@ Public Class clsLCNStatusbereich
         res = res Or ZalleRex.Divers.CheckWert( _
         aktVal, _
         0, _
-        5, _
+        maxRahmen, _
         "Rahmen", _
          ZalleRex.GlobalKonstsVars.eValidateResult.Bearbeitet, aktlog, Me, True)
         myRahmen = CType(aktVal, Integer)

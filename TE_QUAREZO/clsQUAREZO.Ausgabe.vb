@@ -382,7 +382,7 @@ Partial Public Class clsQUAREZO
                 .WriteLine("USERPARSER" & CType(myDeviceliste.FilteredItem(0), clsDeviceSerial).ComSettings.Port & "=" & "SMS")
             End If
             ' 1000 matches the M1000.mac file written during CreateAusgabe.
-            .WriteLine("STARTUPMACRO = " & 1000)
+            .WriteLine("STARTUPMACRO = " & AUTOSTARTMAKRO)
             .WriteLine("RESET_ON_CF_CHANGE=1")
             .WriteLine("TIMERDATA_ON_CF=1")
             myDeviceliste.Filter = clsDevicelist.eDevicetype.Serialdevice
@@ -458,7 +458,7 @@ Partial Public Class clsQUAREZO
             ctlI.Inc("Com :" & ComPort.ToString)
             ' The result is reset for each port, so a failure on the previous port does not end
             ' the search on this one.
-            resOK = 0
+            resOK = clsSerialCom.eComResult.OK
             ctlP.Reset()
             For Each BaudRate In myBaudRates
                 For Each ParityValue In myParities
@@ -497,12 +497,12 @@ Partial Public Class clsQUAREZO
                         If retOK Or Info.ProgressCanceled Then Exit For
                         ' A nonzero open result skips the remaining settings for this port. The
                         ' search then goes on with the next port.
-                        If resOK <> 0 Then Exit For
+                        If resOK <> clsSerialCom.eComResult.OK Then Exit For
                     Next
                     If retOK Or Info.ProgressCanceled Then Exit For
                 Next
                 If retOK Or Info.ProgressCanceled Then Exit For
-                If resOK <> 0 Then Exit For
+                If resOK <> clsSerialCom.eComResult.OK Then Exit For
             Next
             If retOK Or Info.ProgressCanceled Then Exit For
         Next

@@ -524,7 +524,7 @@ Partial Public Class clsQUAREZO
         If ctlFortschritt Is Nothing Then
             ' One progress step per started 512-byte block. Example: 1000 bytes give 1000 \ 512 +
             ' 1 = 2 steps.
-            ctlFortschritt = Info.GetProgressinfo(IO.Path.GetFileName(Src), Dateigroesse \ 512 + 1, False)
+            ctlFortschritt = Info.GetProgressinfo(IO.Path.GetFileName(Src), Dateigroesse \ ChunkSize + 1, False)
             InternalProgressinfo = True
         End If
 
@@ -572,14 +572,14 @@ Partial Public Class clsQUAREZO
                     Case clsSerialCom.eComResult.OK
                         myBlockOK = True
                     Case clsSerialCom.eComResult.NACK
-                        If CInt(aktUserlevel) > 2 Then
+                        If CInt(aktUserlevel) > eUserLevel.admin Then
                             myLog.log("NACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                         End If
                         Wiederholung += 1
                         myBlockOK = False
 
                     Case Else
-                        If CInt(aktUserlevel) > 2 Then
+                        If CInt(aktUserlevel) > eUserLevel.admin Then
                             myLog.log("missing SYN for " & IO.Path.GetFileName(Src) & " / " & myComResult.ToString, clsLog.eLogEintragsTyp.Info, Me)
                         End If
                 End Select
@@ -593,13 +593,13 @@ Partial Public Class clsQUAREZO
                 Case clsSerialCom.eComResult.OK
                     myBlockOK = True
                 Case clsSerialCom.eComResult.NACK
-                    If CInt(aktUserlevel) > 2 Then
+                    If CInt(aktUserlevel) > eUserLevel.admin Then
                         myLog.log("NACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                     End If
                     Wiederholung += 1
                     myBlockOK = False
                 Case Else
-                    If CInt(aktUserlevel) > 2 Then
+                    If CInt(aktUserlevel) > eUserLevel.admin Then
                         myLog.log("missing ACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                     End If
                     ' A missing ACK is answered with "0;" so the terminal leaves its receive state
@@ -734,7 +734,7 @@ Partial Public Class clsQUAREZO
         ' The terminal status line is padded to 30 characters so that a shorter name fully
         ' overwrites the previous text.
         SerialCom.Sendtext(Chr(27) & "GP5,110;" & Chr(27) & "GT" & ("Directory : " & Sourcedir.Name).PadRight(TIMEOUTTIMEREINSTELLUNG), "", 500)
-        If CInt(aktUserlevel) > 2 Then
+        If CInt(aktUserlevel) > eUserLevel.admin Then
             myLog.log("transmit directory : " & Sourcedir.Name & ";" & Sourcedir.GetFiles.Length.ToString & " files", clsLog.eLogEintragsTyp.Info, Me)
         End If
         For Each fl As IO.FileInfo In (Sourcedir.GetFiles)

@@ -121,7 +121,7 @@ Partial Public Class clsQUAREZO
                 ' The drawing is walked from the last object backwards, and handles of 10 or below
                 ' are never visited. DoEvents keeps the form responsive and lets a cancel request
                 ' stop the loop.
-                While (.MDraw.Current > 10 And Not ZalleRex.GlobalKonstsVars.Info.ProgressCanceled)
+                While (.MDraw.Current > WELRONEX.MetaDraw.ObjHandle.Valid And Not ZalleRex.GlobalKonstsVars.Info.ProgressCanceled)
                 Application.DoEvents()
                 Try
                     
@@ -178,8 +178,8 @@ Partial Public Class clsQUAREZO
                                 'Shape
                             Case WELRONEX.MetaDraw.ObjectTypes.Rectangle, WELRONEX.MetaDraw.ObjectTypes.RoundRect
                                 ImportTE2Shape(S)
-                            Case 11 'möglicherweise Hitliste-Kopfdaten
-                            Case 0
+                            Case WELRONEX.MetaDraw.ObjectTypes.Bitmap 'möglicherweise Hitliste-Kopfdaten
+                            Case WELRONEX.MetaDraw.ObjectTypes.Container
                             Case Else
                                 myLog.log("Import fehlt für" & .MDraw.ObjType.ToString, clsLog.eLogEintragsTyp.Warnung, S)
                         End Select
@@ -198,7 +198,7 @@ Partial Public Class clsQUAREZO
                 ' This second pass imports text labels only after every button has run its caption
                 ' search. A label used as a caption has its tag cleared there, so it fails the tag
                 ' test here and is not imported a second time as a standalone label.
-                While (.MDraw.Current > 10)
+                While (.MDraw.Current > WELRONEX.MetaDraw.ObjHandle.Valid)
                     If .MDraw.ObjTag <> "" AndAlso dt.Select("ID=" & .MDraw.ObjTag.Split(Trenner, 2)(0)).Length > 0 Then
                     sourceRow = dt.Select("ID=" & .MDraw.ObjTag.Split(Trenner, 2)(0))(0)
                     eobjekttyp = [Enum].Parse(GetType(eTE2Objekttypen), sourceRow("Objekttyp"))
@@ -374,7 +374,7 @@ Partial Public Class clsQUAREZO
             ' The overlap result is read back through the selection (LastSelected/PrevSelected),
             ' so all selections are cleared first and earlier selections cannot pass for overlaps.
             .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.First)
-            While (.MDraw.Current > 10)
+            While (.MDraw.Current > WELRONEX.MetaDraw.ObjHandle.Valid)
                 .MDraw.ObjSelected = False
                 .MDraw.ObjMove(WELRONEX.MetaDraw.ObjMove.Prev)
             End While
@@ -390,7 +390,7 @@ Partial Public Class clsQUAREZO
                 Try
 
 
-                    While (.MDraw.Current > 10)
+                    While (.MDraw.Current > WELRONEX.MetaDraw.ObjHandle.Valid)
                         If .MDraw.ObjTag <> "" Then
                             ' The table is the page's Objekte table that the button row came from,
                             ' so overlapping labels are found by the same IDs as in

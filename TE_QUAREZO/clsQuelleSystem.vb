@@ -102,7 +102,7 @@ Public Class clsQuelleSystem
         myIOPort = 0
         myAnschluss = 0
         myAnzeigeID = 0
-        myUseBit = 0
+        myUseBit = eJaNein.Nein
         myRequestcommand = ""
         mySystemquelle = eQuelleSystem.Datum_Zeit
         ' The fields are set before this call because it reads mySystemquelle and myUseBit.

@@ -317,7 +317,7 @@ Public Class clsSeite
         End If
 
         ' check Backlightsaver Seitenindex
-        aktErgebnis = aktErgebnis Or ZalleRex.Divers.CheckWert(myBacklightsaver, 0, 3600, "BacklightSaver", eValidateResult.Warnung, aktlog, Me, True)
+        aktErgebnis = aktErgebnis Or ZalleRex.Divers.CheckWert(myBacklightsaver, 0, maxBacklightSaver, "BacklightSaver", eValidateResult.Warnung, aktlog, Me, True)
 
         Return (aktErgebnis)
     End Function
@@ -440,12 +440,12 @@ Public Class clsSeite
                     ' Stores the target page id in v!2 and lets the timer use 1003. If the target
                     ' is this page itself or no positive id was found, 1001 is used instead.
                     ' Example: saver 60 to a page with id 1200 gives ESC v!2,1200; ESC #S60,1003;.
-                    aktString &= Chr(&H1B) & "v!" & 2 & "," & idint & ";"
+                    aktString &= Chr(&H1B) & "v!" & clsQUAREZO.MTCOVAR_ZIELBACKLIGHTSAVER & "," & idint & ";"
 
                     If Not (myBacklightZielseite = myBezeichnung) And idint > 0 Then
                         aktString &= Chr(&H1B) & "#S" & myBacklightsaver & "," & 1003 & ";"
                     Else
-                        aktString &= Chr(&H1B) & "#S" & myBacklightsaver & "," & 1001 & ";"
+                        aktString &= Chr(&H1B) & "#S" & myBacklightsaver & "," & clsQUAREZO.STARTBACKLIGHMAKROS & ";"
                     End If
 
             End Select

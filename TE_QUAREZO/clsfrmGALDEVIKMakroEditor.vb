@@ -249,7 +249,7 @@ Public Class clsfrmGALDEVIKMakroEditor
         ' The number is only checked when it changed, so an unchanged number is kept even if below
         ' 5000.
         If aktmakro.TerminalID <> ctlMakronummer.Value Then
-            If ctlMakronummer.Value < 5000 Then
+            If ctlMakronummer.Value < clsQUAREZO.STARTUSERMAKROS Then
                 Info.ShowInfo("MakroNr muß >= 5000 sein")
                 ctlMakronummer.Value = CType(Editvalue, clsTerminalElementList).nextTerminalID
                 Exit Sub
