@@ -73,11 +73,11 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
         buttonVisibleHeight = Previewsize.Height
         If mySeitenliste.Count > 0 Then
           Dim Ende As Boolean = False
-          Dim Hoehe As Integer = Previewsize.Width
+          Dim Breite As Integer = Previewsize.Width
           While Not Ende
             ' Example: width 200, 3 pages, spacing 5 gives (200 - 10) / 3 = 63.33, which is stored
             ' as 63 in the Integer. The row then takes 63 * 3 + 10 = 199 pixels.
-            buttonVisibleWidth = (Hoehe - (mySeitenliste.Count - 1) * myButtonAbstand) / mySeitenliste.Count
+            buttonVisibleWidth = (Breite - (mySeitenliste.Count - 1) * myButtonAbstand) / mySeitenliste.Count
             ' ordnungsgemäßen Platz für Buttons reservieren
             If buttonVisibleWidth < 5 Then
               buttonVisibleWidth = 5
@@ -85,36 +85,36 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
             Previewsize.Width = buttonVisibleWidth * mySeitenliste.Count + myButtonAbstand * (mySeitenliste.Count - 1)
             ' Shrinks the starting width one pixel at a time until the row fits the display width.
             If Previewsize.Width > myBegrenzung.myDisplaySize.Width Then
-              Hoehe -= 1
+              Breite -= 1
             Else
               Ende = True
             End If
           End While
           ' The bitmap uses the final starting width, not the computed row width, and that width
           ' also becomes the bar's bounds.
-          Previewsize.Width = Hoehe
+          Previewsize.Width = Breite
         End If
         myBegrenzung.Breite = Previewsize.Width
       Case eLageNavLeiste.vertikal
         buttonVisibleWidth = Previewsize.Width
         If mySeitenliste.Count > 0 Then
           Dim Ende As Boolean = False
-          Dim Breite As Integer = Previewsize.Height
+          Dim Hoehe As Integer = Previewsize.Height
           While Not Ende
             ' Same fitting as the horizontal case, using heights and the display height.
-            buttonVisibleHeight = (Breite - (mySeitenliste.Count - 1) * myButtonAbstand) / mySeitenliste.Count
+            buttonVisibleHeight = (Hoehe - (mySeitenliste.Count - 1) * myButtonAbstand) / mySeitenliste.Count
             ' ordnungsgemäßen Platz für Buttons reservieren
             If buttonVisibleHeight < 5 Then
               buttonVisibleHeight = 5
             End If
             Previewsize.Height = buttonVisibleHeight * mySeitenliste.Count + myButtonAbstand * (mySeitenliste.Count - 1)
             If Previewsize.Height > myBegrenzung.myDisplaySize.Height Then
-              Breite -= 1
+              Hoehe -= 1
             Else
               Ende = True
             End If
           End While
-          Previewsize.Height = Breite
+          Previewsize.Height = Hoehe
         End If
         myBegrenzung.Hoehe = Previewsize.Height
     End Select

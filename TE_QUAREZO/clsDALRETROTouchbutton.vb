@@ -45,9 +45,9 @@ Public Class clsDALRETROTouchbutton
         Buttondarstellung.SymbolischeTransparenz = buttonTextTransparenz
 
         quantizer = New ImageManipulation.PaletteQuantizer(myParent.Palette)
-        Dim caption As Object = GetToplevelParent("")
+        Dim Geraet As Object = GetToplevelParent("")
         ' "####" is filled in with the bitmap index only once Add has returned it.
-        tmpNamebutton = caption.basispfad & "\temp\####_" & myBezeichnung
+        tmpNamebutton = Geraet.basispfad & "\temp\####_" & myBezeichnung
 
         Dim bearbeitetesBild As Array = quantizer.QuantizeToByteArray(bmpButtondarstellung)
         Select Case Zustand
@@ -60,7 +60,7 @@ Public Class clsDALRETROTouchbutton
 
         ' Every call adds a new entry, so a designer button registers two bitmaps.
         terminalBitmap = New clsTerminalBitmap(bearbeitetesBild, myBezeichnung, clsTerminalBitmap.eBildTyp.Bitmap, Color.Transparent)
-        bitmapIndex = caption.Terminalbitmaps.Add(terminalBitmap)
+        bitmapIndex = Geraet.Terminalbitmaps.Add(terminalBitmap)
 
         ' The trailing 255 is appended only when the page background is used.
         If Buttondarstellung.UseSeitenhintergrund = True Then
@@ -195,7 +195,7 @@ Public Class clsDALRETROTouchbutton
         Dim tmpMakro As String = ""
         Dim tmpNamebutton As String
 
-        Dim roUS, gUS, bUS As Integer
+        Dim Rahmenindex, Vordergrundindex, Invertierungsindex As Integer
 
 
         Select Case Me.Buttondarstellung.Darstellung
@@ -203,16 +203,16 @@ Public Class clsDALRETROTouchbutton
             Case eTouchButtonDarstellung.einfache_Raster
 
 
-                roUS = myParent.Palette.Paletteindex(CType(Buttondarstellung.ButtonFarbeSimple, clsFormatFarbeSimpleButton).Rahmen)
-                gUS = myParent.Palette.Paletteindex(CType(Buttondarstellung.ButtonFarbeSimple, clsFormatFarbeSimpleButton).Vordergrund)
-                bUS = myParent.Palette.Paletteindex(CType(Buttondarstellung.ButtonFarbeSimple, clsFormatFarbeSimpleButton).Invertierung)
+                Rahmenindex = myParent.Palette.Paletteindex(CType(Buttondarstellung.ButtonFarbeSimple, clsFormatFarbeSimpleButton).Rahmen)
+                Vordergrundindex = myParent.Palette.Paletteindex(CType(Buttondarstellung.ButtonFarbeSimple, clsFormatFarbeSimpleButton).Vordergrund)
+                Invertierungsindex = myParent.Palette.Paletteindex(CType(Buttondarstellung.ButtonFarbeSimple, clsFormatFarbeSimpleButton).Invertierung)
                 pressedz = 0
                 ' When all three palette indices are 255, mode 3 is used instead of 4.
-                If roUS = 255 And gUS = 255 And bUS = 255 Then isWhite = True
+                If Rahmenindex = 255 And Vordergrundindex = 255 And Invertierungsindex = 255 Then isWhite = True
 
 
                 ' In transparent mode no colour command comes before the Pk command.
-                tmpMakro = Geraet.GALDEVIKColorAttribute.GetColorAttribut(roUS, gUS, bUS)
+                tmpMakro = Geraet.GALDEVIKColorAttribute.GetColorAttribut(Rahmenindex, Vordergrundindex, Invertierungsindex)
 
 
             Case eTouchButtonDarstellung.einfaches_Bloecke
