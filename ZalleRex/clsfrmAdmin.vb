@@ -38,9 +38,7 @@ Public Class clsfrmAdmin
         For Each ls As clsLocalizer In GlobalKonstsVars.Localizers
             If ctlExportSprachdateineu.Checked Then
                 'wenn sich irgdw eine sprache geaendert hat, dann alle exportieren, sonst nur die neuen
-                'Module 1H, Bug 1483**********************************************************************************************
                 ls.Export(clsLocalizer.eLocalizerExportmode.isnew)
-                'Module 1H, Bug 1483**********************************************************************************************
 
             Else
                 ls.Export(clsLocalizer.eLocalizerExportmode.alle)
