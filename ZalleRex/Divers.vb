@@ -30,21 +30,21 @@ Public Module Divers
         Public SortReverse As Boolean = False
 
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
-            Dim Produkt1 As ListViewItem
-            Dim Produkt2 As ListViewItem
-            Dim AusgabeString As Integer
+            Dim Eintrag1 As ListViewItem
+            Dim Eintrag2 As ListViewItem
+            Dim Vergleich As Integer
 
-            Produkt1 = CType(x, ListViewItem)
-            Produkt2 = CType(y, ListViewItem)
+            Eintrag1 = CType(x, ListViewItem)
+            Eintrag2 = CType(y, ListViewItem)
             ' Every item needs a subitem at Sortspalte. String.Compare here uses the current
             ' culture and is case-sensitive.
-            AusgabeString = String.Compare(Produkt1.SubItems.Item(Sortspalte).Text, Produkt2.SubItems.Item(Sortspalte).Text)
+            Vergleich = String.Compare(Eintrag1.SubItems.Item(Sortspalte).Text, Eintrag2.SubItems.Item(Sortspalte).Text)
 
             ' Negating reverses the order; equal items still give 0.
             If SortReverse Then
-                Return -1 * AusgabeString
+                Return -1 * Vergleich
             Else
-                Return AusgabeString
+                Return Vergleich
             End If
 
         End Function
@@ -885,14 +885,14 @@ Public Module Divers
     Public Function CreateNumberedString(ByVal Text As String) As String
         Dim Rest As String
         Dim Zahl As Integer = 1
-        Dim Clipboards As Integer
+        Dim LeerzeichenPos As Integer
         ' Only a number after the last space is counted up: "Kopie 3" gives "Kopie 4", and "Kopie"
         ' gives "Kopie 1".
-        Clipboards = InStrRev(Text, " ")
-        If Clipboards = 0 Then
+        LeerzeichenPos = InStrRev(Text, " ")
+        If LeerzeichenPos = 0 Then
             Rest = Text
         Else
-            Zahl = Val(Mid(Text, Clipboards + 1))
+            Zahl = Val(Mid(Text, LeerzeichenPos + 1))
             ' Val reads leading digits only, so "Kopie 3a" gives "Kopie 4". A zero or a non-number
             ' keeps the whole text, so "Kopie x" becomes "Kopie x 1".
             If Zahl = 0 Then
@@ -900,7 +900,7 @@ Public Module Divers
                 Rest = Text
             Else
                 Zahl = Zahl + 1
-                Rest = Left(Text, Clipboards - 1)
+                Rest = Left(Text, LeerzeichenPos - 1)
             End If
         End If
         Return Rest & " " & Zahl.ToString

@@ -423,7 +423,7 @@ Imports BE_Attribute
 
     Function GetToplevelParent(Optional ByVal ZielObjekt As String = "") As Object Implements Interfaces.IBEhierarchical.GetToplevelParent
         Dim aktObjekt As Object
-        Dim CastError As MissingMemberException
+        Dim mmex As MissingMemberException
 
         aktObjekt = Me
 
@@ -435,7 +435,7 @@ Imports BE_Attribute
                 aktObjekt = aktObjekt.parent
                 If aktObjekt.GetType.Name = ZielObjekt Then Exit While
             End While
-        Catch CastError
+        Catch mmex
         End Try
 
         Return aktObjekt

@@ -330,17 +330,17 @@ Public Class clsDALRETROSteuerbefehlCollection
       Parent = myParent
     End Get
     Set(ByVal value As Object)
-      Dim tlpanent As Object
+      Dim toplevelParent As Object
       Dim os As clsSteuerbefehl
 
       myParent = value
       ' While loading, only the parent is stored. The device limit and the parents of the elements
       ' are updated only once the status has left "loading".
       If Not myStatus = GlobalKonstsVars.eStatus.loading Then
-        tlpanent = GetToplevelParent()
-        If TypeOf (tlpanent) Is clsGeraet Then
+        toplevelParent = GetToplevelParent()
+        If TypeOf (toplevelParent) Is clsGeraet Then
           ' The device's limit replaces the default of 3.
-          maxSteuerbefehlziele = CType(tlpanent, clsGeraet).MaxSteuerbefehlziele
+          maxSteuerbefehlziele = CType(toplevelParent, clsGeraet).MaxSteuerbefehlziele
         End If
 
         'an alle Objekt weitergeben

@@ -142,15 +142,15 @@ Public MustInherit Class clsKommando
     ''' object is returned.
     ''' </summary>
     Public Function GetToplevelParent(Optional ByVal ZielObjekt As String = "") As Object Implements Interfaces.IBEhierarchical.GetToplevelParent
-        Dim ElternZeichner As Object = Me
+        Dim aktObjekt As Object = Me
         Try
-            Do Until ElternZeichner.parent Is Nothing
-                ElternZeichner = ElternZeichner.parent
-                If ElternZeichner.GetType.Name = ZielObjekt Then Exit Do
+            Do Until aktObjekt.parent Is Nothing
+                aktObjekt = aktObjekt.parent
+                If aktObjekt.GetType.Name = ZielObjekt Then Exit Do
             Loop
         Catch ex As System.MissingMemberException
         End Try
-        Return ElternZeichner
+        Return aktObjekt
     End Function
 
 #End Region

@@ -213,15 +213,15 @@ Public Class clsMonitorsteuerungNational
     Public ReadOnly Property Variablenliste() As clsSimpleTerminalelementList
         Get
             Dim Liste As clsSimpleTerminalelementList
-            Dim slave As clsGeraet
-            Dim tos As clsDeviceBaseSystem
+            Dim myGeraet As clsGeraet
+            Dim myDevLogik As clsDeviceBaseSystem
 
             ' Only the list access below is inside the Try. These two lines run unguarded.
-            slave = Me.GetToplevelParent("")
-            tos = slave.Hardware
+            myGeraet = Me.GetToplevelParent("")
+            myDevLogik = myGeraet.Hardware
 
             Try
-                Liste = tos.VariablenListe
+                Liste = myDevLogik.VariablenListe
             Catch ex As Exception
                 Liste = New clsSimpleTerminalelementList
             End Try
@@ -395,18 +395,18 @@ Public Class clsMonitorsteuerungNational
             Knoten = XMLDoc.CreateElement("Kommando")
         End If
         Dim tce As New clsTC_Enum(GetType(eKommando))
-        Dim Carrier As String = Me.myBezeichnung & ": " & tce.ToLocalString(Me.myKommando, False)
+        Dim Knotentext As String = Me.myBezeichnung & ": " & tce.ToLocalString(Me.myKommando, False)
         Select Case myKommando
             Case eKommando.Eingangmerken
                 ' These go through the Eingang and Variable getters, so the texts come from the
                 ' current source lists.
-                Carrier &= " / " & Eingang.Text & "->" & Variable.Text
+                Knotentext &= " / " & Eingang.Text & "->" & Variable.Text
             Case eKommando.Eingangsetzen
-                Carrier &= " / " & Eingang.Text
+                Knotentext &= " / " & Eingang.Text
             Case eKommando.User
-                Carrier &= " / " & Me.myUserbefehl
+                Knotentext &= " / " & Me.myUserbefehl
         End Select
-        Knoten.InnerText = Carrier
+        Knoten.InnerText = Knotentext
 
         Return Knoten
     End Function

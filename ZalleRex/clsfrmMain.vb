@@ -529,12 +529,12 @@ Public Class clsfrmMain
   Private Sub MnuImportTE2Projekt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuImportTE2Projekt.Click
     Dim folderDialog As New System.Windows.Forms.FolderBrowserDialog
     Dim ProjektDb As String
-    Dim MotorFilename As String = ""
+    Dim Vorlagendatei As String = ""
     With folderDialog
       If IO.Directory.Exists("c:\programme\Mitse3\Projekte") Then
         .SelectedPath = "c:\programme\Mitse3\Projekte"
       End If
-      MotorFilename = "TTC 320x240.mod"
+      Vorlagendatei = "TTC 320x240.mod"
       .ShowNewFolderButton = False
       If .ShowDialog() = DialogResult.OK Then
         ' A folder "...\Projekte\Demo" gives "...\Projekte\Demo\Demo.mdb". The database must be
@@ -551,7 +551,7 @@ Public Class clsfrmMain
         Dim dummy As Object
         ' The result is late-bound, so CreateNew and ImportTE2Projekt are resolved at run time.
         ' Nothing happens when loading returns Nothing or CreateNew returns False.
-        dummy = LoadObjectfromFile(IO.Path.Combine(KonfigLokal.VorlagenBasisPfad, MotorFilename), "TE_QUAREZO")
+        dummy = LoadObjectfromFile(IO.Path.Combine(KonfigLokal.VorlagenBasisPfad, Vorlagendatei), "TE_QUAREZO")
         If dummy IsNot Nothing Then
           If dummy.CreateNew(IO.Path.GetFileName(.SelectedPath), aktProjekt.Basispfad) Then
             dummy.ImportTE2Projekt(ProjektDb)

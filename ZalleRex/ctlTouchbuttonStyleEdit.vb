@@ -309,15 +309,15 @@ Public Class ctlTouchbuttonStyleEdit
     End Sub
     Private Sub cmdSaveButtonStyle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveButtonStyle.Click
         Dim gg As clsGeraet
-        Dim fulso As String
+        Dim Stildatei As String
 
         gg = CType(myselectedObject.GetToplevelParent(""), clsGeraet)
         ' The style file path is <DatenBasisPfad>\Styles\<ButtonStyle>\<Objekttyp>.sty. For
         ' example, style "Blau" gives Styles\Blau\<Objekttyp>.sty.
-        fulso = System.IO.Path.Combine(KonfigLokal.DatenBasisPfad, "Styles")
-        fulso = System.IO.Path.Combine(fulso, myselectedObject.ButtonStyle)
-        fulso = System.IO.Path.Combine(fulso, gg.Objekttyp) & ".sty"
-        SaveObjecttoFile(myselectedObject, fulso, "Projekt", ".xml", "")
+        Stildatei = System.IO.Path.Combine(KonfigLokal.DatenBasisPfad, "Styles")
+        Stildatei = System.IO.Path.Combine(Stildatei, myselectedObject.ButtonStyle)
+        Stildatei = System.IO.Path.Combine(Stildatei, gg.Objekttyp) & ".sty"
+        SaveObjecttoFile(myselectedObject, Stildatei, "Projekt", ".xml", "")
 
     End Sub
     Private Sub cmdRestoreButtonStyle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRestoreButtonStyle.Click
@@ -330,14 +330,14 @@ Public Class ctlTouchbuttonStyleEdit
     Private Sub LoadDesignerstyle(ByVal aktButtonstyle As String)
 
         Dim gg As clsGeraet = CType(myselectedObject.GetToplevelParent(""), clsGeraet)
-        Dim fulso As String
+        Dim Stildatei As String
 
         Dim myNeueDefaults As clsDALRETROBaseTouchbuttonStyle
 
-        fulso = System.IO.Path.Combine(KonfigLokal.DatenBasisPfad, "Styles")
-        fulso = System.IO.Path.Combine(fulso, aktButtonstyle)
-        fulso = System.IO.Path.Combine(fulso, gg.Objekttyp) & ".sty"
-        myNeueDefaults = CType(LoadObjectfromFile(fulso, myselectedObject.GetType.Namespace), clsDALRETROBaseTouchbuttonStyle)
+        Stildatei = System.IO.Path.Combine(KonfigLokal.DatenBasisPfad, "Styles")
+        Stildatei = System.IO.Path.Combine(Stildatei, aktButtonstyle)
+        Stildatei = System.IO.Path.Combine(Stildatei, gg.Objekttyp) & ".sty"
+        myNeueDefaults = CType(LoadObjectfromFile(Stildatei, myselectedObject.GetType.Namespace), clsDALRETROBaseTouchbuttonStyle)
         ' If nothing is loaded, the current object stays unchanged.
         If myNeueDefaults IsNot Nothing Then
             Dim myparentptr As Object = myselectedObject.Parent
