@@ -37,9 +37,7 @@ Public Class clsPalette
         Return -1
     End Function
     Public Overrides Function Clone() As Object
-        Dim mynewtte01List As New clsPalette
-        mynewtte01List = MemberwiseClone()
-        Return mynewtte01List
+        Return MemberwiseClone()
     End Function
     Public Sub Update()
         Dim TopPrototypeNode As Object = GetToplevelParent
