@@ -73,7 +73,7 @@ Public MustInherit Class clsBefehlsart
 
   Public Overrides Function ToString() As String
     'returns devicetyp as string
-    Return CType(Devicetyp, clsDevicelist.eDevicetype).ToString
+    Return Devicetyp.ToString
   End Function
 
 #Region "XML"

@@ -111,7 +111,7 @@ Public Class clsDALRETROBaseNavigationsLeiste
                 myNewButtonliste.Add(buttonNeu)
             End If
         Next
-        myButtonliste = CType(myNewButtonliste, Object)
+        myButtonliste = myNewButtonliste
     End Sub
 
     Public Overrides Sub UpdateLook()
@@ -194,11 +194,11 @@ Public Class clsDALRETROBaseNavigationsLeiste
         Get
             ' In Seitenstil mode the parent's style is returned and the local style is ignored.
             If myQuelleButtondarstellung = eDALRETROQuelleButtonDarstellung.Seitenstil Then
-                Return CType(myParent.Buttondarstellung, Object)
+                Return myParent.Buttondarstellung
             Else
                 ' The local style is pointed back at this bar before it is handed out.
                 myButtonDarstellung.Parent = Me
-                Return CType(myButtonDarstellung, Object)
+                Return myButtonDarstellung
             End If
         End Get
         Set(ByVal Value As Object)

@@ -44,7 +44,7 @@ Public Class clsDALRETROShortTimer
         Dim bez As Xml.XmlNode = XMLDoc.CreateElement("Bezeichnung")
         AddAttribute2XMLNode(bez, "local", lc.localize("Bezeichnung"))
         ' The number and unit are joined without a space, e.g. "Timer, 5sec".
-        bez.InnerText = myBezeichnung & ", " & mySchaltzeit & CType(myZeitbereich, clsDALRETROShortTimer.eShortTimerBereich).ToString
+        bez.InnerText = myBezeichnung & ", " & mySchaltzeit & myZeitbereich.ToString
         Knoten.AppendChild(bez)
         With Knoten
             'Befehle einsammeln

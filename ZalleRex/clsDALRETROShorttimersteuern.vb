@@ -67,7 +67,7 @@ Public Class clsDALRETROShorttimersteuern
                 Dim ret As New ArrayList
                 If Not ST.Timer Is Nothing Then
                     Dim tmpTimer As clsDALRETROShortTimer
-                    For Each tmpTimer In CType(ST, Object).ShortTimer
+                    For Each tmpTimer In ST.ShortTimer
                         ret.Add(tmpTimer)
                     Next
                 End If

@@ -358,7 +358,7 @@ Public Class clsDALRETROSteuerbefehlCollection
     'Statehandling 
     '*************************************************************************************************
     Get
-      Return CType(myStatus, GlobalKonstsVars.eStatus)
+      Return myStatus
     End Get
     Set(ByVal value As GlobalKonstsVars.eStatus)
       myStatus = value

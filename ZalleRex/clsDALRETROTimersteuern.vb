@@ -67,7 +67,7 @@ Public Class clsDALRETROTimersteuern
                 Dim ret As New ArrayList
                 If Not ST.Timer Is Nothing Then
                     Dim tmpTimer As clsDALRETROTimer
-                    For Each tmpTimer In CType(ST, Object).Timer
+                    For Each tmpTimer In ST.Timer
                         ret.Add(tmpTimer.Bezeichnung)
                     Next
                 End If

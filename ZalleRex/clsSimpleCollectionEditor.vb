@@ -74,7 +74,7 @@ Public Class clsSimpleCollectionEditor
 
         ' Late-bound, so every item type created here must expose a writable Parent, or this line
         ' fails at run time.
-        CType(instance, Object).Parent = Parent
+        instance.Parent = Parent
 
         Return instance
     End Function

@@ -16,7 +16,7 @@ Public Class clsfrmBaseEditor
     Public Function Edit(ByVal oldval As Object) As Object
         OrigValue = oldval  ' zwischenspeichern, falls abgebrochen wurde
 
-        mylocalizer = ZalleRex.Divers.SetControlsBeschriftung(CType(Me, Control))
+        mylocalizer = ZalleRex.Divers.SetControlsBeschriftung(Me)
 
         If Not OrigValue Is Nothing Then
             Me.bFillFlag = True

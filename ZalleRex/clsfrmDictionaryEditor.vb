@@ -125,7 +125,7 @@ Public Class clsfrmDictionaryEditor
     End Sub
 
     Private Sub clsfrmDictionaryEditor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Divers.SetControlsBeschriftung(CType(Me, Control), Nothing, "")
+        Divers.SetControlsBeschriftung(Me, Nothing, "")
     End Sub
 
     Private Sub mnubearbeiten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnubearbeiten.Click

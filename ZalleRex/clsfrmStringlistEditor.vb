@@ -29,7 +29,7 @@ Partial Public Class clsfrmStringlistEditor
     End Sub
 
     Private Sub clsfrmStringlistEditor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Divers.SetControlsBeschriftung(DirectCast(Me, System.Windows.Forms.Control), Nothing, "")
+        Divers.SetControlsBeschriftung(Me, Nothing, "")
 
         FillTextbausteinliste()
 

@@ -24,7 +24,7 @@ Partial Public Class clsfrmTextEditor
     ''' </summary>
     Public Function Edit(ByVal oldval As String) As String
         OrigValue = oldval
-        Divers.SetControlsBeschriftung(DirectCast(Me, System.Windows.Forms.Control), Nothing, "")
+        Divers.SetControlsBeschriftung(Me, Nothing, "")
         If Not oldval Is Nothing Then Editvalue = CStr(oldval.Clone) Else Editvalue = ""
 
         ' Fills the text box before the dialog opens, which also sets the character count.
