@@ -184,7 +184,7 @@ Public Class clsBefehlsartLCN
                 ' A module of 0 or less skips the module check and gives no message. The lower
                 ' bound 5 equals minModul.
                 If myModul > 0 Then
-                    result = result Or CheckWert(myModul, 5, maxModul, "Modul", eValidateResult.Fehler, aktlog, Me, True)
+                    result = result Or CheckWert(myModul, minModul, maxModul, "Modul", eValidateResult.Fehler, aktlog, Me, True)
                 End If
         End Select
         result = result Or CheckWert(mySegment, minSegment, maxSegment, "Segment", eValidateResult.Warnung, aktlog, Me, True)
