@@ -970,7 +970,7 @@ Public Module Divers
         Dim aktzeichen As String
 
         'S/Z Controlcodes ersetzen
-        Befehl = Replace(Befehl, "<ESC>", Chr(27))
+        Befehl = Replace(Befehl, "<ESC>", vbEsc)
         Befehl = Replace(Befehl, "<CR>", Chr(13))
         Befehl = Replace(Befehl, "<LF>", Chr(10))
 

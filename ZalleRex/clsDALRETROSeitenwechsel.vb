@@ -158,19 +158,19 @@ Imports System.ComponentModel
 				Dim aktpage As clsTEObjekt = CType(GetToplevelParent("clsSeite"), clsTEObjekt)
 				If Not aktpage Is Nothing Then
 					'Vor dem Seitenwechsel muss die VARIABLE gesetzt werden: MTCOVAR_LETZTESEITE
-					VT52 = Chr(27) & "v!" & Terminalgeraet.MTCOVAR_LETZTESEITE & "," & Terminalgeraet.Seitenliste.TerminalIDof(aktpage.Bezeichnung) & ";"
+					VT52 = vbEsc & "v!" & Terminalgeraet.MTCOVAR_LETZTESEITE & "," & Terminalgeraet.Seitenliste.TerminalIDof(aktpage.Bezeichnung) & ";"
 				End If
 				aktSeite = Terminalgeraet.Seitenliste.TerminalIDof(myZielseite)
 				If aktSeite < 0 Then aktSeite = Terminalgeraet.Seitenliste(Terminalgeraet.Startseite).TerminalID
-				VT52 = VT52 & Chr(27) & "SCM" & aktSeite & ";"
+				VT52 = VT52 & vbEsc & "SCM" & aktSeite & ";"
 				Terminalgeraet.Navigationsziele.add(myZielseite)
-			Case GlobalKonstsVars.eDALRETROSeitenziele.Startseite : VT52 = Chr(27) & "SCM" & Terminalgeraet.Seitenliste(Terminalgeraet.Startseite).TerminalID & ";"
-			Case GlobalKonstsVars.eDALRETROSeitenziele.Timersetup : VT52 = Chr(27) & "SCM" & Terminalgeraet.UHRSETUPMAKRONR & ";"
+			Case GlobalKonstsVars.eDALRETROSeitenziele.Startseite : VT52 = vbEsc & "SCM" & Terminalgeraet.Seitenliste(Terminalgeraet.Startseite).TerminalID & ";"
+			Case GlobalKonstsVars.eDALRETROSeitenziele.Timersetup : VT52 = vbEsc & "SCM" & Terminalgeraet.UHRSETUPMAKRONR & ";"
 			' This reads back the variable written in the User case. Nothing is stored for it
 			' unless a User switch ran on a page first.
-			Case GlobalKonstsVars.eDALRETROSeitenziele.VorherigeSeite : VT52 = Chr(27) & "SCM" & Terminalgeraet.MTCOVAR_LETZTESEITE & "v;"
+			Case GlobalKonstsVars.eDALRETROSeitenziele.VorherigeSeite : VT52 = vbEsc & "SCM" & Terminalgeraet.MTCOVAR_LETZTESEITE & "v;"
 			' VT52 is still "" here, so &= acts as a plain assignment.
-			Case GlobalKonstsVars.eDALRETROSeitenziele.TabletopKlappe : VT52 &= Chr(27) & "R"
+			Case GlobalKonstsVars.eDALRETROSeitenziele.TabletopKlappe : VT52 &= vbEsc & "R"
 		End Select
 		Return VT52
 	End Function

@@ -126,18 +126,18 @@ Imports System.Drawing.Design
                 ' port leaves the converted sequence without a prefix.
                 Select Case CType(Parent.device, clsDeviceSerial).ComSettings.Port
                     Case 1
-                        ret = Chr(27) & "!" & "E" & trennzeichen & ret & trennzeichen
+                        ret = vbEsc & "!" & "E" & trennzeichen & ret & trennzeichen
                     Case 2
-                        ret = Chr(27) & "2O" & trennzeichen & ret & trennzeichen
+                        ret = vbEsc & "2O" & trennzeichen & ret & trennzeichen
                     Case 3
-                        ret = Chr(27) & "3O" & trennzeichen & ret & trennzeichen
+                        ret = vbEsc & "3O" & trennzeichen & ret & trennzeichen
                 End Select
             ' Example: variable 5 on port 2 gives ESC "v%5,2,**", because the prompt between the
             ' two "*" is empty.
             Case GlobalKonstsVars.eKommandoZiel.ausVariable
                 Dim prom As String = ""
                 Dim promendzeichen As String = "*"
-                ret = Chr(27) & "v" & "%" & CStr(myVariableNr) & "," & CType(Parent.device, clsDeviceSerial).ComSettings.Port.ToString
+                ret = vbEsc & "v" & "%" & CStr(myVariableNr) & "," & CType(Parent.device, clsDeviceSerial).ComSettings.Port.ToString
                 ret = ret & "," & promendzeichen
                 ret = ret & prom
                 ret = ret & promendzeichen

@@ -145,15 +145,15 @@ Public Overridable Property Bezeichnung() As String
     Public Function toGALDEVIKMacro(ByRef ObjektID As Integer, ByRef Geraet As Object) As String Implements Interfaces.IBEConvertToGALDEVIKMacro.toGALDEVIKMacro
         Dim retstring As String
         Dim ID As Integer
-        retstring = ChrW(27) & "#S0;"
-        retstring &= ChrW(27) & "PE0;"
-        retstring &= ChrW(27) & "PD;" & ChrW(27) & "Gc" & ChrW(27) & "VD" & ChrW(27) & "!L16;"
-        retstring &= ChrW(27) & "#S" & Geraet.TIMEOUTTIMEREINSTELLUNG & ",1;"
+        retstring = vbEsc & "#S0;"
+        retstring &= vbEsc & "PE0;"
+        retstring &= vbEsc & "PD;" & vbEsc & "Gc" & vbEsc & "VD" & vbEsc & "!L16;"
+        retstring &= vbEsc & "#S" & Geraet.TIMEOUTTIMEREINSTELLUNG & ",1;"
         ' The macro ID is this timer's 1-based position in the device's Timer list, so reordering
         ' the timers changes the generated code. Geraet is late-bound and must expose Timer and
         ' TIMEOUTTIMEREINSTELLUNG.
         ID = Geraet.Timer.IndexOf(Me) + 1
-        retstring &= ChrW(27) & "CA" & ID & ";"
+        retstring &= vbEsc & "CA" & ID & ";"
         Return retstring
     End Function
 

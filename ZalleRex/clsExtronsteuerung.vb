@@ -341,9 +341,9 @@ Public ReadOnly Property Eingangsliste() As clsSimpleTerminalelementList
             Case eExtronKommando.Quellemerken
                 ' Stores the input number in a variable. Variable 5 and input 3 give ESC
                 ' "v!5,3;". No port or delimiter is involved.
-                aktBefehl = ChrW(27) + "v!" + CStr(myVariableNr) + "," + myEingangNr.ToString + ";"
+                aktBefehl = vbEsc + "v!" + CStr(myVariableNr) + "," + myEingangNr.ToString + ";"
             Case eExtronKommando.Zielmerken
-                aktBefehl = ChrW(27) + "v!" + CStr(myVariableNr) + "," + myAusgangNr.ToString + ";"
+                aktBefehl = vbEsc + "v!" + CStr(myVariableNr) + "," + myAusgangNr.ToString + ";"
             Case eExtronKommando.Zielsetzen
                 aktBefehl = myEingangNr.ToString + "*" + myAusgangNr.ToString
                 Select Case mySignalart
@@ -362,11 +362,11 @@ Public ReadOnly Property Eingangsliste() As clsSimpleTerminalelementList
                 ' bare payload, for example "3*2!".
                 Select Case CType(Parent.device, clsDeviceSerial).ComSettings.Port
                     Case 1
-                        aktBefehl = ChrW(27) + "!E" + Trennzeichen1 + aktBefehl + Trennzeichen1
+                        aktBefehl = vbEsc + "!E" + Trennzeichen1 + aktBefehl + Trennzeichen1
                     Case 2
-                        aktBefehl = ChrW(27) + "2O" + Trennzeichen1 + aktBefehl + Trennzeichen1
+                        aktBefehl = vbEsc + "2O" + Trennzeichen1 + aktBefehl + Trennzeichen1
                     Case 3
-                        aktBefehl = ChrW(27) + "3O" + Trennzeichen1 + aktBefehl + Trennzeichen1
+                        aktBefehl = vbEsc + "3O" + Trennzeichen1 + aktBefehl + Trennzeichen1
                 End Select
 
             Case eExtronKommando.ZielsetzenausVar
@@ -389,7 +389,7 @@ Public ReadOnly Property Eingangsliste() As clsSimpleTerminalelementList
                 Dim Trennzeichen1 As String = CreateTrennzeichen(aktBefehl + Extronbefehl)
                 ' Example: variable 5, output 2, Audio, port 1 gives ESC "v%5,1," d "%ld*2$"
                 ' d.
-                aktBefehl = ChrW(27) + "v%" + CStr(myVariableNr) + "," + CStr(CType(Parent.device, clsDeviceSerial).ComSettings.Port)
+                aktBefehl = vbEsc + "v%" + CStr(myVariableNr) + "," + CStr(CType(Parent.device, clsDeviceSerial).ComSettings.Port)
                 aktBefehl = aktBefehl + "," + Trennzeichen1 + Extronbefehl + Trennzeichen1
             Case eExtronKommando.User
                 ' The user text is converted from its decimal view first, and the delimiter is
@@ -398,11 +398,11 @@ Public ReadOnly Property Eingangsliste() As clsSimpleTerminalelementList
                 Dim Trennzeichen1 As String = CreateTrennzeichen(aktBefehl)
                 Select Case CType(Parent.device, clsDeviceSerial).ComSettings.Port
                     Case 1
-                        aktBefehl = ChrW(27) + "!E" + Trennzeichen1 + aktBefehl + Trennzeichen1
+                        aktBefehl = vbEsc + "!E" + Trennzeichen1 + aktBefehl + Trennzeichen1
                     Case 2
-                        aktBefehl = ChrW(27) + "2O" + Trennzeichen1 + aktBefehl + Trennzeichen1
+                        aktBefehl = vbEsc + "2O" + Trennzeichen1 + aktBefehl + Trennzeichen1
                     Case 3
-                        aktBefehl = ChrW(27) + "3O" + Trennzeichen1 + aktBefehl + Trennzeichen1
+                        aktBefehl = vbEsc + "3O" + Trennzeichen1 + aktBefehl + Trennzeichen1
                 End Select
             Case eExtronKommando.Volume
 
@@ -422,7 +422,7 @@ Public ReadOnly Property Eingangsliste() As clsSimpleTerminalelementList
                         ' d.
                         Dim strVariablenbefehl As String = "%ld" + aktBefehl
                         Dim Trennzeichen As String = CreateTrennzeichen(strVariablenbefehl)
-                        aktBefehl = ChrW(27) + "v%" + CStr(myVariableNr) + "," + CStr(CType(Parent.device, clsDeviceSerial).ComSettings.Port)
+                        aktBefehl = vbEsc + "v%" + CStr(myVariableNr) + "," + CStr(CType(Parent.device, clsDeviceSerial).ComSettings.Port)
                         aktBefehl = aktBefehl + "," + Trennzeichen + strVariablenbefehl + Trennzeichen
                     Case eExtronKommandoZiel.direkt
                         ' The output number is prefixed, for example output 4 and value 30
@@ -432,11 +432,11 @@ Public ReadOnly Property Eingangsliste() As clsSimpleTerminalelementList
                         Dim Trennzeichen As String = CreateTrennzeichen(aktBefehl)
                         Select Case CType(Parent.device, clsDeviceSerial).ComSettings.Port
                             Case 1
-                                aktBefehl = ChrW(27) + "!E" + Trennzeichen + aktBefehl + Trennzeichen
+                                aktBefehl = vbEsc + "!E" + Trennzeichen + aktBefehl + Trennzeichen
                             Case 2
-                                aktBefehl = ChrW(27) + "2O" + Trennzeichen + aktBefehl + Trennzeichen
+                                aktBefehl = vbEsc + "2O" + Trennzeichen + aktBefehl + Trennzeichen
                             Case 3
-                                aktBefehl = ChrW(27) + "3O" + Trennzeichen + aktBefehl + Trennzeichen
+                                aktBefehl = vbEsc + "3O" + Trennzeichen + aktBefehl + Trennzeichen
                         End Select
                 End Select
             ' Reached only if myKommando holds a value outside the enum. A message is shown

@@ -585,10 +585,10 @@ Partial Public Class clsFormatRasterText
                     aXPos = CInt(Int((Bounds.Breite - (Len(akttextzeilen(aZeile)) * Me.myRasterFontSize.Width * Me.myZoomX)) / 2))
             End Select
 
-            Result = Result & ChrW(27) & "GP" & CStr(Bounds.XPos + aXPos) & "," & CStr(Bounds.YPos + aYPos) & ";"
+            Result = Result & vbEsc & "GP" & CStr(Bounds.XPos + aXPos) & "," & CStr(Bounds.YPos + aYPos) & ";"
             Dim akt As New clsTerminalElement(aktStringID, akttextzeilen(aZeile))
 
-            Result = Result & ChrW(27) & "GS" & Geraet.TerminalStrings.Add(akt).ToString & ";"
+            Result = Result & vbEsc & "GS" & Geraet.TerminalStrings.Add(akt).ToString & ";"
             aktStringID = akt.TerminalID
         Next
         Return Result

@@ -134,7 +134,7 @@ Public Class clsGALDEVIKPortsetzen
 
         ' For port 3, setzen with value 5 gives ESC "!p3,5;". Mask 15 with wechseln gives ESC
         ' "!p3,15,2;".
-        TextRet = ChrW(27) & "!p" & Me.myPort.ToString & ","
+        TextRet = vbEsc & "!p" & Me.myPort.ToString & ","
 
         Select Case Me.myAktion
             Case eSetGALDEVIKPortAktion.setzen

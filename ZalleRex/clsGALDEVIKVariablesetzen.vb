@@ -87,9 +87,9 @@ Imports System.ComponentModel
         ' ESC plus "V" targets a control and ESC plus "v" a variable.
         Select Case myVariableTyp
             Case eVariableTyp.Control
-                mybefehl = Chr(27) & "V"
+                mybefehl = vbEsc & "V"
             Case eVariableTyp.Variable
-                mybefehl = Chr(27) & "v"
+                mybefehl = vbEsc & "v"
 
         End Select
 

@@ -23,11 +23,11 @@
         Select Case CType(Parent.device, clsDeviceSerial).ComSettings.Port
 
             Case 1
-                Befehl = Chr(27) & "!E" & Trennzeichen & Befehl & Trennzeichen
+                Befehl = vbEsc & "!E" & Trennzeichen & Befehl & Trennzeichen
             Case 2
-                Befehl = Chr(27) & "2O" & Trennzeichen & Befehl & Trennzeichen
+                Befehl = vbEsc & "2O" & Trennzeichen & Befehl & Trennzeichen
             Case 3
-                Befehl = Chr(27) & "3O" & Trennzeichen & Befehl & Trennzeichen
+                Befehl = vbEsc & "3O" & Trennzeichen & Befehl & Trennzeichen
         End Select
         Return Befehl
     End Function

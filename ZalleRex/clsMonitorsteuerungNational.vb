@@ -286,7 +286,7 @@ Public Class clsMonitorsteuerungNational
                 ' of it.
                 T = Divers.CreateTrennzeichen(retstr)
                 ' For variable 5 and delimiter T around code C this gives ESC "v$5,TCT".
-                retstr = ChrW(27) & "v$" & myVariableNr & "," & T & retstr & T
+                retstr = vbEsc & "v$" & myVariableNr & "," & T & retstr & T
             Case eKommando.Eingangsetzen
                 Select Case Me.KommandoZiel
                     Case eKommandoZiel.direkt
@@ -297,16 +297,16 @@ Public Class clsMonitorsteuerungNational
                         ' Only ports 1 to 3 wrap the code. Any other port leaves retstr as the
                         ' bare converted code, without ESC or delimiters.
                         Select Case port
-                            Case 1 : retstr = ChrW(27) & "1O" & T & retstr & T
-                            Case 2 : retstr = ChrW(27) & "2O" & T & retstr & T
-                            Case 3 : retstr = ChrW(27) & "3O" & T & retstr & T
+                            Case 1 : retstr = vbEsc & "1O" & T & retstr & T
+                            Case 2 : retstr = vbEsc & "2O" & T & retstr & T
+                            Case 3 : retstr = vbEsc & "3O" & T & retstr & T
                         End Select
                     Case eKommandoZiel.ausVariable
                         Ts = ""
                         Te = "*"
                         ' The variable number and the serial port are joined. With Ts empty the
                         ' tail is "**", so variable 5 on port 2 gives ESC "v%5,2,**".
-                        Wert = ChrW(27) & "v%" & myVariableNr & "," & CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port.ToString
+                        Wert = vbEsc & "v%" & myVariableNr & "," & CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port.ToString
                         retstr = Wert & "," & Te & Ts & Te
                 End Select
             Case eKommando.User
@@ -316,9 +316,9 @@ Public Class clsMonitorsteuerungNational
                 T = Divers.CreateTrennzeichen(retstr)
                 port = CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port
                 Select Case port
-                    Case 1 : retstr = ChrW(27) & "1O" & T & retstr & T
-                    Case 2 : retstr = ChrW(27) & "2O" & T & retstr & T
-                    Case 3 : retstr = ChrW(27) & "3O" & T & retstr & T
+                    Case 1 : retstr = vbEsc & "1O" & T & retstr & T
+                    Case 2 : retstr = vbEsc & "2O" & T & retstr & T
+                    Case 3 : retstr = vbEsc & "3O" & T & retstr & T
                 End Select
         End Select
 

@@ -304,7 +304,7 @@ Public Class clsSerialCom
     ''' </summary>
     Function GetGALDEVIKParameter(ByVal sBefehl As String) As String
         Dim laenge As Integer = Len(sBefehl)
-        sBefehl = Chr(27) & sBefehl
+        sBefehl = vbEsc & sBefehl
 
         ' The first read discards pending input and ends once the line has been quiet for 500 ms.
         Dim sResponse As String = ""
@@ -330,7 +330,7 @@ Public Class clsSerialCom
     ''' </summary>
     Function GetRCParameter(ByVal sBefehl As String) As String
         Dim laenge As Integer = Len(sBefehl)
-        sBefehl = Chr(27) & sBefehl
+        sBefehl = vbEsc & sBefehl
 
         Dim sResponse As String = ""
         'Puffer löschen

@@ -374,9 +374,9 @@ Public Class clsXantechsteuerung
         Dim myText As String = ""
         Select Case myKommando
             Case eXantechKommando.Quellemerken
-                myText = Chr(27) & "v!" & myVariableNr & "," & myEingangNr.ToString & ";"
+                myText = vbEsc & "v!" & myVariableNr & "," & myEingangNr.ToString & ";"
             Case eXantechKommando.Zielmerken
-                myText = Chr(27) & "v!" & myVariableNr & "," & myZoneNr.ToString & ";"
+                myText = vbEsc & "v!" & myVariableNr & "," & myZoneNr.ToString & ";"
             Case eXantechKommando.Zielsetzen
                 Dim myAppendStr As String = "!" & myEingangNr.ToString & "SS" & myZoneNr.ToString & "+"
                 ' The separator is derived from the text it encloses, so it has to be computed
@@ -385,29 +385,29 @@ Public Class clsXantechsteuerung
                 Dim trennzeichen As String = Divers.CreateTrennzeichen(myText & myAppendStr)
                 Select Case CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port
                     Case 1 To 1
-                        myText = Chr(27) & "!E" & trennzeichen & myText & myAppendStr & trennzeichen
+                        myText = vbEsc & "!E" & trennzeichen & myText & myAppendStr & trennzeichen
                     Case 2 To 2
-                        myText = Chr(27) & "2O" & trennzeichen & myText & myAppendStr & trennzeichen
+                        myText = vbEsc & "2O" & trennzeichen & myText & myAppendStr & trennzeichen
                     Case 3 To 3
-                        myText = Chr(27) & "3O" & trennzeichen & myText & myAppendStr & trennzeichen
+                        myText = vbEsc & "3O" & trennzeichen & myText & myAppendStr & trennzeichen
                 End Select
             Case eXantechKommando.ZielsetzenausVar
                 Dim myAppendStr As String = "!%ld" & "SS" & myZoneNr.ToString & "+"
                 Dim trennzeichen As String = Divers.CreateTrennzeichen(myText & myAppendStr)
                 ' Example with variable 5 and zone 2 on port 1: ESC "v%5,1," then the separator,
                 ' "!%ldSS2+" and the separator again.
-                myText = Chr(27) & "v%" & myVariableNr & "," & CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port.ToString
+                myText = vbEsc & "v%" & myVariableNr & "," & CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port.ToString
                 myText = myText & "," & trennzeichen & myAppendStr & trennzeichen
             Case eXantechKommando.User
                 myText = Divers.ConvertFromDecimalview(myUserbefehl)
                 Dim trennzeichen As String = Divers.CreateTrennzeichen(myText)
                 Select Case CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port
                     Case 1 To 1
-                        myText = Chr(27) & "!E" & trennzeichen & myText & trennzeichen
+                        myText = vbEsc & "!E" & trennzeichen & myText & trennzeichen
                     Case 2 To 2
-                        myText = Chr(27) & "2O" & trennzeichen & myText & trennzeichen
+                        myText = vbEsc & "2O" & trennzeichen & myText & trennzeichen
                     Case 3 To 3
-                        myText = Chr(27) & "3O" & trennzeichen & myText & trennzeichen
+                        myText = vbEsc & "3O" & trennzeichen & myText & trennzeichen
                 End Select
             Case eXantechKommando.Volume
                 ' Kommando-Teil VOL+ erzeugen
@@ -427,7 +427,7 @@ Public Class clsXantechsteuerung
                     Case eXantechKommandoZiel.ausVariable
                         Dim myappend As String = "%ld" & myText
                         Dim trennzeichen As String = Divers.CreateTrennzeichen(myappend)
-                        myText = Chr(27) & "v%" & myVariableNr & "," & CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port.ToString
+                        myText = vbEsc & "v%" & myVariableNr & "," & CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port.ToString
                         myText = myText & "," & trennzeichen & myappend & trennzeichen
                     Case eXantechKommandoZiel.direkt
                         ' The zone number goes in front of the "!" command, e.g. zone 2 with
@@ -439,11 +439,11 @@ Public Class clsXantechsteuerung
                         ' In Xantech von 1-3 dagegen. 
                         Select Case CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port
                             Case 1 To 1
-                                myText = Chr(27) & "!E" & trennzeichen & myText & trennzeichen
+                                myText = vbEsc & "!E" & trennzeichen & myText & trennzeichen
                             Case 2 To 2
-                                myText = Chr(27) & "2O" & trennzeichen & myText & trennzeichen
+                                myText = vbEsc & "2O" & trennzeichen & myText & trennzeichen
                             Case 3 To 3
-                                myText = Chr(27) & "3O" & trennzeichen & myText & trennzeichen
+                                myText = vbEsc & "3O" & trennzeichen & myText & trennzeichen
                         End Select
                 End Select
             Case Else
