@@ -136,8 +136,7 @@ Public Class clsDALRETROBaseNavigationsLeiste
 
     Private Function CreatePreview(ByVal Zustand As clsDALRETROBaseTouchbutton.eButtonState) As Bitmap
         Dim bounds As New Rectangle(New Point(0, 0), Me.myBegrenzung.Bounds.Size)
-        Dim retbmp As Bitmap = Me.Preview(bounds.Size)
-        Return retbmp
+        Return Me.Preview(bounds.Size)
     End Function
 #End Region
 

@@ -503,48 +503,39 @@ Public Class clsDALRETROBaseTimerList
 #Region "TypeDescriptor"
 	'ICustomTypeDescriptor
 	Public Function GetComponentName() As String Implements ICustomTypeDescriptor.GetComponentName
-		Dim result As String = TypeDescriptor.GetComponentName(Me, True)
-		Return result
+		Return TypeDescriptor.GetComponentName(Me, True)
 	End Function
 
 	Public Function GetClassName() As String Implements ICustomTypeDescriptor.GetClassName
-		Dim result As String = TypeDescriptor.GetClassName(Me, True)
-		Return result
+		Return TypeDescriptor.GetClassName(Me, True)
 	End Function
 
 	Public Function GetAttributes() As System.ComponentModel.AttributeCollection Implements ICustomTypeDescriptor.GetAttributes
-		Dim result As AttributeCollection = TypeDescriptor.GetAttributes(Me, True)
-		Return result
+		Return TypeDescriptor.GetAttributes(Me, True)
 	End Function
 
 	Public Function GetConverter() As System.ComponentModel.TypeConverter Implements ICustomTypeDescriptor.GetConverter
-		Dim result As TypeConverter = TypeDescriptor.GetConverter(Me, True)
-		Return result
+		Return TypeDescriptor.GetConverter(Me, True)
 	End Function
 
 	Public Function GetDefaultEvent() As System.ComponentModel.EventDescriptor Implements ICustomTypeDescriptor.GetDefaultEvent
-		Dim result As EventDescriptor = TypeDescriptor.GetDefaultEvent(Me, True)
-		Return result
+		Return TypeDescriptor.GetDefaultEvent(Me, True)
 	End Function
 
 	Public Function GetDefaultProperty() As System.ComponentModel.PropertyDescriptor Implements ICustomTypeDescriptor.GetDefaultProperty
-		Dim result As PropertyDescriptor = TypeDescriptor.GetDefaultProperty(Me, True)
-		Return result
+		Return TypeDescriptor.GetDefaultProperty(Me, True)
 	End Function
 
 	Public Function GetEditor(ByVal Editorbasetype As System.Type) As Object Implements ICustomTypeDescriptor.GetEditor
-		Dim result As Object = TypeDescriptor.GetEditor(Me, Editorbasetype, True)
-		Return result
+		Return TypeDescriptor.GetEditor(Me, Editorbasetype, True)
 	End Function
 
 	Public Function GetEvents(ByVal att() As System.Attribute) As System.ComponentModel.EventDescriptorCollection Implements ICustomTypeDescriptor.GetEvents
-		Dim result As EventDescriptorCollection = TypeDescriptor.GetEvents(Me, att, True)
-		Return result
+		Return TypeDescriptor.GetEvents(Me, att, True)
 	End Function
 
 	Public Function GetEvents() As System.ComponentModel.EventDescriptorCollection Implements ICustomTypeDescriptor.GetEvents
-		Dim result As EventDescriptorCollection = TypeDescriptor.GetEvents(Me, True)
-		Return result
+		Return TypeDescriptor.GetEvents(Me, True)
 	End Function
 
 	Public Function GetProperties(ByVal att() As System.Attribute) As System.ComponentModel.PropertyDescriptorCollection Implements ICustomTypeDescriptor.GetProperties
@@ -560,8 +551,7 @@ Public Class clsDALRETROBaseTimerList
 	End Function
 
 	Public Function GetProperties() As System.ComponentModel.PropertyDescriptorCollection Implements ICustomTypeDescriptor.GetProperties
-		Dim result As PropertyDescriptorCollection = TypeDescriptor.GetProperties(Me, True)
-		Return result
+		Return TypeDescriptor.GetProperties(Me, True)
 	End Function
 
 	Public Function GetPropertyOwner(ByVal pd As System.ComponentModel.PropertyDescriptor) As Object Implements ICustomTypeDescriptor.GetPropertyOwner

@@ -105,8 +105,7 @@ Public Class clsDALRETROShortTimer
     End Function
 
     Function toGALDEVIKMacro(ByRef ObjektID As Integer, ByRef Geraet As Object) As String Implements Interfaces.IBEConvertToGALDEVIKMacro.toGALDEVIKMacro
-        Dim command As String = ""
-        Return command
+        Return ""
     End Function
 
 #Region "Versioning Serialisierung"

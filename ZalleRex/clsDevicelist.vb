@@ -45,13 +45,11 @@ Public Class clsDevicelist
     Public Function GetComponentName() As String Implements System.ComponentModel.ICustomTypeDescriptor.GetComponentName
         ' All members pass True for noCustomTypeDesc, so TypeDescriptor reads the class metadata
         ' directly instead of calling back into this descriptor, which would recurse.
-        Dim aktName As String = TypeDescriptor.GetComponentName(Me, True)
-        Return aktName
+        Return TypeDescriptor.GetComponentName(Me, True)
     End Function
 
     Public Function GetClassName() As String Implements System.ComponentModel.ICustomTypeDescriptor.GetClassName
-        Dim aktname As String = TypeDescriptor.GetClassName(Me, True)
-        Return aktname
+        Return TypeDescriptor.GetClassName(Me, True)
     End Function
 
     Public Function GetAttributes() As System.ComponentModel.AttributeCollection Implements System.ComponentModel.ICustomTypeDescriptor.GetAttributes
@@ -59,33 +57,27 @@ Public Class clsDevicelist
     End Function
 
     Public Function GetConverter() As System.ComponentModel.TypeConverter Implements System.ComponentModel.ICustomTypeDescriptor.GetConverter
-        Dim akt As TypeConverter = TypeDescriptor.GetConverter(Me, True)
-        Return akt
+        Return TypeDescriptor.GetConverter(Me, True)
     End Function
 
     Public Function GetDefaultEvent() As System.ComponentModel.EventDescriptor Implements System.ComponentModel.ICustomTypeDescriptor.GetDefaultEvent
-        Dim aktevent As EventDescriptor = TypeDescriptor.GetDefaultEvent(Me, True)
-        Return aktevent
+        Return TypeDescriptor.GetDefaultEvent(Me, True)
     End Function
 
     Public Function GetDefaultProperty() As System.ComponentModel.PropertyDescriptor Implements System.ComponentModel.ICustomTypeDescriptor.GetDefaultProperty
-        Dim akt As PropertyDescriptor = TypeDescriptor.GetDefaultProperty(Me, True)
-        Return akt
+        Return TypeDescriptor.GetDefaultProperty(Me, True)
     End Function
 
     Public Function GetEditor(ByVal Editorbasetype As System.Type) As Object Implements System.ComponentModel.ICustomTypeDescriptor.GetEditor
-        Dim akteditor As Object = TypeDescriptor.GetEditor(Me, Editorbasetype, True)
-        Return akteditor
+        Return TypeDescriptor.GetEditor(Me, Editorbasetype, True)
     End Function
 
     Public Function GetEvents(ByVal att() As System.Attribute) As System.ComponentModel.EventDescriptorCollection Implements System.ComponentModel.ICustomTypeDescriptor.GetEvents
-        Dim akt As EventDescriptorCollection = TypeDescriptor.GetEvents(Me, att, True)
-        Return akt
+        Return TypeDescriptor.GetEvents(Me, att, True)
     End Function
 
     Public Function GetEvents() As System.ComponentModel.EventDescriptorCollection Implements System.ComponentModel.ICustomTypeDescriptor.GetEvents
-        Dim akt As EventDescriptorCollection = TypeDescriptor.GetEvents(Me, True)
-        Return akt
+        Return TypeDescriptor.GetEvents(Me, True)
     End Function
 
     ''' <summary>

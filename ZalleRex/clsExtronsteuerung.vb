@@ -524,8 +524,7 @@ Public ReadOnly Property Eingangsliste() As clsSimpleTerminalelementList
     ''' Always returns ok; no setting is checked.
     ''' </summary>
     Public Overrides Function validate(ByRef aktlog As clsLog) As eValidateResult
-        Dim myVR As eValidateResult = eValidateResult.ok
-        Return myVR
+        Return eValidateResult.ok
     End Function
     ''' <summary>
     ''' A new "Kommando" element is created only when Knoten is Nothing. Because Knoten is

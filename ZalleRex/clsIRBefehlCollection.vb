@@ -32,18 +32,14 @@ Public Class clsIRBefehlCollection
     'Default-Type-Descriptors
 
     Function GetComponentName() As String Implements ICustomTypeDescriptor.GetComponentName
-        Dim ret As String
         ' Passing True bypasses this class's own descriptor. Without it, TypeDescriptor would call
         ' back into these methods and recurse.
-        ret = System.ComponentModel.TypeDescriptor.GetComponentName(Me, True)
-        Return ret
+        Return System.ComponentModel.TypeDescriptor.GetComponentName(Me, True)
     End Function
 
 
     Function GetClassName() As String Implements ICustomTypeDescriptor.GetClassName
-        Dim ret As String
-        ret = System.ComponentModel.TypeDescriptor.GetClassName(Me, True)
-        Return ret
+        Return System.ComponentModel.TypeDescriptor.GetClassName(Me, True)
     End Function
 
     Function GetAttributes() As System.ComponentModel.AttributeCollection Implements ICustomTypeDescriptor.GetAttributes

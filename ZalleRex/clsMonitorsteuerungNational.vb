@@ -375,8 +375,7 @@ Public Class clsMonitorsteuerungNational
     ''' </history>
     Public Overrides Function validate(ByRef aktlog As clsLog) As GlobalKonstsVars.eValidateResult
         ' No checks are made, so this always reports ok.
-        Dim ret As GlobalKonstsVars.eValidateResult = eValidateResult.ok
-        Return ret
+        Return eValidateResult.ok
     End Function
 
     ''' <summary>

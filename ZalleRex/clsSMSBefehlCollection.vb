@@ -30,13 +30,11 @@ Public Class clsSMSBefehlCollection
     End Sub
 
     Public Function GetComponentName() As String Implements ICustomTypeDescriptor.GetComponentName
-        Dim name As String = TypeDescriptor.GetComponentName(Me, True)
-        Return name
+        Return TypeDescriptor.GetComponentName(Me, True)
     End Function
 
     Public Function GetClassName() As String Implements ICustomTypeDescriptor.GetClassName
-        Dim name As String = TypeDescriptor.GetClassName(Me, True)
-        Return name
+        Return TypeDescriptor.GetClassName(Me, True)
     End Function
 
     Public Function GetAttributes() As AttributeCollection Implements ICustomTypeDescriptor.GetAttributes

@@ -157,8 +157,7 @@ Public Class clsTerminalElementList : Inherits ArrayList : Implements Interfaces
     ''' </summary>
     Default Public Overloads ReadOnly Property Item(ByVal Text As String) As clsTerminalElement
         Get
-            Dim element As clsTerminalElement = Find(Text, eFindMode.Text)
-            Return element
+            Return Find(Text, eFindMode.Text)
         End Get
     End Property
 

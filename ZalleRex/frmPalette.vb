@@ -100,9 +100,7 @@ End Class
     Inherits clsHierarchicalElementlist
     <XmlIgnore()> Public AllowAddRemove As Boolean = True
     Public Overrides Function Clone() As Object
-        Dim mynewTerminalelementList As New clsSimpleTerminalelementList
-        mynewTerminalelementList = MemberwiseClone()
-        Return mynewTerminalelementList
+        Return MemberwiseClone()
     End Function
     Public Function FindFromData(ByVal aktData As String) As clsTerminalElement
         Dim aktElement As clsTerminalElement
