@@ -37,9 +37,7 @@ Public Class clsPalette
         Return -1
     End Function
     Public Overrides Function Clone() As Object
-        Dim mynewtte01List As New clsPalette
-        mynewtte01List = MemberwiseClone()
-        Return mynewtte01List
+        Return MemberwiseClone()
     End Function
     Public Sub Update()
         Dim TopPrototypeNode As Object = GetToplevelParent
@@ -102,9 +100,7 @@ End Class
     Inherits clsHierarchicalElementlist
     <XmlIgnore()> Public AllowAddRemove As Boolean = True
     Public Overrides Function Clone() As Object
-        Dim mynewTerminalelementList As New clsSimpleTerminalelementList
-        mynewTerminalelementList = MemberwiseClone()
-        Return mynewTerminalelementList
+        Return MemberwiseClone()
     End Function
     Public Function FindFromData(ByVal aktData As String) As clsTerminalElement
         Dim aktElement As clsTerminalElement
