@@ -36,29 +36,29 @@ Imports ZalleRex
             Knoten = XMLDoc.CreateElement("Nav")
         End If
 
-        Dim Verzweigung As XmlNode = XMLDoc.CreateElement("Bezeichnung")
-        Divers.AddAttribute2XMLNode(Verzweigung, "local", myLocalizer.localize(Me.GetType.Namespace & ".Bezeichnung", ""))
-        Verzweigung.InnerText = Me.myBezeichnung
-        Knoten.AppendChild(Verzweigung)
+        Dim ChildNode As XmlNode = XMLDoc.CreateElement("Bezeichnung")
+        Divers.AddAttribute2XMLNode(ChildNode, "local", myLocalizer.localize(Me.GetType.Namespace & ".Bezeichnung", ""))
+        ChildNode.InnerText = Me.myBezeichnung
+        Knoten.AppendChild(ChildNode)
 
-        Verzweigung = XMLDoc.CreateElement("Beschreibung")
-        Divers.AddAttribute2XMLNode(Verzweigung, "local", myLocalizer.localize("Beschreibung", ""))
-        Verzweigung.InnerText = Me.myBeschreibung
-        Knoten.AppendChild(Verzweigung)
+        ChildNode = XMLDoc.CreateElement("Beschreibung")
+        Divers.AddAttribute2XMLNode(ChildNode, "local", myLocalizer.localize("Beschreibung", ""))
+        ChildNode.InnerText = Me.myBeschreibung
+        Knoten.AppendChild(ChildNode)
 
-        Verzweigung = XMLDoc.CreateElement("Beschriftung")
-        Divers.AddAttribute2XMLNode(Verzweigung, "local", myLocalizer.localize(Me.GetType.Namespace & ".Beschriftung", ""))
-        Verzweigung.InnerText = Me.myBeschriftung
-        Knoten.AppendChild(Verzweigung)
+        ChildNode = XMLDoc.CreateElement("Beschriftung")
+        Divers.AddAttribute2XMLNode(ChildNode, "local", myLocalizer.localize(Me.GetType.Namespace & ".Beschriftung", ""))
+        ChildNode.InnerText = Me.myBeschriftung
+        Knoten.AppendChild(ChildNode)
 
-        Verzweigung = XMLDoc.CreateElement("Zielseite")
-        Divers.AddAttribute2XMLNode(Verzweigung, "local", myLocalizer.localize(Me.GetType.Namespace & ".Zielseite", ""))
+        ChildNode = XMLDoc.CreateElement("Zielseite")
+        Divers.AddAttribute2XMLNode(ChildNode, "local", myLocalizer.localize(Me.GetType.Namespace & ".Zielseite", ""))
         ' Each name is followed by a comma, so ["A"] gives "A,". An empty list leaves the element
         ' text empty.
         For Each anzuzeigenderTimer As String In myanzuzeigendeTimer
-            Verzweigung.InnerText &= anzuzeigenderTimer & ","
+            ChildNode.InnerText &= anzuzeigenderTimer & ","
         Next
-        Knoten.AppendChild(Verzweigung)
+        Knoten.AppendChild(ChildNode)
 
         Return Knoten
     End Function

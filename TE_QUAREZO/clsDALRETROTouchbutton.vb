@@ -100,9 +100,9 @@ Public Class clsDALRETROTouchbutton
 
 
         Dim myZList As clsTerminalElement
-        Dim obl As String
+        Dim Bildmakro As String
         Dim pressedz As Integer
-        Dim NAMEOBJEKT, tmpMakro As String
+        Dim BildmakroGedrueckt, tmpMakro As String
         Dim tmpNamebutton As String
 
         '*** Startbilder für Button ermitteln, Klasse default Buttondarstellung -> Grafik in Makro umwandeln
@@ -116,17 +116,17 @@ Public Class clsDALRETROTouchbutton
         '
         ' Makro erstellen für Grafik nach Pressed bzw Active
         '
-        NAMEOBJEKT = GetButtonBMPMakro(eButtonState.pressed)
+        BildmakroGedrueckt = GetButtonBMPMakro(eButtonState.pressed)
         If Me.myIsActive Then
-            obl = GetButtonBMPMakro(eButtonState.active)
+            Bildmakro = GetButtonBMPMakro(eButtonState.active)
         Else
-            obl = GetButtonBMPMakro(eButtonState.normal)
+            Bildmakro = GetButtonBMPMakro(eButtonState.normal)
         End If
 
 
         ' The resting image is drawn inline and stored again as the short-press and release
         ' macros, so both redraw it.
-        tmpMakro &= obl
+        tmpMakro &= Bildmakro
 
         ' Touchbutton
         tmpMakro &= Chr(27) & "Pk" & ObjektID & ","
@@ -141,7 +141,7 @@ Public Class clsDALRETROTouchbutton
         ' 1. Klick Makro aufbewahren für spätere Verwendung
         tmpNamebutton = myParent.bezeichnung & "_" & myBezeichnung
 
-        myZList = New clsTerminalElement(tmpNamebutton & "_Kurz", obl)
+        myZList = New clsTerminalElement(tmpNamebutton & "_Kurz", Bildmakro)
         ' das Makro in der Geräteliste der Makros verewigen
         pressedz = Geraet.Terminalmakros.add(myZList)
 
@@ -168,7 +168,7 @@ Public Class clsDALRETROTouchbutton
 
 
         ' 2. los Makro aufbewahren für spätere Verwendung
-        myZList = New clsTerminalElement(tmpNamebutton & "_los", obl)
+        myZList = New clsTerminalElement(tmpNamebutton & "_los", Bildmakro)
         ' das Makro in der Geräteliste der Makros verewigen
         pressedz = Geraet.Terminalmakros.add(myZList)
 
@@ -177,7 +177,7 @@ Public Class clsDALRETROTouchbutton
         '
         ' 4. auf DOWN Makro (Datenfeld tief)
         '
-        myZList = New clsTerminalElement(tmpNamebutton & "_down", NAMEOBJEKT)
+        myZList = New clsTerminalElement(tmpNamebutton & "_down", BildmakroGedrueckt)
         ' das Makro in der Geräteliste der Makros verewigen
         pressedz = Geraet.Terminalmakros.add(myZList)
 

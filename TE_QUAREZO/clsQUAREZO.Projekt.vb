@@ -47,8 +47,8 @@ Partial Public Class clsQUAREZO
             Dim fi As FileInfo
             For Each fi In fontdir.GetFiles("*.fnt")
                 Dim fontname As String = System.IO.Path.GetFileNameWithoutExtension(fi.Name)
-                Dim dphd As New ZalleRex.clsTerminalElement(fontname, fi.FullName)
-                RasterFontliste.Add(dphd)
+                Dim aktElement As New ZalleRex.clsTerminalElement(fontname, fi.FullName)
+                RasterFontliste.Add(aktElement)
             Next
         Catch ex As Exception
             MsgBox("Cannot list files in " & SubDirs(ZalleRex.GlobalKonstsVars.eObjektListTyp.FONT).SubDir & " / " & ex.ToString)
