@@ -96,7 +96,7 @@ Public Class clsfrmProjekte
         Dim gerät As clsGeraet
         Dim Projekt As clsProjekt
         Dim newElement As clsTerminalElement
-        Dim CO As Integer
+        Dim SlashPos As Integer
         Dim sPath As String
 
         Elememt = DirectCast(sender, Windows.Forms.MenuItem)
@@ -121,11 +121,11 @@ Public Class clsfrmProjekte
 
                     sPath = e.SelectedObjectPath
                     ' InStrRev gives the 1-based position of the last backslash, so Substring(0,
-                    ' CO - 1) keeps the folder without it. For example, "C:\P\a.mod" gives 5,
+                    ' SlashPos - 1) keeps the folder without it. For example, "C:\P\a.mod" gives 5,
                     ' which leaves "C:\P". A path with no backslash is passed on unchanged.
-                    CO = InStrRev(sPath, "\")
-                    If CO > 0 Then
-                        sPath = sPath.Substring(0, CO - 1)
+                    SlashPos = InStrRev(sPath, "\")
+                    If SlashPos > 0 Then
+                        sPath = sPath.Substring(0, SlashPos - 1)
                     End If
 
                     gerät.CreateNew("", sPath)
@@ -164,7 +164,7 @@ Public Class clsfrmProjekte
 
     Private Sub CtlProjektListe_SetContextmenu(ByVal Menue As System.Windows.Forms.ContextMenu, ByVal isDirectory As Boolean) Handles CtlProjektListe.SetContextmenu
 
-        Dim Anzahl As System.Int32
+        Dim i As System.Int32
         Dim Element As MenuItem
         Dim temp As Boolean = False
 
@@ -183,8 +183,8 @@ Public Class clsfrmProjekte
         End If
 
         ' Starts at 1 so the project entry is skipped. With no devices the loop does not run.
-        For Anzahl = 1 To Element.MenuItems.Count - 1
-            Element.MenuItems(Anzahl).Enabled = temp
+        For i = 1 To Element.MenuItems.Count - 1
+            Element.MenuItems(i).Enabled = temp
         Next
 
         If isDirectory Then

@@ -55,8 +55,8 @@ Public Class clsfrmSeiten
     ''' </summary>
     Private Sub CtlSeitenliste_SelectedNodeChanged(ByVal sender As Object, ByVal e As ctlObjectTree.eObjektTreeEventArgs) Handles CtlSeitenliste.NodeClicked
         If Not e.isDirectoryEntry Then
-            Dim quickinfopfa As String
-            quickinfopfa = System.IO.Path.GetFileNameWithoutExtension(e.SelectedObjectPath)
+            Dim Seitenname As String
+            Seitenname = System.IO.Path.GetFileNameWithoutExtension(e.SelectedObjectPath)
 
             If System.IO.Path.GetExtension(e.SelectedObjectPath) = ".mod" Then
                 ctlSeitenvorschau.Clear()
@@ -65,14 +65,14 @@ Public Class clsfrmSeiten
             Else
                 ' For "start.pgx" this tries Seiten\start.jpg first, then loads Seiten\start.pge
                 ' as a WMF.
-                If System.IO.File.Exists(myaktgeraet.Basispfad & "\Seiten\" & quickinfopfa & ".jpg") Then
-                    ctlSeitenvorschau.LoadPicture(myaktgeraet.Basispfad & "\Seiten\" & quickinfopfa & ".jpg", WELRONEX.MetaDraw.PictureSource.Picture)
-                ElseIf System.IO.File.Exists(myaktgeraet.Basispfad & "\Seiten\" & quickinfopfa & ".pge") Then
-                    ctlSeitenvorschau.LoadPicture(myaktgeraet.Basispfad & "\Seiten\" & quickinfopfa & ".pge", WELRONEX.MetaDraw.PictureSource.Picture, WELRONEX.MetaDraw.PictureType.Metafile)
+                If System.IO.File.Exists(myaktgeraet.Basispfad & "\Seiten\" & Seitenname & ".jpg") Then
+                    ctlSeitenvorschau.LoadPicture(myaktgeraet.Basispfad & "\Seiten\" & Seitenname & ".jpg", WELRONEX.MetaDraw.PictureSource.Picture)
+                ElseIf System.IO.File.Exists(myaktgeraet.Basispfad & "\Seiten\" & Seitenname & ".pge") Then
+                    ctlSeitenvorschau.LoadPicture(myaktgeraet.Basispfad & "\Seiten\" & Seitenname & ".pge", WELRONEX.MetaDraw.PictureSource.Picture, WELRONEX.MetaDraw.PictureType.Metafile)
                 Else
                     ctlSeitenvorschau.LoadPicture("", WELRONEX.MetaDraw.PictureSource.Picture)
                 End If
-                frmMain.ActivateForm(quickinfopfa)
+                frmMain.ActivateForm(Seitenname)
             End If
         End If
     End Sub
@@ -100,9 +100,9 @@ Public Class clsfrmSeiten
             If e.isDirectoryEntry Then
                 MsgBox("M_1109")
             Else
-                Dim Dateicontent, DateiJpg As String
-                Dateicontent = System.IO.Path.GetFileNameWithoutExtension(e.SelectedObjectPath)
-                DateiJpg = System.IO.Path.GetDirectoryName(e.SelectedObjectPath) & "\" & Dateicontent & ".jpg"
+                Dim Seitenname, DateiJpg As String
+                Seitenname = System.IO.Path.GetFileNameWithoutExtension(e.SelectedObjectPath)
+                DateiJpg = System.IO.Path.GetDirectoryName(e.SelectedObjectPath) & "\" & Seitenname & ".jpg"
                 System.IO.File.Delete(e.SelectedObjectPath)
                 System.IO.File.Delete(DateiJpg)
             End If

@@ -208,14 +208,14 @@ Public Class ctlColorSelektor
                 .Location = kachelPosition
                 .Size = kachelSize
                 'die zukünftige Farbe zwischenspeichern
-                Dim kachelBrush As Color = CType(myPalette.Item(aktKachelIndex), Color)
-                .BackColor = kachelBrush
+                Dim kachelFarbe As Color = CType(myPalette.Item(aktKachelIndex), Color)
+                .BackColor = kachelFarbe
                 .BorderStyle = FarbkachelDefaultborder
                 ' Palette index, read back by MouseEnter and the edit menu.
                 .Tag = aktKachelIndex
                 .ContextMenu = ctlContextMenu
 
-                ctltooltip.SetToolTip(myPanel, (New clsColorlight(kachelBrush)).ToString)
+                ctltooltip.SetToolTip(myPanel, (New clsColorlight(kachelFarbe)).ToString)
 
                 AddHandler .Click, AddressOf Me.Farbkachel_Click
                 AddHandler .DoubleClick, AddressOf Me.Farbkachel_DblClick

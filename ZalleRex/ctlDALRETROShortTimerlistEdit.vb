@@ -117,7 +117,7 @@ Public Class ctlDALRETROShortTimerlistEdit
 
     Private Sub cmdAddTimer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddTimer.Click
 
-        Dim newREgler As clsDALRETROShortTimer
+        Dim newTimer As clsDALRETROShortTimer
 
         ' Only ordinary users are stopped; other user levels may go past maxTimer.
         If myselectedObject.Count > myselectedObject.maxTimer Then
@@ -129,12 +129,12 @@ Public Class ctlDALRETROShortTimerlistEdit
 
         cmdAddTimer.Enabled = False
 
-        newREgler = New clsDALRETROShortTimer
+        newTimer = New clsDALRETROShortTimer
         ' The name counts from the list size, e.g. with 2 timers the new one is "Kurzzeit-Timer3".
-        newREgler.Bezeichnung = "Kurzzeit-Timer" & (myselectedObject.Count + 1).ToString
-        newREgler.Parent = myselectedObject
+        newTimer.Bezeichnung = "Kurzzeit-Timer" & (myselectedObject.Count + 1).ToString
+        newTimer.Parent = myselectedObject
 
-        myselectedObject.Add(newREgler)
+        myselectedObject.Add(newTimer)
         If myTimerbutton Is Nothing = False Then
             'beim ersten eintrag wird automatisch der anzuzeigende Piktogramm festgelegt.
             'so schaut es bei der Bedienung schöner aus. Außerdem sind in englischen Versionen schon toolkits zugewiesen...
@@ -142,7 +142,7 @@ Public Class ctlDALRETROShortTimerlistEdit
                 ' The first timer becomes the only one the button shows, replacing whatever names
                 ' the button held.
                 CType(myTimerbutton, Interfaces.iBETimerbutton).anzuzeigendeTimer.Clear()
-                CType(myTimerbutton, Interfaces.iBETimerbutton).anzuzeigendeTimer.Add(newREgler.Bezeichnung)
+                CType(myTimerbutton, Interfaces.iBETimerbutton).anzuzeigendeTimer.Add(newTimer.Bezeichnung)
             Else
                 ' Saves the current checkbox choices to the button first, because ShowProperties
                 ' reloads the checkboxes from the button.
@@ -181,7 +181,7 @@ Public Class ctlDALRETROShortTimerlistEdit
 
     Private Sub cmdCopyTimer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopyTimer.Click
 
-        Dim newREgler As clsDALRETROShortTimer
+        Dim newTimer As clsDALRETROShortTimer
 
         If myselectedObject.Count > myselectedObject.maxTimer Then
             If aktUserlevel = eUserLevel.user Then
@@ -196,10 +196,10 @@ Public Class ctlDALRETROShortTimerlistEdit
         ' does.
         If aktTimer Is Nothing = False Then
 
-            newREgler = aktTimer.Clone
-            newREgler.Bezeichnung = "Kurzzeit-Timer" & (myselectedObject.Count + 1).ToString
-            newREgler.Parent = myselectedObject
-            myselectedObject.Add(newREgler)
+            newTimer = aktTimer.Clone
+            newTimer.Bezeichnung = "Kurzzeit-Timer" & (myselectedObject.Count + 1).ToString
+            newTimer.Parent = myselectedObject
+            myselectedObject.Add(newTimer)
 
             Call ShowProperties()
             CtlTimerliste.SelectedIndex = myselectedObject.Count - 1

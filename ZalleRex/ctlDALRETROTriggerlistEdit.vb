@@ -92,14 +92,14 @@ Public Class ctlDALRETROTriggerlistEdit
 
     Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
         Dim tl As clsDALRETROBaseTrigger
-        Dim strTyp As Type
+        Dim aktTyp As Type
         Dim NewObj As Object
 
 
         ' Disabled while adding so that a second click cannot add twice.
         Me.cmdAdd.Enabled = False
         Dim maxAnzahl As Integer = 32
-        strTyp = myselectedObject.Parent.GetType
+        aktTyp = myselectedObject.Parent.GetType
         ' At most 32 triggers. At 32, a notice is shown and nothing is added.
         If myselectedObject.Count >= maxAnzahl Then
             Info.ShowInfo(maxAnzahl, "M_1046", clsInfo.eMsgBoxFontsizes.standard, False, clsInfo.eInfoTyp.Hinweis)
@@ -110,7 +110,7 @@ Public Class ctlDALRETROTriggerlistEdit
 
         ' The parent's assembly must define clsDALRETROTrigger in the parent's namespace. The name is
         ' matched ignoring case.
-        NewObj = strTyp.Assembly.CreateInstance(strTyp.Namespace & ".clsDALRETROTrigger", True)
+        NewObj = aktTyp.Assembly.CreateInstance(aktTyp.Namespace & ".clsDALRETROTrigger", True)
         tl = CType(NewObj, clsDALRETROBaseTrigger)
         ' Named from the count. With three triggers the new one is "Trigger4". After removals this
         ' can repeat an existing name.

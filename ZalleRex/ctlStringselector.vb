@@ -109,8 +109,8 @@ Public Class ctlStringselector
             ' text, so a value with no matching option is dropped. A value listed twice also
             ' appears twice.
             For Each myValue As Object In myEditvalue
-                For Each myChosen As Object In myAuswahlliste
-                    If myChosen.ToString = myValue.ToString Then
+                For Each myOption As Object In myAuswahlliste
+                    If myOption.ToString = myValue.ToString Then
                         myListItem = New ListViewItem(myValue.ToString)
                         myListItem.Checked = True
                         myListItem.Tag = myValue
@@ -124,18 +124,18 @@ Public Class ctlStringselector
             If Not myAuswahlliste Is Nothing Then
                 ' Adds the remaining options unchecked, in Auswahlliste order. An option is
                 ' skipped if any Editvalue entry has the same text.
-                For Each myChosen As Object In myAuswahlliste
+                For Each myOption As Object In myAuswahlliste
                     mybfound = False
                     For Each myValue As Object In myEditvalue
-                        If myValue.ToString() = myChosen.ToString Then
+                        If myValue.ToString() = myOption.ToString Then
                             mybfound = True
                             Exit For
                         End If
                     Next
                     If Not mybfound Then
-                        myListItem = New ListViewItem(myChosen.ToString)
+                        myListItem = New ListViewItem(myOption.ToString)
                         myListItem.Checked = False
-                        myListItem.Tag = myChosen
+                        myListItem.Tag = myOption
                         .Items.Add(myListItem)
                     End If
                 Next

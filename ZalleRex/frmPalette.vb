@@ -40,13 +40,13 @@ Public Class clsPalette
         Return MemberwiseClone()
     End Function
     Public Sub Update()
-        Dim TopPrototypeNode As Object = GetToplevelParent
-        If TopPrototypeNode IsNot Nothing Then
-            TopPrototypeNode.userpalette.clear()
+        Dim toplevelParent As Object = GetToplevelParent
+        If toplevelParent IsNot Nothing Then
+            toplevelParent.userpalette.clear()
             ' Copies the eight entries at indices 32 to 39 into the top-level object's
             ' userpalette. The palette must have at least 40 entries.
             For i As Integer = 32 To 39
-                TopPrototypeNode.Userpalette.Add(Me.item(i).ToArgb)
+                toplevelParent.Userpalette.Add(Me.item(i).ToArgb)
             Next
         End If
     End Sub
