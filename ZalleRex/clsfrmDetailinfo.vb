@@ -50,8 +50,7 @@ Public Class clsfrmDetailinfo
     ''' </summary>
     Public Sub ShowInfoImage(ByVal imagefile As String)
         ctlImage.SizeMode = PictureBoxSizeMode.AutoSize
-        Dim img As Image = New Bitmap(imagefile)
-        ctlImage.Image = img
+        ctlImage.Image = New Bitmap(imagefile)
         BaseFormheight += ctlImage.Height - ctlImage.Top
         FirstProgressTop += ctlImage.Height - ctlImage.Top
     End Sub

@@ -17,7 +17,7 @@ Public Class clsfrmEigenschaften
         With Me.ctlEigenschaften
             .CommandsVisibleIfAvailable = True
             ' The grid toolbar shows only above user level 2.
-            If aktUserlevel > 2 Then
+            If aktUserlevel > eUserLevel.admin Then
                 .ToolbarVisible = True
             Else
                 .ToolbarVisible = False

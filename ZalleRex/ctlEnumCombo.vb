@@ -66,7 +66,7 @@ Public Class ctlEnumCombo
         Set(ByVal Value As [Enum])
             ' Nothing is ignored, and the current value is kept.
             If Not Value Is Nothing Then
-                ComboBox.Text = CStr(myTC.ToLocalString(Value, True))
+                ComboBox.Text = myTC.ToLocalString(Value, True)
                 myEnum = Value
             End If
         End Set
