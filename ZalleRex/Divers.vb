@@ -1553,8 +1553,8 @@ Public Module Divers
             aktliste.TrimToSize()
             ' Das letze Element der Liste ergibt sich aus der höchsten laufenden Nummer als Dateinamen
             ' Auslesen der Liste von Oben durch
-            For Each aktcontainer As String In aktliste.Keys
-                aktFile = aktliste.Item(aktcontainer)
+            For Each aktDateiname As String In aktliste.Keys
+                aktFile = aktliste.Item(aktDateiname)
                 ergebnis = aktFile
             Next
         End If

@@ -110,16 +110,16 @@
     ''' only used when a field is empty.
     ''' </summary>
     Public Function validate(ByRef aktlog As clsLog) As GlobalKonstsVars.eValidateResult Implements Interfaces.iBEvalidateable.validate
-        Dim myOutString As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.ok
+        Dim myResult As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.ok
         If myFrom = "" Then
             aktlog.log("Mailadresse", "M_1129", clsLog.eLogEintragsTyp.Warnung, Me)
-            myOutString = myOutString Or GlobalKonstsVars.eValidateResult.Warnung
+            myResult = myResult Or GlobalKonstsVars.eValidateResult.Warnung
         End If
         If mySMTPServer = "" Then
             aktlog.log("SMPTServer", "M_1129", clsLog.eLogEintragsTyp.Warnung, Me)
-            myOutString = myOutString Or GlobalKonstsVars.eValidateResult.Warnung
+            myResult = myResult Or GlobalKonstsVars.eValidateResult.Warnung
         End If
-        Return myOutString
+        Return myResult
     End Function
     '################################################################
 

@@ -149,7 +149,7 @@ Public Class clsDALRETROBaseBild
                 Zeichenflaeche.FillRectangle(myBrush, myGdiDrawContainer)
                 Try
                     'Hintergrundbild zeichnen in der Größe des Objekts
-                    Dim DrawTarget As RectangleF = myBegrenzung.Bounds
+                    Dim Ausschnitt As RectangleF = myBegrenzung.Bounds
                     ' The page background is cropped at the object's bounds, so the preview shows
                     ' the part of the page lying behind the object. For example, an object at
                     ' 100,50 sized 40 x 30 gets page pixels 100–140 and 50–80 drawn at 0,0. If
@@ -157,7 +157,7 @@ Public Class clsDALRETROBaseBild
                     Zeichenflaeche.DrawImage(myParentPage.HintergrundbildPreview, _
                                              0, _
                                              0, _
-                                             DrawTarget, _
+                                             Ausschnitt, _
                                              GraphicsUnit.Pixel)
                 Catch ex As Exception
                     'Nichts tun

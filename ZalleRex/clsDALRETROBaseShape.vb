@@ -342,18 +342,18 @@ Public Class clsDALRETROBaseShape
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub SetStartEndpunktLinie()
-        Dim shapeleft As Integer
+        Dim Punktanzahl As Integer
         Dim shapetop As Point
         Dim shapebottom As Point
         If Not Me.MDraw Is Nothing Then
             With myMDraw
                 ' Any exception is swallowed, leaving whatever points were already assigned.
                 Try
-                    shapeleft = .ObjGetParams(0, 0, CoordType.Pixels)
+                    Punktanzahl = .ObjGetParams(0, 0, CoordType.Pixels)
 
                     ' Only acts when the first parameter of the current MetaDraw element is 2.
                     ' Points are read in device pixels.
-                    If shapeleft = 2 Then
+                    If Punktanzahl = 2 Then
                         shapetop = .ObjGetParams(0, 1, CoordType.Pixels)(0)
                         shapebottom = .ObjGetParams(1, 1, CoordType.Pixels)(0)
 

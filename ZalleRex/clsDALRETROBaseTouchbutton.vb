@@ -75,7 +75,7 @@ Public Class clsDALRETROBaseTouchbutton
         Dim normalPreview As Bitmap = Nothing
         ' The size is taken before the base update so that it can be restored afterwards.
         Dim rect As Rectangle = New Rectangle(0, 0, Me.myBegrenzung.Breite, Me.myBegrenzung.Hoehe)
-        Dim x As clsGeraet
+        Dim ParentGeraet As clsGeraet
         Dim aktMDraw As WELRONEX.MetaDraw.MetaDraw
 
         'allow pixelgenaues Arbeiten
@@ -90,11 +90,11 @@ Public Class clsDALRETROBaseTouchbutton
             ' Only above user level 4 is the normal-state preview written to
             ' Basispfad\temp\<name>_q.png, with the name made safe for file names.
             If aktUserlevel > 4 Then
-                x = CType(Me.GetToplevelParent(""), clsGeraet)
+                ParentGeraet = CType(Me.GetToplevelParent(""), clsGeraet)
 
-                If Not Directory.Exists(x.Basispfad & "\temp\") Then _
-                    Directory.CreateDirectory(x.Basispfad & "\temp\")
-                normalPreview.Save(x.Basispfad & "\temp\" & _
+                If Not Directory.Exists(ParentGeraet.Basispfad & "\temp\") Then _
+                    Directory.CreateDirectory(ParentGeraet.Basispfad & "\temp\")
+                normalPreview.Save(ParentGeraet.Basispfad & "\temp\" & _
                                     ReplaceSonderzeichen(Me.myBezeichnung, eReplacemode.forFilename) & "_q.png", _
                                     System.Drawing.Imaging.ImageFormat.Png)
 

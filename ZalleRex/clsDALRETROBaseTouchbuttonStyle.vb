@@ -179,7 +179,7 @@ Imports System.Drawing.Design
         If Previewsize.Width <= StyleBMP.Width And Previewsize.Height <= StyleBMP.Height Then
             Return New Bitmap(StyleBMP, Previewsize)
         Else
-            Dim styleBMPUL, styleBMPOL, StyleBMPUR, StyleBMPOR As Bitmap
+            Dim styleBMPOL, styleBMPUL, StyleBMPUR, StyleBMPOR As Bitmap
             ' A dimension where the preview is smaller is scaled down first. That makes the fill
             ' loop for that dimension run zero times.
             If Previewsize.Width < StyleBMP.Width Then
@@ -195,8 +195,8 @@ Imports System.Drawing.Design
             ' Corner size is half the image, rounded up. Example: a 20x20 style with a 100x30
             ' preview gives 10x10 corners, placed at x 0 and 90 and at y 0 and 20.
             newsize = New Size(Math.Ceiling(StyleBMP.Width / 2), Math.Ceiling(StyleBMP.Height / 2))
-            styleBMPUL = New Bitmap(newsize.Width, newsize.Height)
-            g = Drawing.Graphics.FromImage(styleBMPUL)
+            styleBMPOL = New Bitmap(newsize.Width, newsize.Height)
+            g = Drawing.Graphics.FromImage(styleBMPOL)
             g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
             g.DrawImage(StyleBMP, 0, 0, New Rectangle(0, 0, newsize.Width, newsize.Height), Drawing.GraphicsUnit.Pixel)
 
@@ -205,8 +205,8 @@ Imports System.Drawing.Design
             g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
             g.DrawImage(StyleBMP, 0, 0, New Rectangle(StyleBMP.Width - newsize.Width, 0, newsize.Width, newsize.Height), Drawing.GraphicsUnit.Pixel)
 
-            styleBMPOL = New Bitmap(newsize.Width, newsize.Height)
-            g = Drawing.Graphics.FromImage(styleBMPOL)
+            styleBMPUL = New Bitmap(newsize.Width, newsize.Height)
+            g = Drawing.Graphics.FromImage(styleBMPUL)
             g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
             g.DrawImage(StyleBMP, 0, 0, New Rectangle(0, StyleBMP.Height - newsize.Height, newsize.Width, newsize.Height), Drawing.GraphicsUnit.Pixel)
 
@@ -220,9 +220,9 @@ Imports System.Drawing.Design
             Dim newbmp As New Bitmap(Previewsize.Width, Previewsize.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             g = Drawing.Graphics.FromImage(newbmp)
             g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
-            g.DrawImageUnscaled(styleBMPUL, 0, 0)
+            g.DrawImageUnscaled(styleBMPOL, 0, 0)
             g.DrawImageUnscaled(StyleBMPOR, Previewsize.Width - newsize.Width, 0)
-            g.DrawImageUnscaled(styleBMPOL, 0, Previewsize.Height - newsize.Height)
+            g.DrawImageUnscaled(styleBMPUL, 0, Previewsize.Height - newsize.Height)
             g.DrawImageUnscaled(StyleBMPUR, Previewsize.Width - newsize.Width, Previewsize.Height - newsize.Height)
 
             Dim tempbmp As Bitmap

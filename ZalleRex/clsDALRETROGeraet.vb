@@ -428,7 +428,7 @@ Imports BE_Attribute
 
     Public Sub RenamePagenames(ByVal oldName As String, ByVal newName As String)
         GlobalKonstsVars.Info.ProgressInit("M_1083", False)
-        Dim pageDll As New System.Xml.XmlDocument
+        Dim Seitendokument As New System.Xml.XmlDocument
         Dim elem As System.Xml.XmlElement
         Dim Progress As ctlProgressinfo
 
@@ -446,15 +446,15 @@ Imports BE_Attribute
             Progress.Inc(System.IO.Path.GetFileNameWithoutExtension(dateinamen))
             ' The one XmlDocument is reused, since Load replaces its content. Every page file is
             ' saved again even when nothing matched.
-            pageDll.Load(dateinamen)
+            Seitendokument.Load(dateinamen)
             'getriggerte Seiten
-            For Each elem In pageDll.GetElementsByTagName("Zielseite")
+            For Each elem In Seitendokument.GetElementsByTagName("Zielseite")
                 ' Only elements whose whole text equals the old name are changed. A name that
                 ' merely contains it stays as it is.
                 If elem.InnerText = oldName Then elem.InnerText = newName
             Next
             'Seitenliste
-            For Each elem In pageDll.GetElementsByTagName("Seitenliste")
+            For Each elem In Seitendokument.GetElementsByTagName("Seitenliste")
                 ' Children of Seitenliste must all be elements. A text or comment node would fail
                 ' the cast.
                 For Each subelem As System.Xml.XmlElement In elem.ChildNodes
@@ -462,10 +462,10 @@ Imports BE_Attribute
                 Next
             Next
             'Beschriftungen
-            For Each elem In pageDll.GetElementsByTagName("Beschriftung")
+            For Each elem In Seitendokument.GetElementsByTagName("Beschriftung")
                 If elem.InnerText = oldName Then elem.InnerText = newName
             Next
-            pageDll.Save(dateinamen)
+            Seitendokument.Save(dateinamen)
         Next
         'die eventuell offenen Seiten modifizieren
         Call GlobalKonstsVars.frmMain.ReloadAllPageforms()
