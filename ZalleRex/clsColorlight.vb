@@ -36,7 +36,6 @@ Imports System.Xml
 
 	Public Overrides Function ToString() As String
 		Dim aktcolor As System.Drawing.Color
-		Dim tmpString As String
 
 		' Transparent is matched by its exact ARGB integer. A transparent colour with other RGB
 		' values skips the substitution and writes its own RGB.
@@ -45,8 +44,7 @@ Imports System.Xml
 		Else
 			aktcolor = Color.FromArgb(myARGBcolor)
 		End If
-		tmpString = "R=" & aktcolor.R & ",G=" & aktcolor.G & ",B=" & aktcolor.B
-		Return tmpstring
+		Return "R=" & aktcolor.R & ",G=" & aktcolor.G & ",B=" & aktcolor.B
 	End Function
 
 	Public Function Clone() As Object Implements System.ICloneable.Clone

@@ -70,9 +70,7 @@ Imports BE_Attribute
     ''' clone's fields does not affect the original.
     ''' </summary>
     Public Overridable Function Clone() As Object Implements ICloneable.Clone
-        Dim wert As New clsDALRETROSerKommando
-        wert = DirectCast(Me.MemberwiseClone, clsDALRETROSerKommando)
-        Return wert
+        Return Me.MemberwiseClone
     End Function
 
     ''' <summary>

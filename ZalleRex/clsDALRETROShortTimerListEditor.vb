@@ -23,9 +23,8 @@ Public Class clsDALRETROShortTimerListEditor
         Dim frmTimerList As New clsfrmDALRETROShortTimerlistEditor
         ' Show the form as a modal dialog box
 
-        Dim retval As Object = frmTimerList.Edit(value)
         ' Return the value to the Grid
-        Return retval
+        Return frmTimerList.Edit(value)
 
     End Function
 End Class

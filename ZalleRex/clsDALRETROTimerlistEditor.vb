@@ -25,9 +25,8 @@ Public Class clsDALRETROTimerlistEditor
         Dim frmTimerList As New clsfrmDALRETROTimerlistEditor
         ' Show the form as a modal dialog box
 
-        Dim retval As Object = frmTimerList.Edit(value)
         ' Return the value to the Grid
-        Return retval
+        Return frmTimerList.Edit(value)
 
     End Function
 End Class

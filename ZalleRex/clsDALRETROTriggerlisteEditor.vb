@@ -22,9 +22,8 @@ Public Class clsDALRETROTriggerlisteEditor
         Dim frmTriggerList As New clsfrmDALRETROTriggerlisteditor
         ' Show the form as a modal dialog box
 
-        Dim retval As Object = frmTriggerList.Edit(value)
         ' Return the value to the Grid
-        Return retval
+        Return frmTriggerList.Edit(value)
 
     End Function
 End Class

@@ -230,9 +230,7 @@ Public Class clsDevicelist
     ''' objects.
     ''' </summary>
     Public Overrides Function Clone() As Object
-        Dim akt As New clsDevicelist
-        akt = Me.MemberwiseClone
-        Return akt
+        Return Me.MemberwiseClone
     End Function
     ''' <summary>
     ''' Filter is reset to alle so every entry is validated, and it stays at alle afterwards.
