@@ -192,7 +192,7 @@ Imports System.Drawing.Design
         Dim aktRCStr As String, anzZeichen As Integer, firstZeichen As Integer = 32
         Dim aktValue As Integer, neueValue As Integer
         Dim aktPixelresolution As Integer
-        Dim aktFontPath As String, aktFontname As String
+        Dim aktFontPath As String, aktFontdatei As String
         Dim i As Integer, p As Integer, aktColor As Color
         Dim X As Integer, Y As Integer, counterY As Integer, counterX As Integer
 
@@ -220,9 +220,9 @@ Imports System.Drawing.Design
         Next
 
         aktFontPath = KonfigLokal.FontBasisPfad & "\Roomcontrol"
-        aktFontname = aktFontPath & "\" & myFontname & "_rc.bmp"
+        aktFontdatei = aktFontPath & "\" & myFontname & "_rc.bmp"
 
-        Tempbitmap.Save(aktFontname, System.Drawing.Imaging.ImageFormat.Bmp)
+        Tempbitmap.Save(aktFontdatei, System.Drawing.Imaging.ImageFormat.Bmp)
 
         ' The header holds cell width, cell height, first code and end code. The end code is one
         ' past the last glyph drawn.

@@ -74,8 +74,8 @@ Public Class clsIRBefehlCollection
         ' Each command becomes one property, so the grid lists the commands themselves. The
         ' attribute filter is not applied.
         Dim retcolle As New System.ComponentModel.PropertyDescriptorCollection(Nothing)
-        For Each aktike As clsIRBefehl In Me
-            Dim newPD As PropertyDescriptor = New clsPD_CollElement(aktike)
+        For Each aktBefehl As clsIRBefehl In Me
+            Dim newPD As PropertyDescriptor = New clsPD_CollElement(aktBefehl)
             retcolle.Add(newPD)
         Next
         Return retcolle

@@ -213,7 +213,7 @@ Public Class clsInfo
     Public Sub ShowInfo(ByVal Parameter As Object, ByVal Info As String, Optional ByVal Size As eMsgBoxFontsizes = eMsgBoxFontsizes.standard, Optional ByVal autoclose As Boolean = False, Optional ByVal infotyp As eInfoTyp = clsInfo.eInfoTyp.Hinweis)
 
         Dim myFont As Font
-        Dim Answer As String = ""
+        Dim Meldung As String = ""
         Dim frm As New clsfrmInfo
         Dim mySound As New clsSound
 
@@ -225,12 +225,12 @@ Public Class clsInfo
             ' Only texts starting with "M_" or "E_" are treated as message keys. InStr is 1-based,
             ' so = 1 means prefix. Any other text is shown as given.
             If InStr(Info, "M_") = 1 Or InStr(Info, "E_") = 1 Then
-                Answer = myLocalizer.localize(Info, Info)
+                Meldung = myLocalizer.localize(Info, Info)
             Else
-                Answer = Info
+                Meldung = Info
             End If
 
-            Answer = Me.ReplaceParameter(Parameter, Answer)
+            Meldung = Me.ReplaceParameter(Parameter, Meldung)
 
             With frm
                 If autoclose Then
@@ -238,7 +238,7 @@ Public Class clsInfo
                     .ctlTimer.Enabled = True
                 End If
 
-                .lblInfotext.Text = Answer
+                .lblInfotext.Text = Meldung
                 ' The unlocalized key is kept on the form next to the translated text.
                 .lblFehlerkey.Text = Info
                 .lblInfotext.Font = myFont
@@ -311,18 +311,18 @@ Public Class clsInfo
 
             Case eLogMode.ErrorOnly
                 If infotyp = eInfoTyp.Fehler Then
-                    Me.myLog.log(Answer, clsLog.eLogEintragsTyp.Fehler)
+                    Me.myLog.log(Meldung, clsLog.eLogEintragsTyp.Fehler)
                 End If
 
             Case eLogMode.all
 
                 Select Case infotyp
                     Case eInfoTyp.Hinweis
-                        Me.myLog.log(Answer, clsLog.eLogEintragsTyp.Info)
+                        Me.myLog.log(Meldung, clsLog.eLogEintragsTyp.Info)
                     Case eInfoTyp.Warnung
-                        Me.myLog.log(Answer, clsLog.eLogEintragsTyp.Warnung)
+                        Me.myLog.log(Meldung, clsLog.eLogEintragsTyp.Warnung)
                     Case eInfoTyp.Fehler
-                        Me.myLog.log(Answer, clsLog.eLogEintragsTyp.Fehler)
+                        Me.myLog.log(Meldung, clsLog.eLogEintragsTyp.Fehler)
                 End Select
 
         End Select

@@ -110,8 +110,8 @@ Public Class clsLCNStatusCollection ' die Sammlung verwaltet aller Statusbereich
     End Function
 
     Public Overrides Function Clone() As Object
-        Dim dummy As New clsLCNStatusCollection
-        With dummy
+        Dim kopie As New clsLCNStatusCollection
+        With kopie
             .minStatusBereiche = Me.minStatusBereiche
             .maxStatusBereiche = Me.maxStatusBereiche
             ' Only the list reference is copied, so both collections share the same ArrayList.
@@ -125,7 +125,7 @@ Public Class clsLCNStatusCollection ' die Sammlung verwaltet aller Statusbereich
                 .Add(Statusbereich.Clone)
             Next
         End With
-        Return dummy
+        Return kopie
     End Function
 
     <Xml.Serialization.XmlIgnore()> _

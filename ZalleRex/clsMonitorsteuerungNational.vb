@@ -188,13 +188,13 @@ Public Class clsMonitorsteuerungNational
     Public ReadOnly Property Eingangsliste() As clsSimpleTerminalelementList
         Get
             Dim Liste As clsSimpleTerminalelementList
-            Dim rl As clsDeviceBaseMonitorNational
+            Dim mydev As clsDeviceBaseMonitorNational
 
             Try
                 ' Any failure here, such as no parent or a device of another type, yields an empty
                 ' list instead of an exception.
-                rl = Me.Parent.Device
-                Liste = rl.Eingangsliste
+                mydev = Me.Parent.Device
+                Liste = mydev.Eingangsliste
             Catch ex As Exception
                 Liste = New clsSimpleTerminalelementList
             End Try

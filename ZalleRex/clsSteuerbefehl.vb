@@ -109,22 +109,22 @@ Public Class clsSteuerbefehl
     ''' device.
     ''' </summary>
     Protected Function FindMyDevice() As Boolean
-        Dim anfrage As clsGeraet
+        Dim aktGeraet As clsGeraet
         Dim aktdev As clsDevice
         Dim found As Boolean
         Dim akt_ComPort As Integer = -1
         Dim oDevice As clsDevice
         Dim oBefehlsart As clsBefehlsart
 
-        anfrage = DirectCast(GetToplevelParent(""), clsGeraet)
+        aktGeraet = DirectCast(GetToplevelParent(""), clsGeraet)
         found = False
         oDevice = Nothing
-        If Not anfrage Is Nothing Then
+        If Not aktGeraet Is Nothing Then
             ' Makes the loop see devices of every type.
-            anfrage.Devices.Filter = clsDevicelist.eDevicetype.alle
+            aktGeraet.Devices.Filter = clsDevicelist.eDevicetype.alle
 
             oBefehlsart = Befehlsart
-            For Each aktdev In anfrage.Devices
+            For Each aktdev In aktGeraet.Devices
                 If Not aktdev.Befehlsart Is Nothing Then
                     ' A failing device, such as a failed cast, is reported and the search goes on
                     ' with the next one.

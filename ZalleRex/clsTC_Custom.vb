@@ -58,7 +58,7 @@ Public Class clsTC_Custom
     Dim aktBrowsableAttribute As BrowsableAttribute
     Dim aktlocalizedPD As PropertyDescriptor
     Dim aktReadOnlyAttribute As System.ComponentModel.ReadOnlyAttribute
-    Dim catName As String
+    Dim aktNamespace As String
     Dim aktPropertyOrderAttribute As PropertyOrderAttribute
     Dim propOrder As SortedList
     Dim sortArray() As String
@@ -69,9 +69,9 @@ Public Class clsTC_Custom
     propOrder = New SortedList
     ' True skips any custom type descriptor, so the declared properties are read as they are.
     PropDescCol = TypeDescriptor.GetProperties(value, True)
-    catName = value.GetType.Namespace
+    aktNamespace = value.GetType.Namespace
     ' One localizer per namespace of the runtime type.
-    myRM = Divers.GetLocalizer(catName)
+    myRM = Divers.GetLocalizer(aktNamespace)
     Dim aktProp As PropertyInfo
     ' If the type has no VisibleProps property, the list stays empty, so every context-dependent
     ' property is hidden. If VisibleProps returns Nothing, none of them are hidden.

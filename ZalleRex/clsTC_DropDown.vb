@@ -25,19 +25,19 @@ Public Class clsTC_DropDown
     ' The attribute returns the collection for the edited instance. Each entry is listed by its
     ' ToString.
     Dim vals As ICollection = SourceAttribute.Collection(context.Instance)
-    Dim productCollection As New ArrayList
+    Dim Eintraege As New ArrayList
     For Each item As Object In vals
-      productCollection.Add(item.ToString)
+      Eintraege.Add(item.ToString)
     Next
     ' Return the collection.
     If SourceAttribute.Sorted Then
       If Not vals Is Nothing Then
-        Return New TypeConverter.StandardValuesCollection(productCollection)
+        Return New TypeConverter.StandardValuesCollection(Eintraege)
       Else
         Return New TypeConverter.StandardValuesCollection(New String() {"no source"})
       End If
     Else
-      Return New TypeConverter.StandardValuesCollection(productCollection)
+      Return New TypeConverter.StandardValuesCollection(Eintraege)
     End If
   End Function
 End Class

@@ -497,7 +497,7 @@ Public Class clsfrmAllgemein
         Dim pI1 As ctlProgressinfo
         Dim colSorter As Divers.ColumnSorter
         Dim runit As Boolean
-        Dim verzeichniszaehler As Integer
+        Dim Kuerzen As Integer
         EnableGeraeteControls(False)
         Try
             With ctlGeraeteListe
@@ -578,8 +578,8 @@ Public Class clsfrmAllgemein
                             ' Same shortening as in cmdCreaetGeraetAusgabe_Click. Since the
                             ' backslash lies at least 30 characters before the end, the title
                             ' always keeps at least the last 30 characters.
-                            verzeichniszaehler = InStrRev(.Basispfad, "\", Len(.Basispfad) - 30)
-                            .myLog.log(Strings.Right(.Basispfad, Len(.Basispfad) - verzeichniszaehler) & "\Log.xml", "M_1103", clsLog.eLogEintragsTyp.Info, Me)
+                            Kuerzen = InStrRev(.Basispfad, "\", Len(.Basispfad) - 30)
+                            .myLog.log(Strings.Right(.Basispfad, Len(.Basispfad) - Kuerzen) & "\Log.xml", "M_1103", clsLog.eLogEintragsTyp.Info, Me)
                             .myLog.Show()
                         End With
 

@@ -111,7 +111,7 @@ Public Class clsfrmBaseEditor
     Friend Shadows Function CheckProperties() As Boolean
 
         ' Eingaben prüfen - da Valuechanged diese überany instanz von crlEditVal steuern kann
-        Dim mode As eValidateResult = eValidateResult.ok
+        Dim ergebnis As eValidateResult = eValidateResult.ok
 
         ' checken ob dieses objekt prüfbare Objekte enthält
         Dim Prüfliste As New clsLog
@@ -119,20 +119,20 @@ Public Class clsfrmBaseEditor
         ' checked only when it is not. The interface name is matched ignoring case.
         If Not Editvalue.GetType.GetInterface("iBEvalidateable", True) Is Nothing Then
             '---------------------- objekt ist selbst iBEvalidateable
-            mode = CType(Editvalue, iBEvalidateable).validate(Prüfliste)
+            ergebnis = CType(Editvalue, iBEvalidateable).validate(Prüfliste)
         ElseIf Not Editvalue.GetType().GetInterface("iList", True) Is Nothing Then
             '---------------------- objekt ist eine Liste, schnappt sich alle Obj. welche iEvalidateable sind
             For Each obj As Object In CType(Editvalue, IList)
                 If Not obj.GetType.GetInterface("iBEvalidateable", True) Is Nothing Then
                     '---------------------- get Objektname
-                    mode = mode Or CType(obj, iBEvalidateable).validate(Prüfliste)
+                    ergebnis = ergebnis Or CType(obj, iBEvalidateable).validate(Prüfliste)
                 End If
             Next obj
         Else
             '--------------- kein validateable Objekt-> alle ok
         End If
 
-        If mode > eValidateResult.ok Then
+        If ergebnis > eValidateResult.ok Then
             With Prüfliste
                 ' Without log entries there is nothing to show, so only a message appears and the
                 ' result stays failed.
@@ -147,12 +147,12 @@ Public Class clsfrmBaseEditor
                     ' Cancel in the log dialog overrides the failures and accepts the input. Any
                     ' other answer keeps the editor open.
                     If .ShowDialog() = DialogResult.Cancel Then
-                        mode = eValidateResult.ok
+                        ergebnis = eValidateResult.ok
                     End If
                 End If
             End With
         End If
-        Return mode = eValidateResult.ok
+        Return ergebnis = eValidateResult.ok
     End Function
 
     Private Sub cmdzwischenspeichern_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdzwischenspeichern.Click
