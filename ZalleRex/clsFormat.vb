@@ -48,9 +48,7 @@ Imports ZalleRex.Interfaces
     ''' the copy.
     ''' </summary>
     Public Overridable Function Clone() As Object Implements System.ICloneable.Clone
-        Dim ret As New Object
-        ret = MemberwiseClone()
-        Return ret
+        Return MemberwiseClone()
     End Function
 
     ''' <summary>
@@ -84,8 +82,7 @@ Imports ZalleRex.Interfaces
                 py = CType(Bounds.Height - Objectsize.Height - Rahmen, Integer)
         End Select
 
-        Dim ret As New PointF(px, py)
-        Return ret
+        Return New PointF(px, py)
     End Function
 
     ''' <summary>

@@ -524,13 +524,10 @@ Partial Public Class clsFormatRasterText
 
     'Implementierung von BEConvertToGALDEVIKMacro
     Public Function toGALDEVIKMacro(ByRef ObjektID As Integer, ByRef Geraet As Object) As String Implements Interfaces.IBEConvertToGALDEVIKMacro.toGALDEVIKMacro
-        Dim result As String = ""
         Dim aSubfunction As String = "0"
 
         ' Geraet is typed Object, so this call is resolved at run time.
-        result = CStr(Geraet.GALDEVIKRasterfontAttribute.GetFontAttribut(Me))
-
-        Return result
+        Return CStr(Geraet.GALDEVIKRasterfontAttribute.GetFontAttribut(Me))
     End Function
 
     ''' <summary>

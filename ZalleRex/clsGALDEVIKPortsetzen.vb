@@ -32,9 +32,7 @@ Public Class clsGALDEVIKPortsetzen
     Public Overrides Function CreateBefehl() As String
         ' This command has no short form and always returns an empty string. The device string
         ' comes from CreateBefehlGALDEVIK.
-        Dim text As String = ""
-
-        Return text
+        Return ""
     End Function
 
     ''' <summary>

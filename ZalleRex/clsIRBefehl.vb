@@ -62,9 +62,7 @@ Public Class clsIRBefehl
 
 #Region "IClonable"
     Public Function Clone() As Object Implements System.ICloneable.Clone
-        Dim retklasse As New clsIRBefehl
-        retklasse = MemberwiseClone()
-        Return retklasse
+        Return MemberwiseClone()
     End Function
 #End Region
 

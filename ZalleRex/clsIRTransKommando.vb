@@ -46,9 +46,7 @@ Public Property IRCode() As String
     End Property
 
     Public Overrides Function Clone() As Object
-        Dim retklasse As New clsIRTransKommando
-        retklasse = MemberwiseClone()
-        Return retklasse
+        Return MemberwiseClone()
     End Function
 
 End Class

@@ -8,11 +8,9 @@
     End Sub
 
     Public Overrides Function CreateBefehl() As String
-        Dim Befehl As String = ""
         ' Three bytes: 22, the action value and the lamp number, so lamp 4 blinking gives 22, 1,
         ' 4. The lamp number is sent as is; validate only warns outside 1..12.
-        Befehl = Chr(22) & Chr(myAktion) & Chr(myLaempchenNr)
-        Return Befehl
+        Return Chr(22) & Chr(myAktion) & Chr(myLaempchenNr)
     End Function
 
 

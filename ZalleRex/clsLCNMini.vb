@@ -112,9 +112,7 @@ Public Class clsLCNMini
     ''' changes the other.
     ''' </summary>
     Public Function Clone() As Object Implements System.ICloneable.Clone
-        Dim akt As New clsLCNMini
-        akt = Me.MemberwiseClone
-        Return akt
+        Return Me.MemberwiseClone
     End Function
 
     ''' <summary>

@@ -7,10 +7,7 @@
     ''' The stored text goes through Divers.ConvertFromDecimalview before it is sent.
     ''' </summary>
     Public Overrides Function CreateBefehl() As String
-        Dim tmpString As String = ""
-
-        tmpString = Divers.ConvertFromDecimalview(mybefehl)
-        Return tmpString
+        Return Divers.ConvertFromDecimalview(mybefehl)
     End Function
     Public Overrides Function CreateBefehlGALDEVIK() As String
         Dim Befehl As String = ""

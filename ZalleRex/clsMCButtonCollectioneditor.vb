@@ -71,9 +71,7 @@ Public Class clsMCButtonCollectioneditor
             Return Nothing
         End If
         Itemcount += 1
-        Dim instance As Object = MyBase.CreateInstance(itemType)
-
-        Return instance
+        Return MyBase.CreateInstance(itemType)
     End Function
 
     Public Overrides Function EditValue(ByVal context As ITypeDescriptorContext, ByVal provider As IServiceProvider, ByVal value As Object) As Object

@@ -293,9 +293,7 @@ Public Class clsQuelleNiles
         End Get
     End Property
     Public Overrides Function GetTeststring() As String
-        Dim strReturn As String = "to be done"
-
-        Return strReturn
+        Return "to be done"
     End Function
     ''' <summary>
     ''' Writes only a Matchcode child into aktKnoten and returns that same node.

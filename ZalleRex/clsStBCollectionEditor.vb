@@ -35,7 +35,6 @@ Public Class clsStBCollectionEditor
     <RefreshProperties(RefreshProperties.All)> _
     Public Overrides Function EditValue(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal provider As System.IServiceProvider, ByVal value As Object) As Object
         Dim CollEditor As clsfrmBefehlslisteneditor
-        Dim CollectionObj As Object
         Dim provInfos As Object
 
         If context Is Nothing OrElse provider Is Nothing OrElse context.Instance Is Nothing Then
@@ -57,9 +56,7 @@ Public Class clsStBCollectionEditor
         CollEditor.ctlMainRegister.SelectedIndex = 1
         ' Unlike the StepA editor, this edits the value itself and returns the dialog's result
         ' unchanged.
-        CollectionObj = CollEditor.Edit(value)
-
-        Return CollectionObj
+        Return CollEditor.Edit(value)
     End Function
 
 End Class

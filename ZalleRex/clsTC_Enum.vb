@@ -112,8 +112,7 @@ Public Class clsTC_Enum
   Public Overrides Function GetStandardValues(ByVal context As System.ComponentModel.ITypeDescriptorContext) As System.ComponentModel.TypeConverter.StandardValuesCollection     'implemented because of strange XMLink Error by enumconverter
     ' Values come from the property type in context, not from myEnumType, so context and its
     ' PropertyDescriptor must be set.
-    Dim scValues As New TypeConverter.StandardValuesCollection(System.Enum.GetValues(context.PropertyDescriptor.PropertyType))
-    Return scValues
+    Return New TypeConverter.StandardValuesCollection(System.Enum.GetValues(context.PropertyDescriptor.PropertyType))
   End Function
 
 End Class

@@ -33,7 +33,6 @@ Public Class clsTC_multiselect
         ' Needs a context that carries a PropertyDescriptor, and the property type must be an
         ' Enum; otherwise Enum.GetValues throws.
         Dim propertyType As System.Type = context.PropertyDescriptor.PropertyType
-        Dim values As New StandardValuesCollection(System.Enum.GetValues(propertyType))
-        Return values
+        Return New StandardValuesCollection(System.Enum.GetValues(propertyType))
     End Function
 End Class

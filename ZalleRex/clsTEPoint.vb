@@ -34,8 +34,7 @@
     ''' </summary>
     <System.ComponentModel.Browsable(False)> Public ReadOnly Property Point() As System.Drawing.Point
         Get
-            Dim myp As New Point(myX, myY)
-            Return myp
+            Return New Point(myX, myY)
         End Get
     End Property
     ''' <summary>

@@ -86,11 +86,9 @@ Public Class clsTerminalElement : Implements Interfaces.IBEConvertToGTMCEXML, IC
 
     Public Function Clone() As Object Implements System.ICloneable.Clone
 
-        Dim myTEC As clsTerminalElement
         ' MemberwiseClone copies fields shallowly, so reference fields, such as the byte array
         ' of a bitmap, are shared with the original.
-        myTEC = CType(Me.MemberwiseClone, clsTerminalElement)
-        Return myTEC
+        Return CType(Me.MemberwiseClone, clsTerminalElement)
 
 
     End Function

@@ -425,9 +425,7 @@ Public Class clsTerminalElementList : Inherits ArrayList : Implements Interfaces
     ''' watcher with the original.
     ''' </summary>
     Public Overrides Function Clone() As Object
-        Dim kopie As New clsTerminalElementList
-        kopie = CType(Me.MemberwiseClone, clsTerminalElementList)
-        Return kopie
+        Return CType(Me.MemberwiseClone, clsTerminalElementList)
     End Function
 
     Public Sub toDebugList(ByVal destPath As String)
