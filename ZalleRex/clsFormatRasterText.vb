@@ -403,12 +403,12 @@ Partial Public Class clsFormatRasterText
                         ' Lines are aligned against the longest line. With a longest line of 10, a
                         ' line of 7 and glyph width 6, right gives 18 and centered gives Int(1.5)
                         ' * 6 = 6.
-                        aStart = CInt((Begrenzung - Len(akttextzeilen(aZeile))) * myRasterFontSize.Width)
+                        aStart = (Begrenzung - Len(akttextzeilen(aZeile))) * myRasterFontSize.Width
                     Case eHorizontalalign.center
                         aStart = CInt(Int(CDbl(Begrenzung - Len(akttextzeilen(aZeile))) / 2) * myRasterFontSize.Width)
                 End Select
 
-                aBeschreibungsbereich.X = CInt(aStart + (aSpalte - 1) * myRasterFontSize.Width)
+                aBeschreibungsbereich.X = aStart + (aSpalte - 1) * myRasterFontSize.Width
                 ' Glyphs sit side by side in one row of the font image, so the character code
                 ' times the glyph width is the glyph's left edge.
                 aGraphics.DrawImage(myRasterFontImage, aBeschreibungsbereich, Asc(aChar) * myRasterFontSize.Width, 0, myRasterFontSize.Width, myRasterFontSize.Height, GraphicsUnit.Pixel, aImgAttr)
@@ -418,8 +418,8 @@ Partial Public Class clsFormatRasterText
                 ' The underline is the last pixel row of each line's cell, drawn before scaling so
                 ' it thickens with ZoomY.
                 aGraphics.DrawLine(New Pen(Textfarbe), _
-                      aStart, CInt(Me.myRasterFontSize.Height * (aZeile + 1) - 1), _
-                      CInt(aStart + Len(akttextzeilen(aZeile)) * myRasterFontSize.Width), CInt(myRasterFontSize.Height * (aZeile + 1) - 1))
+                      aStart, Me.myRasterFontSize.Height * (aZeile + 1) - 1, _
+                      aStart + Len(akttextzeilen(aZeile)) * myRasterFontSize.Width, myRasterFontSize.Height * (aZeile + 1) - 1)
             End If
         Next
 
@@ -498,8 +498,8 @@ Partial Public Class clsFormatRasterText
         Dim aReturnvalue As New Size(Breite, akttextzeilen.Length)
 
         If Sizemode = eRastertextsizeMode.asPixel Then
-            aReturnvalue.Width = CInt(myZoomX * Breite * myRasterFontSize.Width)
-            aReturnvalue.Height = CInt(myZoomY * akttextzeilen.Length * myRasterFontSize.Height)
+            aReturnvalue.Width = myZoomX * Breite * myRasterFontSize.Width
+            aReturnvalue.Height = myZoomY * akttextzeilen.Length * myRasterFontSize.Height
             ' A zero zoom or an unloaded glyph size gives 0; the 8-pixel fallback keeps bitmaps
             ' created from this size from having a zero side.
             If aReturnvalue.Width <= 0 Then aReturnvalue.Width = 8

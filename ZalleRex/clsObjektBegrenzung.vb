@@ -100,10 +100,10 @@ Partial Public Class clsObjektBegrenzung
     Sub FitToRaster(ByVal Raster As Size)
         ' Integer division rounds down to the grid, for example width 13 on grid 4 becomes 12.
         ' A grid size of 0 throws DivideByZeroException.
-        myBounds.Width = CInt(myBounds.Width \ Raster.Width * Raster.Width)
-        myXPos = CInt(myXPos \ Raster.Width * Raster.Width)
-        myBounds.Height = CInt(myBounds.Height \ Raster.Height * Raster.Height)
-        myYPos = CInt(myYPos \ Raster.Height * Raster.Height)
+        myBounds.Width = myBounds.Width \ Raster.Width * Raster.Width
+        myXPos = myXPos \ Raster.Width * Raster.Width
+        myBounds.Height = myBounds.Height \ Raster.Height * Raster.Height
+        myYPos = myYPos \ Raster.Height * Raster.Height
     End Sub
 
     '##############################################
@@ -113,7 +113,7 @@ Partial Public Class clsObjektBegrenzung
         ' instead moves it down to the top edge.
         If (myXPos + myBounds.Width) > myDisplaySize.Width Then myXPos = 0
         If myXPos < 0 Then myXPos = 0
-        myBounds.X = CInt(myXPos)
+        myBounds.X = myXPos
         If (myYPos + myBounds.Height) > myDisplaySize.Height Then _
             myYPos = myDisplaySize.Height - myBounds.Height
         ' If the object is taller than the display, YPos is 0 and Bounds.Y becomes negative.
