@@ -287,9 +287,9 @@ Public Class clsLog
     Sub Print()
         ' Copies the stylesheet from the application folder next to the log if it is not already
         ' there.
-        Dim xslFilename As String = Path.GetDirectoryName(myLogFilename) & "\LogStylesheet.xsl"
+        Dim xslFilename As String = Path.GetDirectoryName(myLogFilename) & "\" & myLogStylesheetname
         If Not File.Exists(xslFilename) Then
-            Dim sourceFilename As String = KonfigLokal.Anwendungsverzeichnis & "\LogStylesheet.xsl"
+            Dim sourceFilename As String = KonfigLokal.Anwendungsverzeichnis & "\" & myLogStylesheetname
             System.IO.File.Copy(sourceFilename, xslFilename, True)
         End If
 

@@ -357,7 +357,7 @@
         ' Only properties named in this list show in the property editor.
         list.Clear()
         'Nur Props in dieser Liste werden im Prop-Editor angezeigt
-        If GlobalKonstsVars.aktUserlevel > 2 Then
+        If GlobalKonstsVars.aktUserlevel > GlobalKonstsVars.eUserLevel.admin Then
             list.Add("Intervall")
         End If
         Me.isBoolean = False
