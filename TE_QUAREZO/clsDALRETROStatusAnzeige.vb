@@ -537,17 +537,17 @@
     Private Function CreateTextControl(ByVal aktBereich As clsLCNStatusbereich, ByRef Geraet As Object, ByVal Textanzeigelaenge As Integer) As String
 
         Dim lFaktor As Single = 0
-        Dim lObjektID, lObjektFormatID As Integer
+        Dim lObjektID, lHintergrundindex As Integer
         Dim lNachkommastellen As Integer = 0
         Dim lStr As String
 
 
         Dim lPalette As ZalleRex.clsPalette = CType(myParent.Palette, ZalleRex.clsPalette)
-        Dim lOn As Integer
-        lOn = lPalette.Paletteindex(aktBereich.Farbe.Text)
-        lObjektFormatID = lPalette.Paletteindex(CType(aktBereich.Farbe, ZalleRex.clsFormatFarbe).Hintergrund)
+        Dim lTextindex As Integer
+        lTextindex = lPalette.Paletteindex(aktBereich.Farbe.Text)
+        lHintergrundindex = lPalette.Paletteindex(CType(aktBereich.Farbe, ZalleRex.clsFormatFarbe).Hintergrund)
 
-        lStr = Geraet.GALDEVIKColorAttribute.GetColorAttribut(lOn, lObjektFormatID, lOn, lObjektFormatID)
+        lStr = Geraet.GALDEVIKColorAttribute.GetColorAttribut(lTextindex, lHintergrundindex, lTextindex, lHintergrundindex)
         lStr &= aktBereich.Format.toGALDEVIKMacro(0, Geraet)
 
 

@@ -95,9 +95,9 @@ Imports ZalleRex
     End Function
 
     Public Overrides Function toGALDEVIKMacro(ByRef ObjektID As Integer, ByRef Geraet As Object) As String
-        Dim Objektliste As String
+        Dim MacroString As String
         Dim aktTimer As clsDALRETROTimer
-        Objektliste = MyBase.toGALDEVIKMacro(ObjektID, Geraet)
+        MacroString = MyBase.toGALDEVIKMacro(ObjektID, Geraet)
 
         If myanzuzeigendeTimer.Count > 0 Then
             Dim aktTerminal As clsTerminalElement
@@ -119,7 +119,7 @@ Imports ZalleRex
 
         End If
 
-        Return Objektliste
+        Return MacroString
     End Function
 
 #Region "Properties"

@@ -10,7 +10,7 @@ Public Class clsDeviceIRTrans
   ''' is late bound, so a missing Terminalmakros fails only at run time.
   ''' </summary>
   Public Sub SaveIRBefehle(ByVal Ausgabepfad As String, ByVal Geraet As Object)
-    Dim CloseTerminal As clsTerminalElement
+    Dim Terminalmakro As clsTerminalElement
     Dim Datei As String = Ausgabepfad & "\" & "IRtrans.ini"
     Dim Terminalstring As String = ""
     Dim RecCounter As Integer = 0
@@ -24,9 +24,9 @@ Public Class clsDeviceIRTrans
         .Write(",")
         myIR.Parent = Me
         Terminalstring = myIR.Kommandos.CollectBefehleGALDEVIK()
-        CloseTerminal = New clsTerminalElement("IRBefehl_" & RecCounter.ToString, Terminalstring)
-        Geraet.Terminalmakros.add(CloseTerminal)
-        .WriteLine(Geraet.Terminalmakros.add(CloseTerminal).ToString)
+        Terminalmakro = New clsTerminalElement("IRBefehl_" & RecCounter.ToString, Terminalstring)
+        Geraet.Terminalmakros.add(Terminalmakro)
+        .WriteLine(Geraet.Terminalmakros.add(Terminalmakro).ToString)
       Next
       .Flush()
       .Close()

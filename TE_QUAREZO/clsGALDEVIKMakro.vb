@@ -123,7 +123,7 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
         Dim dalretro As clsQUAREZO
         Dim makro As clsTerminalElement
         Dim makroID As Integer
-        Dim dafArr As Array
+        Dim InfoArray As Array
 
         ' A negative ID means no macro has been chosen; this only warns.
         If myMakroTerminalID < 0 Then
@@ -144,13 +144,13 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
                         If makro Is Nothing Then
                             makroID = dalretro.UserMakros.Find(myMakrotext, clsTerminalElementList.eFindMode.Data).TerminalID
                             ' Name and found ID are the parameters of message M_1131.
-                            dafArr = System.Array.CreateInstance(GetType(String), 2)
-                            dafArr(0) = myMakroName
-                            dafArr(1) = makroID
+                            InfoArray = System.Array.CreateInstance(GetType(String), 2)
+                            InfoArray(0) = myMakroName
+                            InfoArray(1) = makroID
                             myMakroTerminalID = makroID
                             If makroID > 0 Then
                                 'Makroeinfügefehler mit Namen und TerminalID
-                                aktlog.log(dafArr, "M_1131", clsLog.eLogEintragsTyp.Warnung, Me)
+                                aktlog.log(InfoArray, "M_1131", clsLog.eLogEintragsTyp.Warnung, Me)
                                 Result = GlobalKonstsVars.eValidateResult.Warnung
                             Else
                                 ' When no macro with the same data exists, the macro is added
@@ -160,7 +160,7 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
                                 If myMakroTerminalID <> makro.TerminalID Then
                                     Result = GlobalKonstsVars.eValidateResult.Warnung
                                     'Makroeinfügefehler mit Namen und TerminalID
-                                    aktlog.log(dafArr, "M_1131", clsLog.eLogEintragsTyp.Warnung, Me)
+                                    aktlog.log(InfoArray, "M_1131", clsLog.eLogEintragsTyp.Warnung, Me)
                                 End If
                             End If
                             myMakroTerminalID = makroID

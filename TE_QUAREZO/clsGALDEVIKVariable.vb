@@ -387,7 +387,7 @@ Public Class clsGALDEVIKVariable
             Case eVariableAktion.vergleichen
                 Dim dalretro As clsQUAREZO
                 Dim befehl As String
-                Dim mySafeComment As String
+                Dim myMakroName As String
                 Dim kleinerbefehlMakro As Integer
                 Dim gleichbefehlMakro As Integer
                 Dim groesserbefehlMakro As Integer
@@ -397,22 +397,22 @@ Public Class clsGALDEVIKVariable
                 kleinerbefehlMakro = -1
                 ' Macro names are the grandparent's name, this command's name and a branch suffix,
                 ' e.g. "Page_Cmp_kleiner".
-                mySafeComment = myParent.parent.bezeichnung & "_" & myBezeichnung
+                myMakroName = myParent.parent.bezeichnung & "_" & myBezeichnung
                 ' Each non-empty branch is added as a terminal macro and its returned number is
                 ' used. -1 marks a branch without commands.
                 befehl = myStBkleiner.CollectBefehleGALDEVIK
                 If Not befehl = "" Then
-                    kleinerbefehlMakro = dalretro.TerminalMakros.Add(New clsTerminalElement(mySafeComment & "_kleiner", befehl))
+                    kleinerbefehlMakro = dalretro.TerminalMakros.Add(New clsTerminalElement(myMakroName & "_kleiner", befehl))
                 End If
                 gleichbefehlMakro = -1
                 befehl = myStBgleich.CollectBefehleGALDEVIK
                 If Not befehl = "" Then
-                    gleichbefehlMakro = dalretro.TerminalMakros.Add(New clsTerminalElement(mySafeComment & "_gleich", befehl))
+                    gleichbefehlMakro = dalretro.TerminalMakros.Add(New clsTerminalElement(myMakroName & "_gleich", befehl))
                 End If
                 groesserbefehlMakro = -1
                 befehl = myStBgroesser.CollectBefehleGALDEVIK
                 If Not befehl = "" Then
-                    groesserbefehlMakro = dalretro.TerminalMakros.Add(New clsTerminalElement(mySafeComment & "_groesser", befehl))
+                    groesserbefehlMakro = dalretro.TerminalMakros.Add(New clsTerminalElement(myMakroName & "_groesser", befehl))
                 End If
                 ' Example: V5 against V7 where only the equal branch became macro 3 gives ESC
                 ' "vc5,7,-1,3,-1;".

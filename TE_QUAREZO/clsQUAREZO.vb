@@ -318,7 +318,7 @@ Partial Public Class clsQUAREZO
     End Function
 
     Public Overrides Sub Fillseitenliste()
-        Dim aktpfad As String
+        Dim SeitenzielString As String
 
         Dim dummy As New WELRONEX.MetaDraw.MetaDraw
         Dim dummyseite As New clsSeite
@@ -336,16 +336,16 @@ Partial Public Class clsQUAREZO
 
             ' The fixed page targets are added as localised names in angle brackets, which
             ' sets them apart from real page files.
-            aktpfad = ensum.ToLocalString(eDALRETROSeitenziele.Startseite, True)
-            .Add("<" & aktpfad & ">")
+            SeitenzielString = ensum.ToLocalString(eDALRETROSeitenziele.Startseite, True)
+            .Add("<" & SeitenzielString & ">")
 
-            aktpfad = ensum.ToLocalString(eDALRETROSeitenziele.Backlight, True)
-            .Add("<" & aktpfad & ">")
+            SeitenzielString = ensum.ToLocalString(eDALRETROSeitenziele.Backlight, True)
+            .Add("<" & SeitenzielString & ">")
 
-            aktpfad = ensum.ToLocalString(eDALRETROSeitenziele.UserMenüStart, True)
-            .Add("<" & aktpfad & ">")
+            SeitenzielString = ensum.ToLocalString(eDALRETROSeitenziele.UserMenüStart, True)
+            .Add("<" & SeitenzielString & ">")
             ' The user settings target is only offered to user levels above Monteur.
-            If aktUserlevel > eUserLevel.advanced Then aktpfad = ensum.ToLocalString(eDALRETROSeitenziele.Benutzenreinstellung, True) : .Add("<" & aktpfad & ">")
+            If aktUserlevel > eUserLevel.advanced Then SeitenzielString = ensum.ToLocalString(eDALRETROSeitenziele.Benutzenreinstellung, True) : .Add("<" & SeitenzielString & ">")
 
             .Resumelayout()
         End With

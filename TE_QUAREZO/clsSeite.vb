@@ -393,14 +393,14 @@ Public Class clsSeite
 
         ' Passed by reference through the interface, so each object receives the value left by the
         ' previous one.
-        Dim offen As Integer = 0
+        Dim aktObjektID As Integer = 0
         myTEObjekte.Filter = clsTEBaseObjektliste.eObjektGruppe.alle
         For Each aktObjekt In myTEObjekte
             Application.DoEvents()
             Try
                 aktObjekt.parent = Me
 
-                aktString &= aktObjekt.toGALDEVIKMacro(offen, myParent)
+                aktString &= aktObjekt.toGALDEVIKMacro(aktObjektID, myParent)
 
             Catch mi As System.MissingMemberException
                 myLog.log(mi.ToString, clsLog.eLogEintragsTyp.Fehler, aktObjekt)
@@ -459,13 +459,13 @@ Public Class clsSeite
             .Devices.Filter = ZalleRex.clsDevicelist.eDevicetype.EXTRON
 
             Dim reqstring As String = ""
-            Dim response As String = "*"
+            Dim trennZ As String = "*"
             For Each aktDev As clsDeviceBaseExtron In .Devices
                 reqstring = ZalleRex.Divers.ConvertFromDecimalview(aktDev.Requeststring)
-                response = ZalleRex.Divers.CreateTrennzeichen(reqstring)
+                trennZ = ZalleRex.Divers.CreateTrennzeichen(reqstring)
                 ' The request is framed on both sides by the delimiter built for that request,
                 ' after the port and "O".
-                aktString &= Chr(&H1B) & aktDev.ComSettings.Port.ToString & "O" & response & reqstring & response
+                aktString &= Chr(&H1B) & aktDev.ComSettings.Port.ToString & "O" & trennZ & reqstring & trennZ
 
             Next
 
