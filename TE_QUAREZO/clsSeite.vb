@@ -247,8 +247,8 @@ Public Class clsSeite
         End If
 
 
-        If AnzahlMengenbereiche > 64 Then
-            myLog.log(64 & "(akt:" & AnzahlMengenbereiche.ToString & ")", "M_1136", ZalleRex.clsLog.eLogEintragsTyp.Fehler, Me)
+        If AnzahlMengenbereiche > clsQUAREZO.MAXSTATUSCONTROLS Then
+            myLog.log(clsQUAREZO.MAXSTATUSCONTROLS & "(akt:" & AnzahlMengenbereiche.ToString & ")", "M_1136", ZalleRex.clsLog.eLogEintragsTyp.Fehler, Me)
         End If
 
         myBacklightZielintern.Parent = Me
@@ -256,8 +256,8 @@ Public Class clsSeite
 
         ' IDs 1 to 1099 are rejected. 0 and negative values pass, and the message names -1 as the
         ' automatic ID.
-        If myTerminalID > 0 And myTerminalID < 1100 Then
-            aktlog.log("TerminalID must be higher then " & 1100 & vbCrLf & "Use '-1' to apply automatic ID", clsLog.eLogEintragsTyp.Fehler, Me)
+        If myTerminalID > 0 And myTerminalID < clsQUAREZO.STARTSEITENMAKROS Then
+            aktlog.log("TerminalID must be higher then " & clsQUAREZO.STARTSEITENMAKROS & vbCrLf & "Use '-1' to apply automatic ID", clsLog.eLogEintragsTyp.Fehler, Me)
             aktErgebnis = aktErgebnis Or eValidateResult.Fehler
         End If
         Dim hatQuittung As Boolean = False
