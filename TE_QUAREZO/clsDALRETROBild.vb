@@ -147,12 +147,12 @@ Public Class clsDALRETROBild
         b = 255
         If UseSeitenhintergrund Then
             'Bild mit neuen Begrenzungen und Rahmen zeichnen
-            Makrostring &= Chr(&H1B) & "#B8," & curID & _
+            Makrostring &= ESC & "#B8," & curID & _
                     "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & _
                     "," & b & ";"
         Else
             'Bild mit neuen Begrenzungen und Rahmen zeichnen ohne Hintergrundfarbe
-            Makrostring &= Chr(&H1B) & "#B8," & curID & _
+            Makrostring &= ESC & "#B8," & curID & _
                     "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
         End If
         ' Restores the caller's transparency setting that was saved before Preview.

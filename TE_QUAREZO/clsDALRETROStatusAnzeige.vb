@@ -210,13 +210,13 @@
             ' every later area's VO carries the masked bit as well.
             If CType(myBereiche, ArrayList)(iBereich).maskiert Then lControlOption = lControlOption Or eGALDEVIKControlOptions.maskiert
 
-            lStr &= ChrW(27) & "VO" & CInt(lControlOption).ToString & ";"
+            lStr &= ESC & "VO" & CInt(lControlOption).ToString & ";"
             ' Every VO after the first asks the terminal to reuse the background already drawn.
             ' Example: the first area gets VO3 (UseTriggerValasBereich + CancelInitialPaint), the
             ' second gets VO7, and a masked area after that gets VO15.
             lControlOption = lControlOption Or eGALDEVIKControlOptions.UsePreviousBackground
             With myBegrenzung
-                lStr &= ChrW(27) & "GP" & .XPos.ToString & "," & .YPos.ToString & ";"
+                lStr &= ESC & "GP" & .XPos.ToString & "," & .YPos.ToString & ";"
             End With
 
 
@@ -231,7 +231,7 @@
                     'der Textbereich darf NICHT echt relativ zum numerischen Feld liegen und muss am unteren Rand einfach partiell überschrieben werden.
                     If myAnzeigeQuelle.Einheit <> "" Then
                         With myBegrenzung
-                            lStr &= ChrW(27) & "GP" & .XPos.ToString & "," & .YPos.ToString & ";"
+                            lStr &= ESC & "GP" & .XPos.ToString & "," & .YPos.ToString & ";"
                         End With
                         Dim lString As String = myAnzeigeQuelle.Einheit
                         Dim lQuelle As ZalleRex.clsQuelle = myAnzeigeQuelle
@@ -239,7 +239,7 @@
                         ' sent is lString as CharToOem leaves it.
                         ZalleRex.GlobalKonstsVars.CharToOem(lQuelle.Einheit, lString)
 
-                        lStr &= ChrW(27) & "GT" & Space(lBereich.Anzeigestellen) & lString & ChrW(4)
+                        lStr &= ESC & "GT" & Space(lBereich.Anzeigestellen) & lString & ChrW(4)
                     End If
 
                 Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Text
@@ -314,7 +314,7 @@
         ' macro, offset, factor, decimal position, field length, bit, matchcode, request time,
         ' then the delimited request string. Optional values below 0 leave their field empty, so
         ' the commas always stay in place.
-        lStr = ChrW(27) & "VN" & SchwelleUnten.ToString & ","    'Wert Anzeige unten
+        lStr = ESC & "VN" & SchwelleUnten.ToString & ","    'Wert Anzeige unten
         If MakroNrUnten >= 0 Then lStr &= MakroNrUnten.ToString   'Makro unten
         lStr &= "," & SchwelleOben.ToString & ","  'Wert Anzeige oben
         If MakroNrOben >= 0 Then lStr &= MakroNrOben.ToString     'Makro oben
@@ -465,7 +465,7 @@
 
                             lBeginn = CInt((aktBereich.Untergrenze / .Faktor)) - .Offset
                             lEnde = CInt((aktBereich.Obergrenze / .Faktor)) - .Offset
-                            lStr &= ChrW(27) & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
+                            lStr &= ESC & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
                             lStr &= lEnde.ToString & "," & lObjektID.ToString & ","
                             ' The text-length field is the length of the area's own text,
                             ' unpadded.
@@ -506,7 +506,7 @@
                 lEV = CType(myAnzeigeQuelle, ZalleRex.clsQuelleLCN)
                 lBeginn = CInt((aktBereich.Untergrenze / lEV.Faktor)) - lEV.Offset
                 lEnde = CInt((aktBereich.Obergrenze / lEV.Faktor)) - lEV.Offset
-                lStr &= ChrW(27) & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
+                lStr &= ESC & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
 
                 lStr &= lEnde.ToString & "," & lObjektID.ToString & ","
                 lStr &= aktBereich.Text.Length.ToString & ","
@@ -573,7 +573,7 @@
                 lEnde = CInt((aktBereich.Obergrenze / lEV.Faktor)) - lEV.Offset
 
 
-                lStr &= ChrW(27) & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
+                lStr &= ESC & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
                 lStr &= lEnde.ToString & "," & lObjektID.ToString & ","
                 lStr &= Textanzeigelaenge.ToString & ","
                 With lEV
@@ -609,7 +609,7 @@
                         lEnde = CInt(aktBereich.Obergrenze)
 
 
-                        lStr &= ChrW(27) & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
+                        lStr &= ESC & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
                         lStr &= lEnde.ToString & "," & lObjektID.ToString & ","
                         lStr &= Textanzeigelaenge.ToString & ","
                         ' For System sources the bit field is always written, as -1 when no single
@@ -680,7 +680,7 @@
             Case GetType(ZalleRex.clsQuelleLCN).Name
                 ' Thresholds are sent unscaled here, without Faktor or Offset, and a System source
                 ' emits nothing after the colour and format part.
-                lstr &= ChrW(27) & "VM" & Bereich2.Obergrenze.ToString & "," & ID2.ToString & ","
+                lstr &= ESC & "VM" & Bereich2.Obergrenze.ToString & "," & ID2.ToString & ","
                 lstr &= Bereich1.Obergrenze.ToString & "," & ID1.ToString & ","
 
                 ' The width field is the longer of the two texts. Example: "Aus" and "Ein/Aus"
@@ -762,7 +762,7 @@
                 lEnde = CInt((aktBereich.Obergrenze / lEV.Faktor)) - lEV.Offset
 
 
-                lstr &= ChrW(27) & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
+                lstr &= ESC & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
                 lstr &= lEnde.ToString & "," & lObjektID.ToString & ","
 
                 ' The text-length field stays empty because a picture has no text width.
@@ -796,7 +796,7 @@
                         lEnde = CInt(aktBereich.Obergrenze)
 
 
-                        lstr &= ChrW(27) & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
+                        lstr &= ESC & "VM" & lBeginn.ToString & "," & lObjektID.ToString & ","
                         lstr &= lEnde.ToString & "," & lObjektID.ToString & ","
 
                         lstr &= ","
@@ -848,7 +848,7 @@
 
         'neue Implementierung, Bild als Objekt im Terminal- Objekt hinterlegt 
         lStrStartBereichTerminal = "" & _
-                                        ChrW(27) & "G#" & _
+                                        ESC & "G#" & _
                                         lPalette.Paletteindex(Bereich2.Farbe.Text) & "," & _
                                         lPalette.Paletteindex(CType(Bereich2.Farbe, ZalleRex.clsFormatFarbe).Hintergrund) & ";"
         ' Constructing the Icon throws if the file under Basispfad\Dateien is missing or is not an
@@ -859,8 +859,8 @@
         lObjektID = Geraet.Terminalbitmaps.Add(lAktTerminalBitmap)
         ' Each picture macro first sets colour 0 with the picture's background palette entry, then
         ' places the bitmap (#I) at the element's position.
-        lStrStartBereichImage = ChrW(27) & "G#0," & myParent.Palette.Paletteindex(Bereich1.Bildformat.Hintergrund) & ";"
-        lStrStartBereichImage = lStrStartBereichImage & ChrW(27) & "#I" & lObjektID & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
+        lStrStartBereichImage = ESC & "G#0," & myParent.Palette.Paletteindex(Bereich1.Bildformat.Hintergrund) & ";"
+        lStrStartBereichImage = lStrStartBereichImage & ESC & "#I" & lObjektID & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
         lTerminalElement = New ZalleRex.clsTerminalElement(CStr(myParent.bezeichnung) & "_" & myBezeichnung & "_" & Bereich1.Bild, lStrStartBereichImage)
         ID1 = Geraet.Terminalmakros.add(lTerminalElement)
 
@@ -868,8 +868,8 @@
         lAktTerminalBitmap = New ZalleRex.clsTerminalBitmap(Bereich2.Bild, myBegrenzung.Bounds.Size, _
             ZalleRex.clsTerminalBitmap.eBildTyp.Bitmap, Drawing.Color.Transparent)
         lObjektID = Geraet.Terminalbitmaps.Add(lAktTerminalBitmap)
-        lStrStartBereichImage = ChrW(27) & "G#0," & myParent.Palette.Paletteindex(Bereich2.Bildformat.Hintergrund) & ";"
-        lStrStartBereichImage = lStrStartBereichImage & ChrW(27) & "#I" & lObjektID & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
+        lStrStartBereichImage = ESC & "G#0," & myParent.Palette.Paletteindex(Bereich2.Bildformat.Hintergrund) & ";"
+        lStrStartBereichImage = lStrStartBereichImage & ESC & "#I" & lObjektID & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
         lTerminalElement = New ZalleRex.clsTerminalElement(CStr(myParent.bezeichnung) & "_" & myBezeichnung & "_" & Bereich2.Bild, lStrStartBereichImage)
         ID2 = Geraet.Terminalmakros.add(lTerminalElement)
 
@@ -879,7 +879,7 @@
             Case GetType(ZalleRex.clsQuelleLCN).FullName
                 ' Only LCN sources get a VM sequence. For System sources the result is just the G#
                 ' colour prefix.
-                lStrStartBereichTerminal &= ChrW(27) & "VM" & Bereich2.Untergrenze.ToString & "," & ID1.ToString & ","
+                lStrStartBereichTerminal &= ESC & "VM" & Bereich2.Untergrenze.ToString & "," & ID1.ToString & ","
                 lStrStartBereichTerminal &= Bereich1.Obergrenze.ToString & "," & ID2.ToString & ","
 
                 lStrStartBereichTerminal &= ","
@@ -927,7 +927,7 @@
 
         Select Case myAnzeigeQuelle.GetType.FullName
             Case GetType(clsQuelleSystem).FullName
-                lstr = lstr & ChrW(27) & "VT"
+                lstr = lstr & ESC & "VT"
                 ' Each VT field is the zero-based position of its token in the format string,
                 ' since InStr counts from 1. Example: "hh" at position 1 gives 0, and a missing
                 ' token gives InStr 0 and so -1.
@@ -967,7 +967,7 @@
         ' of 96x16 at 12,12.
         If aktBereich.Rahmen > 0 Then
             With myBegrenzung
-                lstr &= ChrW(27) & "GP" & (.XPos + 2).ToString & "," & (.YPos + 2).ToString & ";"
+                lstr &= ESC & "GP" & (.XPos + 2).ToString & "," & (.YPos + 2).ToString & ";"
             End With
 
         End If
@@ -994,7 +994,7 @@
 
                 ' The empty fields after start and end are the macro slots, which bar graphs leave
                 ' unset.
-                lstr &= ChrW(27) & "VB" & lBarstart.ToString & ",,"
+                lstr &= ESC & "VB" & lBarstart.ToString & ",,"
                 lstr &= lBarende.ToString & ",,"
                 lstr &= lBarmin.ToString & "," & lBarmax.ToString & ","
                 If aktBereich.Rahmen > 0 Then
@@ -1039,7 +1039,7 @@
                 lBarmin = aktBereich.Min
                 lBarmax = aktBereich.Max
 
-                lstr &= ChrW(27) & "VB" & lBarstart.ToString & ",,"
+                lstr &= ESC & "VB" & lBarstart.ToString & ",,"
                 lstr &= lBarende.ToString & ",,"
                 lstr &= lBarmin.ToString & "," & lBarmax.ToString & ","
                 If aktBereich.Rahmen > 0 Then
@@ -1080,7 +1080,7 @@
                         lBarmin = aktBereich.Min
                         lBarmax = aktBereich.Max
 
-                        lstr &= ChrW(27) & "VB" & lBarstart.ToString & ",,"
+                        lstr &= ESC & "VB" & lBarstart.ToString & ",,"
                         lstr &= lBarende.ToString & ",,"
                         lstr &= lBarmin.ToString & "," & lBarmax.ToString & ","
                         If aktBereich.Rahmen > 0 Then
@@ -1131,7 +1131,7 @@
             lStr &= .Format.toGALDEVIKMacro(0, Geraet)
         End With
 
-        lStr &= ChrW(27) & "VS" & lLongestText.ToString & ","
+        lStr &= ESC & "VS" & lLongestText.ToString & ","
 
         Select Case myAnzeigeQuelle.GetType.Name
             ' A System source produces only the colour, format and VS width, without the remaining
@@ -1241,7 +1241,7 @@
             lStr &= .Format.toGALDEVIKMacro(0, Geraet)
         End With
 
-        lStr &= ChrW(27) & "VS" & lLongestText.ToString & ","
+        lStr &= ESC & "VS" & lLongestText.ToString & ","
         ' The bit field is always empty for Extron lookups.
         lStr &= ","
         lStr &= CType(myAnzeigeQuelle, ZalleRex.clsQuelleExtron).Matchcode & ","

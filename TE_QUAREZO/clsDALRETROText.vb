@@ -388,8 +388,8 @@ Public Class clsDALRETROText
                         ' For a variable source the label is ignored. The element's top-left
                         ' corner is set as the position, then the variable display command
                         ' follows.
-                        result &= ChrW(27) & "GP" & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
-                        result &= ChrW(27) & "v%" & myVariableNr & ",9,##"
+                        result &= ESC & "GP" & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
+                        result &= ESC & "v%" & myVariableNr & ",9,##"
                 End Select
 
             Case eFontType.Windows
@@ -412,7 +412,7 @@ Public Class clsDALRETROText
                 End If
 
                 Dim TransparentColorNr As Integer = 255
-                result &= ChrW(27) & "#B8," & aktBildNr & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & "," & TransparentColorNr & ";"
+                result &= ESC & "#B8," & aktBildNr & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & "," & TransparentColorNr & ";"
                 q = Nothing
                 aktpic = Nothing
 

@@ -114,7 +114,7 @@ Imports ZalleRex
 
                 ' After the timer's macro come ESC, "SCM", the terminal ID of the parent page and
                 ' ";".
-                aktTerminal.Data = aktTerminal.Data & ChrW(27) & "SCM" & Geraet.Seitenliste.TerminalIDof(Parent.Bezeichnung) & ";"
+                aktTerminal.Data = aktTerminal.Data & ESC & "SCM" & Geraet.Seitenliste.TerminalIDof(Parent.Bezeichnung) & ";"
             End If
 
         End If

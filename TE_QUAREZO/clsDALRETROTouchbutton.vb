@@ -64,9 +64,9 @@ Public Class clsDALRETROTouchbutton
 
         ' The trailing 255 is appended only when the page background is used.
         If Buttondarstellung.UseSeitenhintergrund = True Then
-            GetButtonBMPMakro = GetButtonBMPMakro & Chr(27) & "#B8," & bitmapIndex & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ",255;"
+            GetButtonBMPMakro = GetButtonBMPMakro & ESC & "#B8," & bitmapIndex & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ",255;"
         Else
-            GetButtonBMPMakro = GetButtonBMPMakro & Chr(27) & "#B8," & bitmapIndex & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
+            GetButtonBMPMakro = GetButtonBMPMakro & ESC & "#B8," & bitmapIndex & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & ";"
         End If
 
         ' The debug copy is written only above user level 2. With index 7 and the pressed state it
@@ -129,7 +129,7 @@ Public Class clsDALRETROTouchbutton
         tmpMakro &= Bildmakro
 
         ' Touchbutton
-        tmpMakro &= Chr(27) & "Pk" & ObjektID & ","
+        tmpMakro &= ESC & "Pk" & ObjektID & ","
         With myBegrenzung
             ' Right and bottom are position plus size. XPos 10, YPos 20, Breite 100 and Hoehe 40
             ' give "10,20,110,60".
@@ -224,7 +224,7 @@ Public Class clsDALRETROTouchbutton
 
         End Select
 
-        tmpMakro &= Chr(27) & "Pk" & ObjektID & ","
+        tmpMakro &= ESC & "Pk" & ObjektID & ","
         With myBegrenzung
             tmpMakro &= .XPos & "," & .YPos & "," & (.XPos + .Breite) & "," & (.YPos + .Hoehe)
         End With

@@ -12,9 +12,9 @@ Public Class clsDeviceLCNKonverter
     ' verschickt man nun dreimal einen empty-string (mehr als 100 ms Abstand), so schaltet das 3070-Infodisplay das Licht an
     Select Case myComSettings.Port
       Case 1
-        Rueckgabe = Chr(27) & "!Ea" & KopplerInitString & "a"
+        Rueckgabe = ESC & "!Ea" & KopplerInitString & "a"
       Case 2
-        Rueckgabe = Chr(27) & "2Oa" & KopplerInitString & "a"
+        Rueckgabe = ESC & "2Oa" & KopplerInitString & "a"
       Case 3
 	End Select
     Return Rueckgabe
@@ -28,9 +28,9 @@ Public Class clsDeviceLCNKonverter
     Dim Rueckgabe As String = ""
     Select Case myComSettings.Port
       Case 1
-        Rueckgabe = Chr(27) & "!EaUCa"
+        Rueckgabe = ESC & "!EaUCa"
       Case 2
-        Rueckgabe = Chr(27) & "2OaUCa"
+        Rueckgabe = ESC & "2OaUCa"
       Case 3
     End Select
     Return Rueckgabe

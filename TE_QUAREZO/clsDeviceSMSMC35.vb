@@ -26,26 +26,26 @@ Public Class clsDeviceSMSMC35
     Dim SMS_Init As String = ""
     Dim SMS_MakroStart As String = ""
     SMS_Init = "at" & Chr(13) & "p5" & Chr(13) & "at+cfun=1,1" & Chr(13) & "p5" & Chr(13) & "P5" & Chr(13)
-    SMS_MakroStart &= Chr(27) & "GP0,230;" & Chr(27) & "GTReset SMS-Modul" & Chr(4)
-    SMS_MakroStart &= Chr(27) & "GP160,230;" & Chr(27) & "VM0,,,,10,,,,*" & SMS_Init & "*"
+    SMS_MakroStart &= ESC & "GP0,230;" & ESC & "GTReset SMS-Modul" & Chr(4)
+    SMS_MakroStart &= ESC & "GP160,230;" & ESC & "VM0,,,,10,,,,*" & SMS_Init & "*"
 
     SMS_Init = "at" & Chr(13) & "p5" & Chr(13) & "atE0" & Chr(13) & "p5" & Chr(13)
-    SMS_MakroStart &= Chr(27) & "GP0,220;" & Chr(27) & "GTStart SMS-Init" & Chr(4)
-    SMS_MakroStart &= Chr(27) & "GP160,220;" & Chr(27) & "VM0,,,,10,,,,*" & SMS_Init & "*"
+    SMS_MakroStart &= ESC & "GP0,220;" & ESC & "GTStart SMS-Init" & Chr(4)
+    SMS_MakroStart &= ESC & "GP160,220;" & ESC & "VM0,,,,10,,,,*" & SMS_Init & "*"
 
     ' The PIN is inserted as stored, without any check.
     SMS_Init = "at+cpin=" & mySMSPIN & Chr(13)
     SMS_Init &= "p15" & Chr(13)
-    SMS_MakroStart &= Chr(27) & "GP0,210;" & Chr(27) & "GTEinloggen...." & Chr(4)
-    SMS_MakroStart &= Chr(27) & "GP160,210;" & Chr(27) & "VM0,,,,10,,,,*" & SMS_Init & "*"
+    SMS_MakroStart &= ESC & "GP0,210;" & ESC & "GTEinloggen...." & Chr(4)
+    SMS_MakroStart &= ESC & "GP160,210;" & ESC & "VM0,,,,10,,,,*" & SMS_Init & "*"
 
     SMS_Init = "at+" & "cmgf=1" & Chr(13) & "p5" & Chr(13)
-    SMS_MakroStart &= Chr(27) & "GP0,200;" & Chr(27) & "GTKonfiguration" & Chr(4)
-    SMS_MakroStart &= Chr(27) & "GP160,200;" & Chr(27) & "VM0,,,,10,,,,*" & SMS_Init & "*"
+    SMS_MakroStart &= ESC & "GP0,200;" & ESC & "GTKonfiguration" & Chr(4)
+    SMS_MakroStart &= ESC & "GP160,200;" & ESC & "VM0,,,,10,,,,*" & SMS_Init & "*"
 
     SMS_Init = "at" & Chr(13) & "p5" & Chr(13) & "P5" & Chr(13)
-    SMS_MakroStart &= Chr(27) & "GP0,190;" & Chr(27) & "GTMoment bitte ..." & Chr(4)
-    SMS_MakroStart &= Chr(27) & "GP160,190;" & Chr(27) & "VM0,,,,10,,,,*" & SMS_Init & "*"
+    SMS_MakroStart &= ESC & "GP0,190;" & ESC & "GTMoment bitte ..." & Chr(4)
+    SMS_MakroStart &= ESC & "GP160,190;" & ESC & "VM0,,,,10,,,,*" & SMS_Init & "*"
 
     Return SMS_MakroStart
   End Function ' CreateProjectStartSequence

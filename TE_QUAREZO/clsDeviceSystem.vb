@@ -56,8 +56,8 @@ Public Class clsDeviceSystem
     Dim Rueckgabe As String = CStr(MyBase.CreateProjectStartSequence(Parameter))
 
     If CBool(myUseIOPorts) Then
-      Rueckgabe &= Chr(27) & "!qe1;"
-      Rueckgabe &= Chr(27) & "!qm1;"
+      Rueckgabe &= ESC & "!qe1;"
+      Rueckgabe &= ESC & "!qm1;"
     End If
 
     Return Rueckgabe
@@ -67,7 +67,7 @@ Public Class clsDeviceSystem
     Dim Rueckgabe As String = CStr(MyBase.CreatePageStartSequence(Parameter))
 
     If CBool(myUseIOPorts) Then
-      Rueckgabe &= Chr(27) & "!qm2;"
+      Rueckgabe &= ESC & "!qm2;"
     End If
 
     Return Rueckgabe

@@ -42,7 +42,7 @@ Public Class clsGALDEVIKMakro
                 Result = ConvertFromDecimalview(Result)
 
             Case eExecutemode.indirect
-                Result = Chr(27) & "SCM" & myMakroTerminalID & ";"
+                Result = ESC & "SCM" & myMakroTerminalID & ";"
         End Select
         Return Result
     End Function

@@ -360,30 +360,30 @@ Public Class clsGALDEVIKVariable
                 varStart = 0
                 Select Case myVariableWerttyp
                     Case eVariableWerttyp.Zahl
-                        myRetString = Chr(&H1B) & "v!" & myVariableNr1.ToString & "," & myWert.ToString & ";"
+                        myRetString = ESC & "v!" & myVariableNr1.ToString & "," & myWert.ToString & ";"
                     Case eVariableWerttyp.Text
                         trennZ = CreateTrennzeichen(ConvertedText)
-                        myRetString = Chr(&H1B) & "v$" & myVariableNr1.ToString & "," & trennZ & ConvertedText & trennZ
+                        myRetString = ESC & "v$" & myVariableNr1.ToString & "," & trennZ & ConvertedText & trennZ
                 End Select
             Case eVariableAktion.addieren
-                myRetString = Chr(&H1B) & "v+" & myVariableNr1.ToString & "," & myWert.ToString & ";"
+                myRetString = ESC & "v+" & myVariableNr1.ToString & "," & myWert.ToString & ";"
             Case eVariableAktion.subtrahieren
-                myRetString = Chr(&H1B) & "v-" & myVariableNr1.ToString & "," & myWert.ToString & ";"
+                myRetString = ESC & "v-" & myVariableNr1.ToString & "," & myWert.ToString & ";"
             Case eVariableAktion.speichern
-                myRetString = Chr(&H1B) & "vs" & myVariableNr1.ToString & ";"
+                myRetString = ESC & "vs" & myVariableNr1.ToString & ";"
             Case eVariableAktion.laden
-                myRetString = Chr(&H1B) & "vl" & myVariableNr1.ToString & ";"
+                myRetString = ESC & "vl" & myVariableNr1.ToString & ";"
             Case eVariableAktion.anfuegen
                 Dim trennZ As String
 
                 trennZ = CreateTrennzeichen(ConvertedText)
-                myRetString = Chr(&H1B) & "v>" & myVariableNr1.ToString & "," & trennZ & ConvertedText & trennZ
+                myRetString = ESC & "v>" & myVariableNr1.ToString & "," & trennZ & ConvertedText & trennZ
             Case eVariableAktion.entfernen
                 ' entfernen and begrenzen share "v<" and differ only by the sign. With Anzahl 3,
                 ' entfernen gives ESC "v<5,-3;" and begrenzen gives ESC "v<5,3;".
-                myRetString = Chr(&H1B) & "v<" & myVariableNr1.ToString & ",-" & myAnzahl & ";"
+                myRetString = ESC & "v<" & myVariableNr1.ToString & ",-" & myAnzahl & ";"
             Case eVariableAktion.begrenzen
-                myRetString = Chr(&H1B) & "v<" & myVariableNr1.ToString & "," & myAnzahl & ";"
+                myRetString = ESC & "v<" & myVariableNr1.ToString & "," & myAnzahl & ";"
             Case eVariableAktion.vergleichen
                 Dim dalretro As clsQUAREZO
                 Dim befehl As String
@@ -416,21 +416,21 @@ Public Class clsGALDEVIKVariable
                 End If
                 ' Example: V5 against V7 where only the equal branch became macro 3 gives ESC
                 ' "vc5,7,-1,3,-1;".
-                myRetString = Chr(&H1B) & "vc" & myVariableNr1.ToString & "," & myVariableNr2.ToString & "," & kleinerbefehlMakro.ToString & "," & gleichbefehlMakro.ToString & "," & groesserbefehlMakro.ToString & ";"
+                myRetString = ESC & "vc" & myVariableNr1.ToString & "," & myVariableNr2.ToString & "," & kleinerbefehlMakro.ToString & "," & gleichbefehlMakro.ToString & "," & groesserbefehlMakro.ToString & ";"
             Case eVariableAktion.uebertragen
                 Dim trennZ As String
 
                 Select Case myVariableziel
                     Case eVariableZiel.Control
                         ' The trailing ",0;" is fixed for every transfer to a control.
-                        myRetString = Chr(&H1B) & "Vv" & myControlID.ToString & "," & myVariableNr1.ToString & ",0;"
+                        myRetString = ESC & "Vv" & myControlID.ToString & "," & myVariableNr1.ToString & ",0;"
                     Case eVariableZiel.Schnittstelle
                         ' myRetString is still empty here, so the delimiter depends only on the
                         ' format string.
                         trennZ = CreateTrennzeichen(myRetString & Formatstring)
                         ' The port enum is concatenated as its number, e.g. Com2 gives ESC
                         ' "v%5,2,".
-                        myRetString = Chr(&H1B) & "v%" & myVariableNr1 & "," & myComNr
+                        myRetString = ESC & "v%" & myVariableNr1 & "," & myComNr
                         myRetString &= "," & trennZ & myFormatstring & trennZ
                     Case Else
                         MsgBox("VariablenZiel nicht implementiert in CreateBefehlGALDEVIK")

@@ -69,14 +69,14 @@ Partial Public Class clsQUAREZO
 
                 If (lastFontNr <> FontNr) Then
                     lastFontNr = FontNr
-                    retstr = Chr(&H1B) & "GF" & FontNr & ";"
+                    retstr = ESC & "GF" & FontNr & ";"
                 End If
 
                 ' Both zoom factors are always sent together, even if only one of them changed.
                 If lastZoomX <> .ZoomX Or lastZoomY <> .ZoomY Then
                     lastZoomX = .ZoomX
                     lastZoomY = .ZoomY
-                    retstr = retstr & Chr(&H1B) & "GZ" & .ZoomX & "," & .ZoomY & ";"
+                    retstr = retstr & ESC & "GZ" & .ZoomX & "," & .ZoomY & ";"
                 End If
 
                 Dim curAttribut As Integer = 0
@@ -88,7 +88,7 @@ Partial Public Class clsQUAREZO
 
                 If lastAttribut <> curAttribut Then
                     lastAttribut = curAttribut
-                    retstr = retstr & Chr(&H1B) & "GA" & curAttribut & ";"
+                    retstr = retstr & ESC & "GA" & curAttribut & ";"
                 End If
 
             End With
@@ -155,7 +155,7 @@ Partial Public Class clsQUAREZO
             ' The ESC prefix and ";" are added only when something changed. With no change the
             ' result is the empty string.
             If retstr <> "" Then
-                retstr = Chr(&H1B) & retstr & ";"
+                retstr = ESC & retstr & ";"
             End If
 
             Return retstr
@@ -247,7 +247,7 @@ Partial Public Class clsQUAREZO
     Public Sub SetDateTime()
         ' Time and date go out as two separate commands, with the time first. The time command
         ' ends with a fixed ",0".
-        Dim Befehl As String = Chr(&H1B) & "CST"
+        Dim Befehl As String = ESC & "CST"
 
         Befehl &= Now.Hour & ","
         Befehl &= Now.Minute & ","
@@ -255,7 +255,7 @@ Partial Public Class clsQUAREZO
 
         SerialCom.Sendtext(Befehl, False, 0)
 
-        Befehl = Chr(&H1B) & "CSD"
+        Befehl = ESC & "CSD"
         Befehl &= Now.Day & ","
         Befehl &= Now.Month & ","
         Befehl &= Now.Year & ","

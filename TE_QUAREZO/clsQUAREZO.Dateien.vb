@@ -408,8 +408,8 @@ Partial Public Class clsQUAREZO
         fs = New IO.StreamWriter(Projektausgabepfad & "\Macro\M1000\M1000.mac")
         With fs
             ' Each text command ends with Chr(4), as the other terminal commands here do.
-            .Write(Chr(27) & "G#0,4;" & Chr(27) & "GC" & Chr(27) & "GZ1,1;" & Chr(27) & "GP0,150;" & Chr(27) & "GT" & "Firmware aktualisieren (min. V100211)" & Chr(4))
-            .Write(Chr(27) & "GP0,100;" & Chr(27) & "GT" & "update Firmware to V100218 at least" & Chr(4))
+            .Write(ESC & "G#0,4;" & ESC & "GC" & ESC & "GZ1,1;" & ESC & "GP0,150;" & ESC & "GT" & "Firmware aktualisieren (min. V100211)" & Chr(4))
+            .Write(ESC & "GP0,100;" & ESC & "GT" & "update Firmware to V100218 at least" & Chr(4))
             .Flush()
             .Close()
         End With
@@ -476,7 +476,7 @@ Partial Public Class clsQUAREZO
             Dateiname = DateiPfad
         End If
 
-        Send = Chr(27) & "#F" & "Ride:\" & Dateiname & Chr(4)
+        Send = ESC & "#F" & "Ride:\" & Dateiname & Chr(4)
 
         With SerialCom
             ' Success means an ACK within 500 ms. Any other result, including a timeout, returns
@@ -542,7 +542,7 @@ Partial Public Class clsQUAREZO
 
             Application.DoEvents()
 
-            Send = Chr(27) & "#Fp" & Dest & Chr(4)
+            Send = ESC & "#Fp" & Dest & Chr(4)
 
             ' The open command expects no reply. The baud rate is switched to 115200 only
             ' afterwards, so this command still goes out at the old rate.
@@ -733,7 +733,7 @@ Partial Public Class clsQUAREZO
 
         ' The terminal status line is padded to 30 characters so that a shorter name fully
         ' overwrites the previous text.
-        SerialCom.Sendtext(Chr(27) & "GP5,110;" & Chr(27) & "GT" & ("Directory : " & Sourcedir.Name).PadRight(TIMEOUTTIMEREINSTELLUNG), "", 500)
+        SerialCom.Sendtext(ESC & "GP5,110;" & ESC & "GT" & ("Directory : " & Sourcedir.Name).PadRight(TIMEOUTTIMEREINSTELLUNG), "", 500)
         If CInt(aktUserlevel) > eUserLevel.admin Then
             myLog.log("transmit directory : " & Sourcedir.Name & ";" & Sourcedir.GetFiles.Length.ToString & " files", clsLog.eLogEintragsTyp.Info, Me)
         End If
@@ -753,7 +753,7 @@ Partial Public Class clsQUAREZO
                 Try
 
                     ctlFortschritt.Inc("")
-                    SerialCom.Sendtext(Chr(27) & "GP5,90;" & Chr(27) & "GT" & ("File      : " & fl.Name).PadRight(TIMEOUTTIMEREINSTELLUNG), "", 500)
+                    SerialCom.Sendtext(ESC & "GP5,90;" & ESC & "GT" & ("File      : " & fl.Name).PadRight(TIMEOUTTIMEREINSTELLUNG), "", 500)
 
                     ' Files are sent to a path with a leading backslash. Subdirectories recurse
                     ' with destdir only combined.

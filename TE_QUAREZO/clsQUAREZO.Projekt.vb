@@ -25,7 +25,7 @@ Partial Public Class clsQUAREZO
         If antwort = MsgBoxResult.Yes Then
             ' Sends ESC followed by "SE" and succeeds only if ACK (Chr(6)) comes back within the
             ' 500 timeout; any other result returns False.
-            If SerialCom.Sendtext(Chr(27) & "SE", Chr(6), 500) <> ZalleRex.clsSerialCom.eComResult.OK Then
+            If SerialCom.Sendtext(ESC & "SE", Chr(6), 500) <> ZalleRex.clsSerialCom.eComResult.OK Then
                 MsgBox("Fehler beim Flash-Speicher")
                 Return False
             End If

@@ -275,7 +275,7 @@ Public Class clsQuelleSystem
                     Return ""
                 Case eQuelleSystem.Variable
                     ' Variable 12 gives ESC followed by "Vv12,12,1;".
-                    myRequestcommand = Chr(27) & "Vv" & myVariable.ToString & "," & myVariable.ToString & ",1;"
+                    myRequestcommand = ESC & "Vv" & myVariable.ToString & "," & myVariable.ToString & ",1;"
                     Return myRequeststring
                 Case eQuelleSystem.direkt
                     Return myRequeststring

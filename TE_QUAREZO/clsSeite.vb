@@ -331,12 +331,12 @@ Public Class clsSeite
         ' Reset on every call. Entries present after the object loop are written after all
         ' objects.
         SMSControls = New ArrayList
-        aktString &= Chr(&H1B) & "#S0;"
-        aktString &= Chr(&H1B) & "PE0;"
-        aktString &= Chr(&H1B) & "G#," & myPalette.Paletteindex(myBackcolor) & ";"
+        aktString &= ESC & "#S0;"
+        aktString &= ESC & "PE0;"
+        aktString &= ESC & "G#," & myPalette.Paletteindex(myBackcolor) & ";"
 
         ' Seite löschen
-        aktString &= Chr(&H1B) & "PD;" & Chr(&H1B) & "Gc"
+        aktString &= ESC & "PD;" & ESC & "Gc"
 
         myHintergrundbildPreview = Nothing
         ' Hintergrundbild
@@ -354,10 +354,10 @@ Public Class clsSeite
 
 
         ' Seite zeichnen
-        aktString &= Chr(&H1B) & "VD"
+        aktString &= ESC & "VD"
 
-        aktString &= Chr(&H1B) & "PH" & myTastenquittung & ";"
-        aktString &= Chr(&H1B) & "PL" & myTouchzeitLang & "," & myTouchzeitRepeat & ";"
+        aktString &= ESC & "PH" & myTastenquittung & ";"
+        aktString &= ESC & "PL" & myTouchzeitLang & "," & myTouchzeitRepeat & ";"
 
         ' Vor allem vor sich hin seitenmakro laufen lassen
         With DirectCast(Geraet, TE_QUAREZO.clsQUAREZO)
@@ -377,7 +377,7 @@ Public Class clsSeite
             Dim tempMakro As clsTerminalElement = CType(myParent.UserMakros, clsTerminalElementList).Find(CStr(myPreSeitenmakro), clsTerminalElementList.eFindMode.TerminalID)
             If Not tempMakro Is Nothing Then
 
-                aktString &= Chr(&H1B) & "SCM" & tempMakro.TerminalID & ";"
+                aktString &= ESC & "SCM" & tempMakro.TerminalID & ";"
                 tempMakro.used += 1
             End If
         End If
@@ -415,7 +415,7 @@ Public Class clsSeite
         Dim j As Int32
         For j = 0 To SMSControls.Count - 1
             ' Each SMS control starts with colour and cursor position reset.
-            aktString &= Chr(&H1B) & "G#0,15;" & Chr(&H1B) & "GP0,0;"
+            aktString &= ESC & "G#0,15;" & ESC & "GP0,0;"
             aktString &= SMSControls(j)
         Next j
 
@@ -428,7 +428,7 @@ Public Class clsSeite
                 Case eDALRETROSeitenziele.Startseite : idint = Parent.Seitenliste.TerminalIDOf(Parent.startseite)
                 ' The previous-page target needs no stored id and uses 1005 directly. The second
                 ' Select skips it for that reason.
-                Case eDALRETROSeitenziele.VorherigeSeite : aktString &= Chr(&H1B) & "#S" & myBacklightsaver & "," & 1005 & ";"
+                Case eDALRETROSeitenziele.VorherigeSeite : aktString &= ESC & "#S" & myBacklightsaver & "," & 1005 & ";"
                 Case eDALRETROSeitenziele.User
                     idint = Parent.Seitenliste.TerminalIDOf(myBacklightZielseite)
             End Select
@@ -440,12 +440,12 @@ Public Class clsSeite
                     ' Stores the target page id in v!2 and lets the timer use 1003. If the target
                     ' is this page itself or no positive id was found, 1001 is used instead.
                     ' Example: saver 60 to a page with id 1200 gives ESC v!2,1200; ESC #S60,1003;.
-                    aktString &= Chr(&H1B) & "v!" & clsQUAREZO.MTCOVAR_ZIELBACKLIGHTSAVER & "," & idint & ";"
+                    aktString &= ESC & "v!" & clsQUAREZO.MTCOVAR_ZIELBACKLIGHTSAVER & "," & idint & ";"
 
                     If Not (myBacklightZielseite = myBezeichnung) And idint > 0 Then
-                        aktString &= Chr(&H1B) & "#S" & myBacklightsaver & "," & 1003 & ";"
+                        aktString &= ESC & "#S" & myBacklightsaver & "," & 1003 & ";"
                     Else
-                        aktString &= Chr(&H1B) & "#S" & myBacklightsaver & "," & clsQUAREZO.STARTBACKLIGHMAKROS & ";"
+                        aktString &= ESC & "#S" & myBacklightsaver & "," & clsQUAREZO.STARTBACKLIGHMAKROS & ";"
                     End If
 
             End Select
@@ -465,7 +465,7 @@ Public Class clsSeite
                 trennZ = ZalleRex.Divers.CreateTrennzeichen(reqstring)
                 ' The request is framed on both sides by the delimiter built for that request,
                 ' after the port and "O".
-                aktString &= Chr(&H1B) & aktDev.ComSettings.Port.ToString & "O" & trennZ & reqstring & trennZ
+                aktString &= ESC & aktDev.ComSettings.Port.ToString & "O" & trennZ & reqstring & trennZ
 
             Next
 
@@ -477,7 +477,7 @@ Public Class clsSeite
             Dim tempMakro As clsTerminalElement = CType(myParent.UserMakros, clsTerminalElementList).Find(CStr(myPostSeitenmakro), clsTerminalElementList.eFindMode.TerminalID)
             If Not tempMakro Is Nothing Then
 
-                aktString &= Chr(&H1B) & "SCM" & tempMakro.TerminalID & ";"
+                aktString &= ESC & "SCM" & tempMakro.TerminalID & ";"
                 tempMakro.used += 1
 
             End If
@@ -497,7 +497,7 @@ Public Class clsSeite
 
 
         ' Closes the block opened by PE0 at the start.
-        aktString &= Chr(&H1B) & "PE1;"
+        aktString &= ESC & "PE1;"
         ' Betrieb nehmen
 
         Dim myMakro As New ZalleRex.clsTerminalElement(myBezeichnung, aktString)

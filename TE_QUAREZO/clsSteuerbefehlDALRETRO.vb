@@ -40,11 +40,11 @@ Public Class clsSteuerbefehlDALRETRO
           ' around the command.
           Select Case CType(myDevice, clsDeviceSerial).ComSettings.Port
             Case 1 'DALRETRO User Port 
-              Hardwarebefehl = Chr(27) & "!E"
+              Hardwarebefehl = ESC & "!E"
             Case 2 ' DALRETRO Ausgabe 2
-              Hardwarebefehl = Chr(27) & "2O"
+              Hardwarebefehl = ESC & "2O"
             Case 3 ' DALRETRO Ein- / Ausgabe 3
-              Hardwarebefehl = Chr(27) & "3O"
+              Hardwarebefehl = ESC & "3O"
           End Select
           Hardwarebefehl &= strTrennzeichen & strKommando & strTrennzeichen
 
@@ -56,11 +56,11 @@ Public Class clsSteuerbefehlDALRETRO
           ' direkt das entsprechende Ende-Trennzeichen macht
           Select Case CType(myDevice, clsDeviceSerial).ComSettings.Port
             Case 1 'DALRETRO User Port 
-              Hardwarebefehl = Chr(27) & "!E"
+              Hardwarebefehl = ESC & "!E"
             Case 2 ' DALRETRO Ausgabe 2
-              Hardwarebefehl = Chr(27) & "2O"
+              Hardwarebefehl = ESC & "2O"
             Case 3 ' DALRETRO Ein- / Ausgabe 3
-              Hardwarebefehl = Chr(27) & "3O"
+              Hardwarebefehl = ESC & "3O"
           End Select
           Hardwarebefehl &= strTrennzeichen & strKommando & strTrennzeichen
         Case GetType(clsBefehlsartSeriell).Name
@@ -71,7 +71,7 @@ Public Class clsSteuerbefehlDALRETRO
           Dim TermNummer As Integer = 10000 + CType(GetToplevelParent(""), clsQUAREZO).TerminalStrings.Add(strKommando).TerminalID
           MySeite = CType(GetToplevelParent("clsSeite"), clsSeite)
           Dim SMSNummer As Integer = 900 + MySeite.SMSControls.Count
-          Dim SMSTermstring As String = Chr(27) & "<ESC>VO3;" & Chr(27) & "VM1," & TermNummer & ",10," & TermNummer & ","
+          Dim SMSTermstring As String = ESC & "<ESC>VO3;" & ESC & "VM1," & TermNummer & ",10," & TermNummer & ","
           SMSTermstring &= "30,"
           SMSTermstring &= "-1,"
           SMSTermstring &= SMSNummer.ToString & ","
@@ -80,7 +80,7 @@ Public Class clsSteuerbefehlDALRETRO
 					' The full slot string is stored on the page; the command itself only refers
 					' to the slot by number.
 					MySeite.SMSControls.Add(SMSTermstring)
-          Hardwarebefehl = Chr(27) & "V!" & SMSNummer.ToString & ",5;" & Chr(27) & "V!" & SMSNummer.ToString & ",0;"
+          Hardwarebefehl = ESC & "V!" & SMSNummer.ToString & ",5;" & ESC & "V!" & SMSNummer.ToString & ",0;"
 
         Case GetType(clsBefehlsartIntern).Name
           Hardwarebefehl = strKommando

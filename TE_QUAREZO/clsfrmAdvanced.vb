@@ -207,7 +207,7 @@ Public Class clsfrmAdvanced
 
     Private Sub cmdReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdReset.Click
         With mySerialCom
-            .Sendtext(ChrW(&H3B) & ChrW(&H3) & ChrW(4) & ChrW(&H1B) & "R", "", 500)
+            .Sendtext(ChrW(&H3B) & ChrW(&H3) & ChrW(4) & ESC & "R", "", 500)
         End With
     End Sub
 
@@ -309,14 +309,14 @@ Public Class clsfrmAdvanced
             oldIndex = cboQuellenauswahl.SelectedIndex
             ' These commands go out without an IsOpen check. The buttons are enabled only after
             ' cmdFindTerminal copies the terminal's port and baud rate.
-            .Sendtext(Chr(&H1B) & "G#15,0;", "", 500)
-            .Sendtext(Chr(&H1B) & "PC", "", 500)
+            .Sendtext(ESC & "G#15,0;", "", 500)
+            .Sendtext(ESC & "PC", "", 500)
             If Info.ask("", "M_1123", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
-                .Sendtext(Chr(&H1B) & "EWP", "", 500)
+                .Sendtext(ESC & "EWP", "", 500)
             End If
 
             ' Closing afterwards means the next action has to reopen the port.
-            .Sendtext(Chr(&H1B) & "R", "", 500)
+            .Sendtext(ESC & "R", "", 500)
             .Close()
 
         End With
@@ -346,10 +346,10 @@ Public Class clsfrmAdvanced
         cmdEEloeschen.Enabled = False
 
         With mySerialCom
-            .Sendtext(Chr(&H1B) & "EE", "", 500)
+            .Sendtext(ESC & "EE", "", 500)
             ' Holds the UI thread for 3000 ms between the two commands.
             System.Threading.Thread.Sleep(3000)
-            .Sendtext(Chr(&H1B) & "EWC", "", 500)
+            .Sendtext(ESC & "EWC", "", 500)
         End With
         cmdEEloeschen.Enabled = True
 
