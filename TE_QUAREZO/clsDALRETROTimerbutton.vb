@@ -95,9 +95,9 @@ Imports ZalleRex
     End Function
 
     Public Overrides Function toGALDEVIKMacro(ByRef ObjektID As Integer, ByRef Geraet As Object) As String
-        Dim Objektliste As String
+        Dim MacroString As String
         Dim aktTimer As clsDALRETROTimer
-        Objektliste = MyBase.toGALDEVIKMacro(ObjektID, Geraet)
+        MacroString = MyBase.toGALDEVIKMacro(ObjektID, Geraet)
 
         If myanzuzeigendeTimer.Count > 0 Then
             Dim aktTerminal As clsTerminalElement
@@ -114,12 +114,12 @@ Imports ZalleRex
 
                 ' After the timer's macro come ESC, "SCM", the terminal ID of the parent page and
                 ' ";".
-                aktTerminal.Data = aktTerminal.Data & ChrW(27) & "SCM" & Geraet.Seitenliste.TerminalIDof(Parent.Bezeichnung) & ";"
+                aktTerminal.Data = aktTerminal.Data & ESC & "SCM" & Geraet.Seitenliste.TerminalIDof(Parent.Bezeichnung) & ";"
             End If
 
         End If
 
-        Return Objektliste
+        Return MacroString
     End Function
 
 #Region "Properties"
