@@ -83,8 +83,9 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
               buttonVisibleWidth = 5
             End If
             Previewsize.Width = buttonVisibleWidth * mySeitenliste.Count + myButtonAbstand * (mySeitenliste.Count - 1)
-            ' Shrinks the starting width one pixel at a time until the row fits the display width.
-            If Previewsize.Width > myBegrenzung.myDisplaySize.Width Then
+            ' Shrinks the starting width one pixel at a time until the row fits the display width
+            ' or the buttons reach their minimum width.
+            If Previewsize.Width > myBegrenzung.myDisplaySize.Width AndAlso buttonVisibleWidth > 5 Then
               Breite -= 1
             Else
               Ende = True
@@ -108,7 +109,7 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
               buttonVisibleHeight = 5
             End If
             Previewsize.Height = buttonVisibleHeight * mySeitenliste.Count + myButtonAbstand * (mySeitenliste.Count - 1)
-            If Previewsize.Height > myBegrenzung.myDisplaySize.Height Then
+            If Previewsize.Height > myBegrenzung.myDisplaySize.Height AndAlso buttonVisibleHeight > 5 Then
               Hoehe -= 1
             Else
               Ende = True
@@ -126,10 +127,14 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
     If count = 0 Then
       Dim transBrush As Brush = New SolidBrush(Color.Red)
       gfx.FillRectangle(transBrush, 0, 0, Previewsize.Width, Previewsize.Height)
-      gfx.DrawString("Navigationsleiste", New Font("Arial", 12), New SolidBrush(Color.Black), 10, 10)
+      transBrush.Dispose()
+      Using schrift As New Font("Arial", 12), textBrush As New SolidBrush(Color.Black)
+        gfx.DrawString("Navigationsleiste", schrift, textBrush, 10, 10)
+      End Using
     Else
       Dim transBrush As Brush = New SolidBrush(Farbe_transparent)
       gfx.FillRectangle(transBrush, 0, 0, Previewsize.Width, Previewsize.Height)
+      transBrush.Dispose()
 
       ' Button images are reduced to the device palette when ReduceColors is set. The quantizer is
       ' released after the loop.
@@ -155,7 +160,9 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
           End If
           buttonvorlage = .Buttondarstellung.Preview(New Size(buttonVisibleWidth, buttonVisibleHeight), .Beschriftung, status)
           If ReduceColors Then
+            Dim ungefiltert As Bitmap = buttonvorlage
             buttonvorlage = myPalettequantizer.Quantize(buttonvorlage)
+            If ungefiltert IsNot buttonvorlage Then ungefiltert.Dispose()
           End If
           Select Case myAusrichtung
             Case eLageNavLeiste.horizontal
@@ -166,10 +173,12 @@ Public Class clsDALRETRONavigationsLeiste : Inherits clsDALRETROBaseNavigationsL
             Case Else
               MsgBox("nicht implementierter Zustand in clsDALRETRONavLeiste.updatelook")
           End Select
+          buttonvorlage.Dispose()
         End With
       Next buttonindex
       myPalettequantizer = Nothing
     End If
+    gfx.Dispose()
     Return retval
   End Function
   ''' <summary>
