@@ -39,6 +39,7 @@ Public Class clsDALRETROSlider : Inherits clsDALRETROBaseSlider
 
     ' als nächstes die eigentliche Darstellung einfügen
     If SymbolischeTransparenz Then
+      buildHintergrund.Dispose()
       buildHintergrund = New Drawing2D.HatchBrush(Drawing2D.HatchStyle.WideDownwardDiagonal, Color.LightBlue, Color.Transparent)
       gfx.FillRectangle(buildHintergrund, 0, 0, buildsize.Width, buildsize.Height)
     End If
@@ -48,6 +49,9 @@ Public Class clsDALRETROSlider : Inherits clsDALRETROBaseSlider
     ' The outline is inset by one pixel so its right and bottom edges stay inside the bitmap.
     gfx.DrawRectangle(rand, 0, 0, buildsize.Width - 1, buildsize.Height - 1)
 
+    rand.Dispose()
+    buildHintergrund.Dispose()
+    gfx.Dispose()
     ' das gesamtbild wieder zurückgeben
     Return retval
   End Function
