@@ -314,11 +314,15 @@ Public Class clsDALRETROText
             Case eFontType.System
                 aktSize = myFormatRaster.GetTextsize(aktBeschriftung, clsFormatRasterText.eRastertextsizeMode.asPixel)
             Case Else
-                aktSize = myFormatWindows.GetTextsize(aktBeschriftung, Graphics.FromImage(New Bitmap(100, 100)))
+                Using measureBitmap As New Bitmap(100, 100), measureGraphics As Graphics = Graphics.FromImage(measureBitmap)
+                    aktSize = myFormatWindows.GetTextsize(aktBeschriftung, measureGraphics)
+                End Using
         End Select
 
         ' The bitmap takes the measured text size. A zero width or height makes the Bitmap
         ' constructor throw.
+        aktGraphics.Dispose()
+        result.Dispose()
         result = New Bitmap(aktSize.Width, aktSize.Height)
         With myParent.parent.Hardware
             result.SetResolution(.dpi_X, .dpi_Y)
@@ -329,12 +333,14 @@ Public Class clsDALRETROText
         ' colour that it sets as the MetaDraw back colour.
         backgroundBrush = New SolidBrush(aktTransparentColor)
         aktGraphics.FillRectangle(backgroundBrush, New Rectangle(0, 0, aktSize.Width, aktSize.Height))
+        backgroundBrush.Dispose()
         Select Case myFonttype
             Case eFontType.System
                 myFormatRaster.updateLook(aktGraphics, aktBeschriftung, myForecolor.toColor, 0)
             Case Else
                 myFormatWindows.updateLook(aktGraphics, aktBeschriftung, myForecolor.toColor, 0)
         End Select
+        aktGraphics.Dispose()
         Return result
     End Function
     ''' <summary>
@@ -409,11 +415,13 @@ Public Class clsDALRETROText
                 If aktUserlevel > UserLevelAttribute.eUserLevel.user Then
                     Dim tempTBbitmap2 As Bitmap = q.Quantize(aktpic)
                     tempTBbitmap2.Save(Geraet.basispfad & "\temp\" & aktBildNr & "_" & myBezeichnung & "_q.bmp", Imaging.ImageFormat.Bmp)
+                    tempTBbitmap2.Dispose()
                 End If
 
                 Dim TransparentColorNr As Integer = 255
                 result &= ESC & "#B8," & aktBildNr & "," & myBegrenzung.XPos & "," & myBegrenzung.YPos & "," & TransparentColorNr & ";"
                 q = Nothing
+                aktpic.Dispose()
                 aktpic = Nothing
 
         End Select
