@@ -51,7 +51,7 @@ Imports System.Xml.Serialization
         Dim aktTerminalString As ZalleRex.clsTerminalElement
 
 
-        If CType(Geraet, clsQUAREZO).CreateOptions.UseGroupedDirs Then Ausgabepfad &= "\" & "T" & Format(Int(aktzaehler / 100), "000")
+        Dim Basispfad As String = Ausgabepfad
 
         For akttimercounter As Integer = 0 To Me.Count - 1
             aktTimer = Me.Item(akttimercounter)
@@ -59,8 +59,12 @@ Imports System.Xml.Serialization
             With aktTimer
                 aktzaehler = akttimercounter + 1
 
+                Ausgabepfad = Basispfad
+                If CType(Geraet, clsQUAREZO).CreateOptions.UseGroupedDirs Then Ausgabepfad &= "\" & "T" & Format(Int(aktzaehler / 100), "000")
+
                 'Timernummer festlegen
                 Timeradresse = CInt(aktzaehler + Geraet.STARTTIMERTRINGS)
+                GALDEVIKTerminaltring = ""
 
                 If .Ziele.Count > 0 Then
                     ' Only the first target's command type picks the format. LCN gives "Z" and
