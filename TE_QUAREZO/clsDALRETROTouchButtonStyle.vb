@@ -64,6 +64,7 @@ Public Class clsDALRETROTouchButtonStyle
                     Gr.FillRectangle(MyBrush, 0, 0, Previewsize.Width, Previewsize.Height)
                     ' The hatch keeps transparent areas visible in the preview.
                     If SymbolischeTransparenz Then
+                        MyBrush.Dispose()
                         MyBrush = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.WideDownwardDiagonal, Color.LightBlue, Color.Transparent)
                         Gr.FillRectangle(MyBrush, 0, 0, Previewsize.Width, Previewsize.Height)
                     End If
@@ -178,7 +179,9 @@ Public Class clsDALRETROTouchButtonStyle
                     ' The pen is centred on the outline, and the right and bottom edges lie at
                     ' Width and Height, so only half the pen falls inside the bitmap. With
                     ' myRahmen = 1 the pen is 2 wide and 1 pixel of border shows.
-                    Gr.DrawRectangle(New System.Drawing.Pen(myFarbeSimpleButton.Rahmen, 2 * myRahmen), 0, 0, Previewsize.Width, Previewsize.Height)
+                    Using RahmenPen As New System.Drawing.Pen(myFarbeSimpleButton.Rahmen, 2 * myRahmen)
+                        Gr.DrawRectangle(RahmenPen, 0, 0, Previewsize.Width, Previewsize.Height)
+                    End Using
                 End If
             Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfachesRaster_mini
                 If State = eButtonState.normal Then
@@ -190,6 +193,7 @@ Public Class clsDALRETROTouchButtonStyle
             Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.einfaches_Bloecke
             Case ZalleRex.GlobalKonstsVars.eTouchButtonDarstellung.grafiktasten
         End Select
+        Gr.Dispose()
         Return PreviewBild
     End Function
 
