@@ -72,9 +72,12 @@ Public Class clsDALRETROTouchbutton
         ' The debug copy is written only above user level 2. With index 7 and the pressed state it
         ' becomes basispfad\temp\7_<name>_pressed.bmp.
         If aktUserlevel > eUserLevel.admin Then
-            quantizer.Quantize(bmpButtondarstellung).Save(tmpNamebutton.Replace("####", bitmapIndex.ToString) & ".bmp", System.Drawing.Imaging.ImageFormat.Bmp)
+            Using quantisiertesBild As Bitmap = quantizer.Quantize(bmpButtondarstellung)
+                quantisiertesBild.Save(tmpNamebutton.Replace("####", bitmapIndex.ToString) & ".bmp", System.Drawing.Imaging.ImageFormat.Bmp)
+            End Using
         End If
 
+        bmpButtondarstellung.Dispose()
         quantizer = Nothing
     End Function
 
