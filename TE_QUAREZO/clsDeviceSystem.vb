@@ -64,7 +64,7 @@ Public Class clsDeviceSystem
   End Function ' CreateProjectStartSequence
 
   Public Overrides Function CreatePageEndSequence(ByRef Parameter As Object) As Object
-    Dim Rueckgabe As String = CStr(MyBase.CreatePageStartSequence(Parameter))
+    Dim Rueckgabe As String = CStr(MyBase.CreatePageEndSequence(Parameter))
 
     If CBool(myUseIOPorts) Then
       Rueckgabe &= ESC & "!qm2;"
