@@ -463,10 +463,12 @@ Public Class clsLCNStatusbereich
                         End If
                         ' An upward bar is anchored at the bottom. With h 40, Rahmen 2,
                         ' LinienStaerke 1 and a bar height of 10, y = 40 - 10 - 3 = 27.
-                        y = h - aktBarHoehe - (Me.myRahmen + LinienStaerke)
+                        y = h - aktBarHoehe - x
                 End Select
 
-                GraphicsObj.FillRectangle(New SolidBrush(Me.myFarbeBargraph.Balken), New Rectangle(x, y, aktBarBreite, aktBarHoehe))
+                Using barBrush As New SolidBrush(Me.myFarbeBargraph.Balken)
+                    GraphicsObj.FillRectangle(barBrush, New Rectangle(x, y, aktBarBreite, aktBarHoehe))
+                End Using
             Case ZalleRex.GlobalKonstsVars.eSTAAnzeigeart.Nicht_Angezeigt
                 myBitmap = Me.GetPreviewbitmap(Previewsize)
                 GraphicsObj = Graphics.FromImage(myBitmap)
@@ -488,9 +490,12 @@ Public Class clsLCNStatusbereich
         If Me.myRahmen > 0 Then
             ' The pen is centred on the bitmap edge, so half of its Rahmen*2 width falls outside
             ' and about Rahmen pixels stay visible.
-            GraphicsObj.DrawRectangle(New Pen(Me.myFarbeText.Rahmen, Me.myRahmen * 2), 0, 0, Previewsize.Width, Previewsize.Height)
+            Using rahmenPen As New Pen(Me.myFarbeText.Rahmen, Me.myRahmen * 2)
+                GraphicsObj.DrawRectangle(rahmenPen, 0, 0, Previewsize.Width, Previewsize.Height)
+            End Using
         End If
 
+        If GraphicsObj IsNot Nothing Then GraphicsObj.Dispose()
         Return myBitmap
     End Function
 
@@ -530,14 +535,22 @@ Public Class clsLCNStatusbereich
         If aktHintergrund.ToArgb = Color.Transparent.ToArgb Then
             ' A transparent background is painted with the placeholder color Farbe_transparent,
             ' with a light blue hatch added only when the parent uses symbolic transparency.
-            oGraphicsObj.FillRectangle(New SolidBrush(ZalleRex.GlobalKonstsVars.Farbe_transparent), 0, 0, PreviewSize.Width, PreviewSize.Height)
+            Using transBrush As New SolidBrush(ZalleRex.GlobalKonstsVars.Farbe_transparent)
+                oGraphicsObj.FillRectangle(transBrush, 0, 0, PreviewSize.Width, PreviewSize.Height)
+            End Using
             If CBool(Me.myParent.SymbolischeTransparenz) Then
-                oGraphicsObj.FillRectangle(New System.Drawing.Drawing2D.HatchBrush(Drawing.Drawing2D.HatchStyle.WideDownwardDiagonal, Color.LightBlue, Color.Transparent), 0, 0, PreviewSize.Width, PreviewSize.Height)
+                Using hatch As New System.Drawing.Drawing2D.HatchBrush(Drawing.Drawing2D.HatchStyle.WideDownwardDiagonal, Color.LightBlue, Color.Transparent)
+                    oGraphicsObj.FillRectangle(hatch, 0, 0, PreviewSize.Width, PreviewSize.Height)
+                End Using
             End If
         Else
-            oGraphicsObj.FillRectangle(New SolidBrush(aktHintergrund), 0, 0, PreviewSize.Width, PreviewSize.Height)
+            Using bgBrush As New SolidBrush(aktHintergrund)
+                oGraphicsObj.FillRectangle(bgBrush, 0, 0, PreviewSize.Width, PreviewSize.Height)
+            End Using
         End If
 
+        firstBrush.Dispose()
+        oGraphicsObj.Dispose()
         Return returnBitmap
     End Function
 
@@ -576,7 +589,7 @@ Public Class clsLCNStatusbereich
                     .BackColor = ZalleRex.GlobalKonstsVars.Farbe_transparent
                     .BackStyle = WELRONEX.MetaDraw.BackStyle.Transparent
                 Else
-                    .BackColor = Me.myFarbeText.Hintergrund
+                    .BackColor = aktHintergrund
                     .BackStyle = WELRONEX.MetaDraw.BackStyle.Opaque
                 End If
                 ' The id MetaDraw reports after loading is stored back on the parent.
