@@ -171,7 +171,7 @@ Partial Public Class clsQUAREZO
         End If
 
         fdata = New System.IO.StreamWriter(System.IO.Path.Combine(Ausgabepfad, Datenname), False, System.Text.Encoding.GetEncoding("iso-8859-1"))
-        findex = New System.IO.BinaryWriter(New System.IO.FileStream(System.IO.Path.Combine(Ausgabepfad, Dateiname), IO.FileMode.OpenOrCreate))
+        findex = New System.IO.BinaryWriter(New System.IO.FileStream(System.IO.Path.Combine(Ausgabepfad, Dateiname), IO.FileMode.Create))
         ' The first text starts after the 6-character "Snnnn:" prefix of the first line, so
         ' offsets begin at 6 and not at 0.
         Offset = 6
@@ -282,11 +282,11 @@ Partial Public Class clsQUAREZO
         End If
 
         'Als erstes wird die DAT Datei geöffnet
-        bmpfs = New System.IO.FileStream(System.IO.Path.Combine(Ausgabepfad, Bitmapdateiname), System.IO.FileMode.OpenOrCreate)
+        bmpfs = New System.IO.FileStream(System.IO.Path.Combine(Ausgabepfad, Bitmapdateiname), System.IO.FileMode.Create)
         bmpbw = New System.IO.BinaryWriter(bmpfs)
 
         'dann der Index
-        Indexfs = New System.IO.FileStream(System.IO.Path.Combine(Ausgabepfad, Indexdateiname), System.IO.FileMode.OpenOrCreate)
+        Indexfs = New System.IO.FileStream(System.IO.Path.Combine(Ausgabepfad, Indexdateiname), System.IO.FileMode.Create)
         Indexbw = New System.IO.BinaryWriter(Indexfs)
 
         Offset = 0
@@ -356,7 +356,7 @@ Partial Public Class clsQUAREZO
         Dim Data As String
 
         fdata = New System.IO.StreamWriter(System.IO.Path.Combine(Ausgabepfad, Datenname), False, System.Text.Encoding.GetEncoding("iso-8859-1"))
-        findex = New System.IO.BinaryWriter(New System.IO.FileStream(System.IO.Path.Combine(Ausgabepfad, Dateiname), IO.FileMode.OpenOrCreate))
+        findex = New System.IO.BinaryWriter(New System.IO.FileStream(System.IO.Path.Combine(Ausgabepfad, Dateiname), IO.FileMode.Create))
         ' Offsets skip the "Mnnnn:" prefix of the first line.
         Offset = 6
         For Each Elem As clsTerminalElement In Elementliste
@@ -528,8 +528,8 @@ Partial Public Class clsQUAREZO
             InternalProgressinfo = True
         End If
 
-        ' The whole file is attempted at most 4 times (Wiederholung 0 to 3), and only NACK or a
-        ' missing ACK counts as an attempt. A cancelled progress display stops before the next
+        ' The whole file is attempted at most 4 times (Wiederholung 0 to 3), and a NACK, a
+        ' missing ACK or a failed block counts as an attempt. A cancelled progress display stops before the next
         ' attempt.
         Do Until myBlockOK = True Or Wiederholung > 3
             If Info.ProgressCanceled Then Exit Do
@@ -646,6 +646,7 @@ Partial Public Class clsQUAREZO
                     Loop
                 Loop
                 mybr.Close()
+                If myBlockOK = False Then Wiederholung += 1
 
                 'Abschluss- Ende-Code im letzten Block senden
                 If Dateigroesse Mod ChunkSize = 0 Or myBlockOK = False Then
@@ -660,6 +661,7 @@ Partial Public Class clsQUAREZO
                 If OldBaudrate <> .BaudRate Then
                     .Close()
                     .BaudRate = OldBaudrate
+                    .Open()
                 End If
             End With
         Loop
