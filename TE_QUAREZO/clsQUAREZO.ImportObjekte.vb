@@ -138,7 +138,7 @@ Partial Public Class clsQUAREZO
             End If
             myBausteinTabelle = Nothing
         Else
-            Call myLog.log("Bild nicht in DB gefunden " & BausteinID, clsLog.eLogEintragsTyp.Fehler, Me)
+            Call myLog.log("Bild nicht in DB gefunden " & If(BildID > 0, BildID, ObjektID), clsLog.eLogEintragsTyp.Fehler, Me)
         End If
 
         Return ""
