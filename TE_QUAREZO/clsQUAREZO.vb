@@ -244,7 +244,7 @@ Partial Public Class clsQUAREZO
 
 
         ' The base Load runs last, after the start page is loaded.
-        MyBase.Load()
+        Return MyBase.Load()
 
 
     End Function
@@ -315,6 +315,7 @@ Partial Public Class clsQUAREZO
         aktUserform.mySeite.UpdateLook()
         ShowObjektProps(aktUserform.mySeite, True)
 
+        Return True
     End Function
 
     Public Overrides Sub Fillseitenliste()
