@@ -230,7 +230,7 @@ Public Class clsQuelleSystem
                     If aktWert Is Nothing Then
                         ' OLE Automation dates count in days, so subtracting 0.5 puts the previous
                         ' sample 12 hours earlier, e.g. 45000.25 becomes 44999.75.
-                        Return DateTime.FromOADate(myBeispielwert - 0.5)
+                        Return DateTime.FromOADate(CDate(myBeispielwert).ToOADate - 0.5)
                     Else
                         Return DateTime.FromOADate(aktWert - 0.5)
                     End If
@@ -249,7 +249,7 @@ Public Class clsQuelleSystem
                 Case eQuelleSystem.Datum_Zeit
                     If aktWert Is Nothing Then
                         ' Adding 1.5 days puts the next sample 36 hours later.
-                        Return DateTime.FromOADate(myBeispielwert + 1.5)
+                        Return DateTime.FromOADate(CDate(myBeispielwert).ToOADate + 1.5)
                     Else
                         Return DateTime.FromOADate(aktWert + 1.5)
                     End If
