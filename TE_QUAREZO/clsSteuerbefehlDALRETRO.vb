@@ -51,7 +51,7 @@ Public Class clsSteuerbefehlDALRETRO
 
         Case GetType(clsBefehlsartIR).Name
           ' sucht nach erstem unbenutztent Zeichen aus der Liste (zugleich Rückgabewert)
-          strTrennzeichen = Divers.CreateTrennzeichen(Hardwarebefehl)
+          strTrennzeichen = Divers.CreateTrennzeichen(strKommando)
           ' workaround: Das DALRETRO kann winrec nur schließen, wenn es aus dem Beginn-Trennzeichen
           ' direkt das entsprechende Ende-Trennzeichen macht
           Select Case CType(myDevice, clsDeviceSerial).ComSettings.Port
