@@ -242,6 +242,7 @@ Public Class clsfrmGALDEVIKMakroEditor
                 Else
                     'überschreiben, dazu holen
                     aktmakro = CType(Editvalue, clsTerminalElementList)(txtMakroname.Text)
+                    myEditmode = eEditmode.edit
                 End If
             End If
         End If
