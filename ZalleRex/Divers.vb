@@ -664,8 +664,8 @@ Public Module Divers
                 For Each aktzeichen In IO.Path.GetInvalidPathChars
                     newtext = Replace(newtext, aktzeichen, "_")
                 Next
-                newtext = Replace(text, ".", "_")
-                newtext = Replace(text, """", "''")
+                newtext = Replace(newtext, ".", "_")
+                newtext = Replace(newtext, """", "''")
                 newtext = Replace(newtext, "/", "_")
                 If newtext <> text Then
                     ' The notice appears only when something changed and the user level is above
@@ -1036,7 +1036,10 @@ Public Module Divers
             End If
         Next
 
-        If i = Zeichen.Length Then MsgBox("CreateTrennzeichen:kein gültiges gefunden für " & Befehl)
+        If i = Zeichen.Length Then
+            MsgBox("CreateTrennzeichen:kein gültiges gefunden für " & Befehl)
+            Return ""
+        End If
         Return Zeichen(i)
     End Function
 #End Region
@@ -1195,9 +1198,9 @@ Public Module Divers
                         If aktUserlevel = eUserLevel.admin Then
                             Info.ShowFehler(ex)
                         End If
-                        ' A failed file copy ends this level at once with False. Only admin users
-                        ' see the error.
-                        Return False
+                        ' A failed file copy makes the result False, and the remaining files are
+                        ' still copied. Only admin users see the error.
+                        erfolg = False
                     End Try
                 End If
             Next
@@ -1392,8 +1395,8 @@ Public Module Divers
         Dim aktByte As Byte
         Dim writer As New BinaryWriter(File.Open(Dateiname & ".fnt", FileMode.Create))
         aktByte = 0
-        ' ReDim 2048 gives 2049 bytes, with 8 bytes per character.
-        ReDim FontDaten(2048)
+        ' ReDim 2047 gives 2048 bytes, with 8 bytes per character.
+        ReDim FontDaten(2047)
         ' The first text line is character 32, and each following line is the next code.
         Dim Zeichen As Integer = 32
         Spalte = 0
@@ -1776,12 +1779,12 @@ Public Module Divers
         End Sub
         Public Sub Redraw(ByVal e As StatusBarDrawItemEventArgs)
 
-            ' The color is reset on every paint, so a color set through ForeColor lasts only until
-            ' the next redraw. Red marks a value above Maximum.
+            ' The color set through ForeColor is used for drawing. Red marks a value above Maximum.
+            Dim myDrawColor As Color
             If Me.m_Value > Me.m_Maximum Then
-                Me.m_Color = Color.Red
+                myDrawColor = Color.Red
             Else
-                Me.m_Color = Color.Blue
+                myDrawColor = Me.m_Color
             End If
 
             ' If the current value is greater than the minimum value,
@@ -1801,10 +1804,11 @@ Public Module Divers
                 myProgressRect = e.Bounds
                 ' The bar covers 90 percent of the panel height.
                 myProgressRect.Height = CInt(myProgressRect.Height * 0.9)
-                myProgressBrush = New SolidBrush(Me.ForeColor)
+                myProgressBrush = New SolidBrush(myDrawColor)
                 myProgressRect.Width = myWidthI
-                e.Graphics.FillRegion(myProgressBrush, _
-                                      New Region(myProgressRect))
+                Using myProgressRegion As New Region(myProgressRect)
+                    e.Graphics.FillRegion(myProgressBrush, myProgressRegion)
+                End Using
                 myProgressBrush.Dispose()
             End If
 
