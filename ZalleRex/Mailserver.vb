@@ -116,7 +116,7 @@
             myResult = myResult Or GlobalKonstsVars.eValidateResult.Warnung
         End If
         If mySMTPServer = "" Then
-            aktlog.log("SMPTServer", "M_1129", clsLog.eLogEintragsTyp.Warnung, Me)
+            aktlog.log("SMTPServer", "M_1129", clsLog.eLogEintragsTyp.Warnung, Me)
             myResult = myResult Or GlobalKonstsVars.eValidateResult.Warnung
         End If
         Return myResult
@@ -129,6 +129,7 @@
             ' Username and Password are listed only when authentication is on and set to Login.
             ' Switching to none, or off, hides both.
             If myAuthenticate = True Then
+                .Add("Authentication")
                 Select Case myAuthentication
 
                     Case eMailAuthentication.Login
