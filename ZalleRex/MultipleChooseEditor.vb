@@ -58,9 +58,9 @@ Public Class clsMultipleDropdownEditor
                 ' property and are read using the edited instance, so each instance can offer its
                 ' own list.
                 Attrib = CType(context.PropertyDescriptor.Attributes(GetType(BE_Attribute.DropDownSourceCollectionAttribute)), BE_Attribute.DropDownSourceCollectionAttribute)
+                If Attrib Is Nothing Then Return Nothing
                 Dim Liste As ArrayList
                 Liste = CType(Attrib(context.Instance), ArrayList)
-                If Attrib Is Nothing Then Return Nothing
                 '----------
                 FillListbox(Liste, CType(value, ArrayList))
                 ' DropDownControl blocks until the dropdown closes, so the checked items read
@@ -186,14 +186,14 @@ Public Class clsLCNWochentagEditor
                     If Mid(value, Listboxindex, 1) = SpareChar Then
                         ' Rows must stay in the same order as the mask positions that EditValue
                         ' writes back.
-                        .Items.Add(WeekdayName(Listboxindex, False, FirstDayOfWeek.System), False)
+                        .Items.Add(WeekdayName(Listboxindex, False, FirstDayOfWeek.Monday), False)
                     Else
-                        .Items.Add(WeekdayName(Listboxindex, False, FirstDayOfWeek.System), True)
+                        .Items.Add(WeekdayName(Listboxindex, False, FirstDayOfWeek.Monday), True)
                     End If
                 Catch ex As Exception
                     ' If reading the mask fails, the day is still listed, unchecked, so there are
                     ' always seven rows and the indices 0 to 6 used in EditValue stay valid.
-                    .Items.Add(WeekdayName(Listboxindex, False, FirstDayOfWeek.System), False)
+                    .Items.Add(WeekdayName(Listboxindex, False, FirstDayOfWeek.Monday), False)
                 End Try
             Next
             .EndUpdate()
