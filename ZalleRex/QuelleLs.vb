@@ -530,6 +530,8 @@ End Class
                 Return Nothing
             Catch NullException As System.NullReferenceException
                 Return Nothing
+            Catch MissingException As System.MissingMemberException
+                Return Nothing
             End Try
         End Get
     End Property
@@ -745,7 +747,7 @@ End Class
         Set(ByVal Value As Object)
             ' The input range is rederived only when the parent actually changes, because the
             ' input count comes from the parent's device.
-            If Not Value.Equals(myParent) Then
+            If Not Object.Equals(Value, myParent) Then
                 myParent = Value
                 SetInputMinMax()
             End If
