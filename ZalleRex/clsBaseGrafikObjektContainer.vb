@@ -65,7 +65,7 @@ Imports BE_Attribute
         Get
             ' The preview is built once from the background image and cached. The Hintergrundbild
             ' setter clears it so it is rebuilt.
-            If myHintergrundbildPreview Is Nothing Then myHintergrundbildPreview = CType(myHintergrundbild, clsDALRETROBaseBild).Preview
+            If myHintergrundbildPreview Is Nothing AndAlso Not myHintergrundbild Is Nothing Then myHintergrundbildPreview = CType(myHintergrundbild, clsDALRETROBaseBild).Preview
             Return myHintergrundbildPreview
         End Get
     End Property
@@ -147,7 +147,7 @@ Imports BE_Attribute
             ' The cached preview is cleared so the next read renders the new image.
             myHintergrundbildPreview = Nothing
             ' The value is cast to clsDALRETROBaseBild and marked as not using the page background.
-            CType(myHintergrundbild, clsDALRETROBaseBild).UseSeitenhintergrund = False
+            If Not myHintergrundbild Is Nothing Then CType(myHintergrundbild, clsDALRETROBaseBild).UseSeitenhintergrund = False
         End Set
     End Property
     <RefreshProperties(RefreshProperties.All)> Overridable Property Darstellung() As eDatenQuelle
