@@ -68,6 +68,8 @@ Public Class clsColorEditor
         edSvc.DropDownControl(uc)
         ' The result is whatever the control holds in Editvalue once the drop-down has closed.
         value = uc.Editvalue
+        RemoveHandler uc.ColorSelected, AddressOf handleSelection
+        uc.Dispose()
         Return value
     End Function
 
@@ -84,6 +86,7 @@ Public Class clsColorEditor
         End If
 
         e.Graphics.FillRectangle(b, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+        b.Dispose()
     End Sub
 
     Public Overrides Function GetPaintValueSupported(ByVal context As System.ComponentModel.ITypeDescriptorContext) As Boolean
