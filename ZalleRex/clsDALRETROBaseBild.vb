@@ -174,7 +174,10 @@ Public Class clsDALRETROBaseBild
                 Dim Quantizer As New PaletteQuantizer(myParentSeite.Palette)
                 ' Quantize returns a new bitmap that replaces the preview. It runs after
                 ' updateLook, so the frame and image are reduced too.
-                myPreview = Quantizer.Quantize(myPreview)
+                Zeichenflaeche.Dispose()
+                Dim OriginalPreview As Bitmap = myPreview
+                myPreview = Quantizer.Quantize(OriginalPreview)
+                OriginalPreview.Dispose()
             End If
 
             ObjPicture.dispose()
@@ -182,6 +185,7 @@ Public Class clsDALRETROBaseBild
 
             'Bitmap zurückgeben...
         End If
+        Zeichenflaeche.Dispose()
         Return myPreview
 
     End Function
@@ -248,10 +252,11 @@ Public Class clsDALRETROBaseBild
 
             If SourceImagePath <> "" Then
                 Try
-                    ' Existing target files are overwritten. Only IOException is ignored; other
+                    ' Existing target files are overwritten. IOException is reported; other
                     ' exceptions propagate.
                     System.IO.File.Copy(SourceImagePath, DestImagePath, True)
                 Catch ex As System.IO.IOException
+                    GlobalKonstsVars.Info.ShowFehler(ex)
                 End Try
             Else
                 ' Without a log the missing file is shown to the user; otherwise it goes into the
