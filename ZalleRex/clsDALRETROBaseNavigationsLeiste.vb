@@ -329,7 +329,7 @@ Public Class clsDALRETROBaseNavigationsLeiste
                 iwert.Buttondarstellung = myButtonDarstellung.Clone
             End If
         Next
-        MyBase.Save()
+        Return MyBase.Save()
     End Function
 
 #Region "Prüfung"
