@@ -634,6 +634,7 @@ Partial Public Class clsDALRETROBaseSeite
                     End Try
 
                 Catch ex As Exception
+                    Info.ShowFehler(ex)
                 End Try
             Next
             For Each hdl As Integer In lasthandle
@@ -750,6 +751,7 @@ Partial Public Class clsDALRETROBaseSeite
                 MyBase.Save()
                 myStatus = eStatus.issaved
         End Select
+        Return True
 
 
     End Function
