@@ -405,9 +405,12 @@ Public Class clsDALRETROBaseShape
 
         Dim clonedObj As Object = MyBase.clone
         With clonedObj
-            ' Gives the copy its own foreground colour object, so editing the copy does not
-            ' recolour the original.
+            ' Gives the copy its own colour and point objects, so editing the copy does not
+            ' change the original.
             .XMLVordergrund = myForecolor.Clone
+            .XMLRahmenfarbe = myFramecolor.Clone
+            .Startpunkt = New clsTEPoint(myStartpunkt.X, myStartpunkt.Y)
+            .Endpunkt = New clsTEPoint(myEndpunkt.X, myEndpunkt.Y)
         End With
         Return clonedObj
 
