@@ -113,7 +113,9 @@ Public Class clsDALRETROBaseTouchbutton
                 Me.myPalettequantizer = New ImageManipulation.PaletteQuantizer( _
                                         CType(Me.myParent.Palette, System.Collections.ArrayList))
 
-                normalPreview = CType(Me.myPalettequantizer.Quantize(normalPreview), Bitmap)
+                Dim quantizedPreview As Bitmap = CType(Me.myPalettequantizer.Quantize(normalPreview), Bitmap)
+                If Not quantizedPreview Is normalPreview Then normalPreview.Dispose()
+                normalPreview = quantizedPreview
 
                 Me.myPalettequantizer = Nothing
             End If
@@ -266,6 +268,8 @@ Public Class clsDALRETROBaseTouchbutton
                     Return Nothing
                 End If
             Else
+                If Me.myButtondarstellung Is Nothing AndAlso Not Me.myParent Is Nothing Then _
+                    Me.myButtondarstellung = Me.myParent.buttondarstellung.Clone
                 myButtondarstellung.Parent = Me
                 Return Me.myButtondarstellung
             End If
