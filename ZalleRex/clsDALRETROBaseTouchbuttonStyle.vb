@@ -182,11 +182,14 @@ Imports System.Drawing.Design
             Dim styleBMPOL, styleBMPUL, StyleBMPUR, StyleBMPOR As Bitmap
             ' A dimension where the preview is smaller is scaled down first. That makes the fill
             ' loop for that dimension run zero times.
+            Dim OrigBMP As Bitmap = StyleBMP
             If Previewsize.Width < StyleBMP.Width Then
                 StyleBMP = New Bitmap(StyleBMP, Previewsize.Width, StyleBMP.Height)
             End If
             If Previewsize.Height < StyleBMP.Height Then
+                Dim WidthBMP As Bitmap = StyleBMP
                 StyleBMP = New Bitmap(StyleBMP, StyleBMP.Width, Previewsize.Height)
+                If WidthBMP IsNot OrigBMP Then WidthBMP.Dispose()
             End If
 
             Dim newsize As Size
@@ -200,23 +203,27 @@ Imports System.Drawing.Design
             g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
             g.DrawImage(StyleBMP, 0, 0, New Rectangle(0, 0, newsize.Width, newsize.Height), Drawing.GraphicsUnit.Pixel)
 
+            g.Dispose()
             StyleBMPOR = New Bitmap(newsize.Width, newsize.Height)
             g = Drawing.Graphics.FromImage(StyleBMPOR)
             g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
             g.DrawImage(StyleBMP, 0, 0, New Rectangle(StyleBMP.Width - newsize.Width, 0, newsize.Width, newsize.Height), Drawing.GraphicsUnit.Pixel)
 
+            g.Dispose()
             styleBMPUL = New Bitmap(newsize.Width, newsize.Height)
             g = Drawing.Graphics.FromImage(styleBMPUL)
             g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
             g.DrawImage(StyleBMP, 0, 0, New Rectangle(0, StyleBMP.Height - newsize.Height, newsize.Width, newsize.Height), Drawing.GraphicsUnit.Pixel)
 
 
+            g.Dispose()
             StyleBMPUR = New Bitmap(newsize.Width, newsize.Height)
             g = Drawing.Graphics.FromImage(StyleBMPUR)
             g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
             g.DrawImage(StyleBMP, 0, 0, New Rectangle(StyleBMP.Width - newsize.Width, StyleBMP.Height - newsize.Height, newsize.Width, newsize.Height), Drawing.GraphicsUnit.Pixel)
 
             ' 32-bit ARGB keeps the corners' transparency.
+            g.Dispose()
             Dim newbmp As New Bitmap(Previewsize.Width, Previewsize.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             g = Drawing.Graphics.FromImage(newbmp)
             g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
@@ -248,6 +255,11 @@ Imports System.Drawing.Design
             Next
             tempbmp.Dispose()
             g.Dispose()
+            styleBMPUL.Dispose()
+            StyleBMPOR.Dispose()
+            styleBMPOL.Dispose()
+            StyleBMPUR.Dispose()
+            If StyleBMP IsNot OrigBMP Then StyleBMP.Dispose()
             Return newbmp
 
         End If
