@@ -24,7 +24,7 @@ Imports System.ComponentModel
 			Case eDALRETROBrowsersteuerung.Home : VT52 = ""
 			Case eDALRETROBrowsersteuerung.back : VT52 = ""
 			Case eDALRETROBrowsersteuerung.Navigate : VT52 = "I:N,"
-				If Not myNavigationsziel.Contains("http://") Then VT52 = VT52 & "http://"
+				If myNavigationsziel.IndexOf("http://", StringComparison.OrdinalIgnoreCase) < 0 AndAlso myNavigationsziel.IndexOf("https://", StringComparison.OrdinalIgnoreCase) < 0 Then VT52 = VT52 & "http://"
 				VT52 = VT52 & myNavigationsziel
 			Case eDALRETROBrowsersteuerung.Refresh : VT52 = "I:R"
 			Case Else : MsgBox("nicht implementierte interne Funktion in clsDALRETROBrowsersteuerung") : VT52 = ""
