@@ -103,10 +103,13 @@ Imports System.ComponentModel
 		'kopiere die Mediendatei
 		If SrcFilenameVoll <> "" Then
 			Try
-				' Overwrites an existing target. An IOException is swallowed, so a failed copy
-				' leaves no log entry.
+				' Overwrites an existing target. An IOException is logged in the device's log.
 				System.IO.File.Copy(SrcFilenameVoll, DestFilenameVoll, True)
 			Catch ex As System.IO.IOException
+				Dim CopyGeraet As clsDALRETROGeraet = TryCast(GetToplevelParent(), clsDALRETROGeraet)
+				If CopyGeraet IsNot Nothing AndAlso CopyGeraet.myLog IsNot Nothing Then
+					CopyGeraet.myLog.log(DestFilenameVoll & ": " & ex.Message, clsLog.eLogEintragsTyp.Fehler, Me)
+				End If
 			End Try
 		Else
 			' This is only reached when no source file was found. It is logged only if the
