@@ -79,10 +79,14 @@ Public Class clsDALRETROShortTimer
             sz = -sz 'bei Repeat = true Zeitwert Vorzeichen undrehen...
         End If
         command &= sz.ToString()
-        ' After this call the command collection's parent stays set to the timer's parent, not to
-        ' the timer.
+        ' While the commands are collected, the command collection's parent is the timer's parent;
+        ' afterwards it is the timer again.
         myBefehle.parent = myparent
-        command &= "," & myBefehle.CollectBefehle(Geraet)
+        Try
+            command &= "," & myBefehle.CollectBefehle(Geraet)
+        Finally
+            myBefehle.parent = Me
+        End Try
 
         ' Geraet is late bound and must offer TerminalStrings.Add returning an object with
         ' TerminalID; that ID is what the ID property later reports.
