@@ -92,12 +92,12 @@ Public Class clsDALRETROShorttimersteuern
         Dim tStr As String
         Dim tShTimer As clsDALRETROShortTimer = Nothing
         For Each tStr In myTimerliste
-            tShTimer = CType(ST.ShortTimer.Find(myTimerliste.Item(0)), clsDALRETROShortTimer)
+            tShTimer = CType(ST.ShortTimer.Find(tStr), clsDALRETROShortTimer)
             Select Case myAktion
                 Case eShortTimersteuernAktion.aktivieren
                     ' Activation stores the deactivation string and the timer's XML text in
                     ' TerminalStrings. The command carries only their TerminalIDs after "X:".
-                    ret = "X:" & ST.TerminalStrings.Add("D:0," & tShTimer.Ziele.CollectBefehle(ST)).TerminalID
+                    ret &= "X:" & ST.TerminalStrings.Add("D:0," & tShTimer.Ziele.CollectBefehle(ST)).TerminalID
                     ret = ret & "," & ST.TerminalStrings.Add(tShTimer.toXML(Nothing, 0, ST).InnerText).TerminalID
                 Case eShortTimersteuernAktion.deaktivieren
                     ' Deactivation puts the commands collected from the timer's targets directly
