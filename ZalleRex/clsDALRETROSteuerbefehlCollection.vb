@@ -142,7 +142,7 @@ Public Class clsDALRETROSteuerbefehlCollection
       ' The status is set to changed before the device lookup, so it stays changed even when no
       ' device is found and -1 is returned.
       Me.Status = GlobalKonstsVars.eStatus.ischanged
-      ausloeser = CType(Me.GetToplevelParent(), clsGeraet)
+      ausloeser = TryCast(Me.GetToplevelParent(), clsGeraet)
       If Not ausloeser Is Nothing Then
         typ = ausloeser.GetType
         ' The command type is created by name in the device's own assembly and namespace. That
