@@ -32,12 +32,12 @@ Public Class clsDropDownEditor
         valMemb = CType(context.PropertyDescriptor.Attributes(GetType(DropDownValueMemberAttribute)), DropDownValueMemberAttribute)
 
         If att Is Nothing Then
-            Return Nothing
+            Return value
         End If
 
         edSvc = CType(provider.GetService(GetType(IWindowsFormsEditorService)), IWindowsFormsEditorService)
         If edSvc Is Nothing Then
-            Return Nothing
+            Return value
         End If
 
 
