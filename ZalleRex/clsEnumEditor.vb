@@ -104,6 +104,9 @@ Public Class clsEnumEditor
         Dim EnumNames() As String = System.Enum.GetNames(EnumTyp)
         ' Place the new value into the edit control.
 
+        If Not Listbox Is Nothing Then
+            Listbox.Dispose()
+        End If
         Listbox = New ListBox
 
         With Listbox
@@ -126,6 +129,9 @@ Public Class clsEnumEditor
                 If Not filterFaulty Then
                     ' Key is "EnumType.Member", falling back to the member name.
                     FldStr = localizer.localize(EnumTyp.Name & "." & EnumNames(i), EnumNames(i))
+                    If aktUserlevel = eUserLevel.admin Then
+                        FldStr = FldStr & "(" & EnumNames(i) & ")"
+                    End If
                     ' A leading "<" marks a restricted entry. The second character is the minimum
                     ' user level, and the text runs from the fourth character. For example,
                     ' "<2xService" is listed only at level 2 or above, as "*Service".
@@ -138,9 +144,6 @@ Public Class clsEnumEditor
                     Else
                         newEntry = New clsLocEnum(FldStr, System.Enum.ToObject(EnumTyp, EnumVal(i)))
                         .Items.Add(newEntry)
-                    End If
-                    If aktUserlevel = eUserLevel.admin Then
-                        FldStr = FldStr & "(" & EnumNames(i) & ")"
                     End If
                 End If
 
