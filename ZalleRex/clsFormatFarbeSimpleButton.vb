@@ -10,7 +10,7 @@ Imports BE_Attribute
 
 #Region " Klassenvariablen "
     ''' <summary>
-    ''' The base Clone copies this reference, so a clone shares the text colour with the original.
+    ''' The base Clone copies this reference; setting Text replaces the object, so a clone's text colour stays its own.
     ''' </summary>
     Private myTextcolor As New clsColorlight(Color.Black)
 
@@ -42,7 +42,7 @@ Imports BE_Attribute
             Return myTextcolor.toColor
         End Get
         Set(ByVal Value As Color)
-            myTextcolor.fromColor(Value)
+            myTextcolor = New clsColorlight(Value)
         End Set
     End Property
     <Browsable(False)> Property XMLText() As clsColorlight
