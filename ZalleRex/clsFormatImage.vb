@@ -234,17 +234,20 @@ Imports System.Drawing.Drawing2D
                 transparenzbrush = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.WideDownwardDiagonal, _
                          System.Drawing.Color.LightBlue, System.Drawing.Color.Transparent)
                 client.FillRectangle(transparenzbrush, clientbounds)
+                transparenzbrush.Dispose()
             End If
         Else
             newBackcolor = New System.Drawing.SolidBrush(myBackcolor.toColor)
             client.FillRectangle(newBackcolor, clientbounds)
         End If
+        newBackcolor.Dispose()
 
         Dim aktpointRelative As System.Drawing.PointF = GetNewObjectPosition(client.VisibleClipBounds, mylastImagesize.Size, aktRahmen)
         ' Nearest neighbour keeps hard pixel edges when scaling, instead of blending neighbouring
         ' pixels.
         client.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
         Dim Imageattributes As New System.Drawing.Imaging.ImageAttributes
+        Dim rasterBild As System.Drawing.Image = Nothing
         Select Case Me.myColormode
             Case eColormode.color
                 ' In GDI+ colour matrices, channels run from 0 to 1. Kontrast scales each channel,
@@ -285,6 +288,7 @@ Imports System.Drawing.Drawing2D
                 Dim TBild As System.Drawing.Bitmap = CType(Bild, System.Drawing.Bitmap)
                 Dim palette() As Byte = Nothing
                 Bild = Imageconvert.ConvertBitmap(TBild, 255, 8, 0, 255, palette)
+                rasterBild = Bild
         End Select
         Dim bildtransparent As System.Drawing.Color = myTransparentcolor.toColor
         If bildtransparent.ToArgb <> System.Drawing.Color.Transparent.ToArgb Then
@@ -299,10 +303,16 @@ Imports System.Drawing.Drawing2D
         End If
         client.DrawImage(Bild, New System.Drawing.Rectangle(CInt(aktpointRelative.X), CInt(aktpointRelative.Y), mylastImagesize.Width, mylastImagesize.Height),
                          0, 0, Bild.Width, Bild.Height, System.Drawing.GraphicsUnit.Pixel, Imageattributes)
+        Imageattributes.Dispose()
+        If rasterBild IsNot Nothing Then rasterBild.Dispose()
         ' The pen is twice the frame width but is centred on the edge of clientbounds, so about
         ' half of it falls outside the visible area. That leaves a visible frame of roughly
         ' aktRahmen, which matches the 2 * aktrahmen inset in CalculateScaledImagesize.
-        If aktRahmen > 0 Then client.DrawRectangle(New System.Drawing.Pen(Rahmen, aktRahmen * 2), clientbounds)
+        If aktRahmen > 0 Then
+            Using rahmenPen As New System.Drawing.Pen(Rahmen, aktRahmen * 2)
+                client.DrawRectangle(rahmenPen, clientbounds)
+            End Using
+        End If
     End Sub
     Public Overrides Function ToString() As String
         Return "(Bildformat)"
