@@ -117,7 +117,9 @@ Imports System.Drawing.Design
         Set(ByVal Value As String)
             ' The name is taken back from a constructed Font, so a family that is not installed is
             ' stored under the substitute name GDI+ picks.
-            myFontname = New Font(Value, myFontsize).Name
+            Using aktfont As New Font(Value, myFontsize)
+                myFontname = aktfont.Name
+            End Using
         End Set
     End Property
 
@@ -209,6 +211,8 @@ Imports System.Drawing.Design
         Tempgraphics.TextRenderingHint = Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit
 
         ' All glyph cells sit side by side in one row, 25 times the cell width wide.
+        Tempgraphics.Dispose()
+        Tempbitmap.Dispose()
         Tempbitmap = New Bitmap(anzZeichen * rcSize.Width, rcSize.Height)
         With GetToplevelParent("").Hardware
             Tempbitmap.SetResolution(CType(.dpi_X, Single), CType(.dpi_Y, Single))
@@ -216,8 +220,11 @@ Imports System.Drawing.Design
         Tempgraphics = Graphics.FromImage(Tempbitmap)
 
         For i = 0 To anzZeichen - 1
-            Tempgraphics.DrawString(Chr(firstZeichen + i), ToFont, New SolidBrush(Color.Black), i * rcSize.Width, 0)
+            Using aktFont As Font = ToFont(), aktBrush As New SolidBrush(Color.Black)
+                Tempgraphics.DrawString(Chr(firstZeichen + i), aktFont, aktBrush, i * rcSize.Width, 0)
+            End Using
         Next
+        Tempgraphics.Dispose()
 
         aktFontPath = KonfigLokal.FontBasisPfad & "\Roomcontrol"
         aktFontdatei = aktFontPath & "\" & myFontname & "_rc.bmp"
@@ -253,6 +260,7 @@ Imports System.Drawing.Design
                 Next counterX
             Next Y
         Next X
+        Tempbitmap.Dispose()
         Return aktRCStr
     End Function
 
@@ -278,19 +286,26 @@ Imports System.Drawing.Design
                 aktStringalignment.Alignment = StringAlignment.Far
                 aktPosition.X = aktPosition.X + SpaceWidth(client) / 2.0F
         End Select
-        client.DrawString(Text, ToFont, New SolidBrush(Textfarbe), aktPosition, aktStringalignment)
+        Using aktFont As Font = ToFont(), aktBrush As New SolidBrush(Textfarbe)
+            client.DrawString(Text, aktFont, aktBrush, aktPosition, aktStringalignment)
+        End Using
+        aktStringalignment.Dispose()
     End Sub
 
     Public Function GetTextsize(ByVal akttext As String, ByVal aktgraphics As Graphics) As Size
         ' This changes the caller's Graphics so measurement matches the 1-bit grid-fitted drawing.
         aktgraphics.TextRenderingHint = Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit
-        GetTextsize = Size.Round(aktgraphics.MeasureString(akttext, ToFont))
+        Using aktFont As Font = ToFont()
+            GetTextsize = Size.Round(aktgraphics.MeasureString(akttext, aktFont))
+        End Using
 
     End Function
 
     Public Function GetTextsize(ByVal akttext As String, ByVal maxSize As Size, ByVal aktgraphics As Graphics) As Size
         aktgraphics.TextRenderingHint = Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit
-        GetTextsize = Size.Round(aktgraphics.MeasureString(akttext, ToFont, New SizeF(maxSize.Width, maxSize.Height)))
+        Using aktFont As Font = ToFont()
+            GetTextsize = Size.Round(aktgraphics.MeasureString(akttext, aktFont, New SizeF(maxSize.Width, maxSize.Height)))
+        End Using
     End Function
 
     Public Overloads Overrides Function GetNewObjectPosition(ByVal Bounds As RectangleF, ByVal Objectsize As Size, ByVal Rahmen As Integer) As PointF
