@@ -37,7 +37,7 @@ Public Class clsGeraet
     SMSused = 1
     IRused = 2
     DEBUGused = 4
-    Videoused = 5
+    Videoused = 8
   End Enum
   <Xml.Serialization.XmlIgnore()> Public Geraeteflags As eGeraeteFlags = eGeraeteFlags.nothingused
 #End Region ' Dokumentenverwaltung
@@ -547,7 +547,7 @@ Public Class clsGeraet
     MyFastZip.CreateZip(myFilename, SourcePath, True, "", myFilter)
     If Not myLog Is Nothing Then
       myLog.log(myFilename, "M_1103", 0, Nothing)
-      Return False
+      Return True
     Else
       Return True
     End If
