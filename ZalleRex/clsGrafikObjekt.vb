@@ -205,7 +205,8 @@ Public Class clsGrafikObjekt
 
         ' für alte Versionen der Terminalsoftware muss das bmp jetzt separat angeführt werden.
 
-        If Application.ProductVersion < "3.2.63" Then
+        ' The build metadata after "+" (as in "1.0.0+abc123") is no part of the version.
+        If New Version(Application.ProductVersion.Split("+"c)(0)) < New Version("3.2.63") Then
             ' An empty file name adds no bitmap entries.
             If myDateiname <> "" Then
                 mynewxmlnode = doc.CreateElement("BitmapID")
