@@ -112,6 +112,7 @@ Public Class clsIRBefehlCollection
             Return (List.Add(value))
         Else
             Info.ShowInfo("M_1021")
+            Return -1
         End If
     End Function
     Public Overloads Function Add() As Integer
@@ -148,9 +149,9 @@ Public Class clsIRBefehlCollection
         Dim retcltn As New clsIRBefehlCollection(Parent)
         retcltn.Parent = Parent
         For Each aktbe As clsIRBefehl In Me
-            ' Copies go through Add, so the maxIRBefehle limit and its message also apply while
-            ' cloning.
-            retcltn.Add(aktbe.Clone())
+            ' Copies go straight into the list, so every command is copied, even beyond
+            ' maxIRBefehle.
+            retcltn.List.Add(aktbe.Clone())
         Next
         Return retcltn
     End Function
