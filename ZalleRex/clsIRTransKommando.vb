@@ -36,7 +36,7 @@ Public Property IRCode() As String
             ' character.
             If Me.Kommandosequenz.Length > 45 Then
                 ret = Me.Kommandosequenz
-                ret = ret.Substring(220)
+                If ret.Length >= 220 Then ret = ret.Substring(220) Else ret = String.Empty
                 If ret.IndexOf("<000>") > 0 Then
                     ret = ret.Substring(0, ret.IndexOf("<000>"))
                 End If
