@@ -6,7 +6,8 @@ Imports System.Windows.Forms.Design
 
 Public Class clsInfo
 
-    Private myMeldungsdauer As Integer = 3000
+    ' In seconds, as KonfigLokal.Meldungsdauer that the start sets here.
+    Private myMeldungsdauer As Integer = 3
     Public Property Meldungsdauer() As Integer
         Get
             Return myMeldungsdauer
@@ -217,20 +218,20 @@ Public Class clsInfo
         Dim frm As New clsfrmInfo
         Dim mySound As New clsSound
 
+        ' Only texts starting with "M_" or "E_" are treated as message keys. InStr is 1-based,
+        ' so = 1 means prefix. Any other text is shown as given.
+        If InStr(Info, "M_") = 1 Or InStr(Info, "E_") = 1 Then
+            Meldung = myLocalizer.localize(Info, Info)
+        Else
+            Meldung = Info
+        End If
+
+        Meldung = Me.ReplaceParameter(Parameter, Meldung)
+
         If ShowInfoMessages Then
 
             ' The enum value is the font size in points: 12, 24 or 48.
             myFont = New Font("Arial", CInt(Size), FontStyle.Regular)
-
-            ' Only texts starting with "M_" or "E_" are treated as message keys. InStr is 1-based,
-            ' so = 1 means prefix. Any other text is shown as given.
-            If InStr(Info, "M_") = 1 Or InStr(Info, "E_") = 1 Then
-                Meldung = myLocalizer.localize(Info, Info)
-            Else
-                Meldung = Info
-            End If
-
-            Meldung = Me.ReplaceParameter(Parameter, Meldung)
 
             With frm
                 If autoclose Then
@@ -300,6 +301,8 @@ Public Class clsInfo
                 End If
 
             End With
+            frm.Dispose()
+            myFont.Dispose()
 
         End If
 
