@@ -39,11 +39,12 @@
                 ' type stored in the file.
                 Serializer = New Xml.Serialization.XmlSerializer(konfigpropsTyp)
 
-                Dim Reader As New Xml.XmlTextReader(myKonfigfileName)
-                LoadfromFile = Serializer.Deserialize(Reader)
-                initialised = True
+                Using Reader As New Xml.XmlTextReader(myKonfigfileName)
+                    LoadfromFile = Serializer.Deserialize(Reader)
+                    initialised = True
 
-                Reader.Close()
+                    Reader.Close()
+                End Using
 
             Catch ex As Exception
                 MsgBox("Fehler beim Instanzieren der KonfigKlasse : " & ex.Message)
@@ -88,8 +89,8 @@
         Try
             With myKonfigfileName
                 Serializer = New Xml.Serialization.XmlSerializer(Props.GetType)
-                ' The file is written ASCII-encoded and indented, replacing any existing content.
-                Schreiber = New Xml.XmlTextWriter(myKonfigfileName, System.Text.Encoding.ASCII)
+                ' The file is written UTF-8-encoded and indented, replacing any existing content.
+                Schreiber = New Xml.XmlTextWriter(myKonfigfileName, System.Text.Encoding.UTF8)
                 Schreiber.Formatting = Xml.Formatting.Indented
                 Serializer.Serialize(Schreiber, Props)
             End With
