@@ -475,9 +475,9 @@ Public Class clsLCNBaseStatusbereich
         Knoten.AppendChild(tmpElement)
         tmpElement = XMLDoc.CreateElement("Aktion")
         AddAttribute2XMLNode(tmpElement, "local", myLocalizer.localize("Aktion"))
-        ' Aktion must have been assigned before export, because the field starts as Nothing and
-        ' this call uses it directly.
-        myAktion.toXMLDoc(XMLDoc, tmpElement)
+        ' The field starts as Nothing; without an assigned Aktion the element is written without
+        ' action content.
+        If Not myAktion Is Nothing Then myAktion.toXMLDoc(XMLDoc, tmpElement)
         Knoten.AppendChild(tmpElement)
         Return Knoten
     End Function
