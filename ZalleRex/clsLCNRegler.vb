@@ -54,8 +54,8 @@ Public Class clsLCNRegler
                         Select Case myReglerEinstellziel
                             Case eReglerEinstellziel.absolut
                                 intDSTAdr = intDSTAdr + 32                '  OR <32> = X20    ' Wert x1024 steckt im 3ten Nibble
-                                ' Absolute setpoints are entered as 1000..3048 and sent as
-                                ' 0..2048; Wert 1500 becomes 500.
+                                ' Absolute setpoints are entered as 1000..3047 and sent as
+                                ' 0..2047; Wert 1500 becomes 500.
                                 iHelp = myWert - 1000
                             Case eReglerEinstellziel.relativ
                                 intDSTAdr = intDSTAdr + 16                '  OR <16> = X10    ' Wert und Adresse x1024 stecken im 2ten Nibble
@@ -122,15 +122,15 @@ Public Class clsLCNRegler
 
     Public Overrides Function validate(ByRef aktlog As clsLog) As GlobalKonstsVars.eValidateResult
         Dim ok As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.ok
-        ' überprüfen, dass der Wert in der richtigen Range liegt (-2048..+2048)
+        ' überprüfen, dass der Wert in der richtigen Range liegt (-2047..+2047)
         If myReglerEinstellaktion = eReglerEinstellAktion.Sollwert Then
             Select Case myReglerEinstellziel
                 Case eReglerEinstellziel.absolut
                     ' The range is shifted by 1000 to match the subtraction in CreateBefehl; both
                     ' ranges only raise warnings.
-                    ok = ok Or Divers.CheckWert(myWert, 1000, 1000 + 2048, "Wert", GlobalKonstsVars.eValidateResult.Warnung, aktlog, Me, True)
+                    ok = ok Or Divers.CheckWert(myWert, 1000, 1000 + 2047, "Wert", GlobalKonstsVars.eValidateResult.Warnung, aktlog, Me, True)
                 Case Else
-                    ok = ok Or Divers.CheckWert(myWert, -2048, 2048, "Wert", GlobalKonstsVars.eValidateResult.Warnung, aktlog, Me, True)
+                    ok = ok Or Divers.CheckWert(myWert, -2047, 2047, "Wert", GlobalKonstsVars.eValidateResult.Warnung, aktlog, Me, True)
             End Select
         End If
         ' Regler 1..2 keeps the offset 64 * (Regler - 1) at 0 or 64.
