@@ -50,7 +50,7 @@ Public Class clsLCNRelais
         Dim fltHelp() As Single
         Dim fltZeit As Single
         Dim intWert As Integer
-        Dim intMin As Integer
+        Dim intMin As Single
 
         Select Case myLCNRealisAKtion
             Case eLCNRelaisAktion.direktsetzen
