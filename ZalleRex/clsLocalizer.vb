@@ -125,7 +125,7 @@ Public Class clsLocalizer
         Set(ByVal value As eMessageShowmode)
             myShowmode = value
             ' Stores into the row of the last localize call and saves at once.
-            If Not aktrow Is Nothing Then
+            If Not aktrow Is Nothing AndAlso aktrow.Length > 0 Then
                 aktrow(0)("Showmode") = value
 
                 da.Update(mytextTabelle)
@@ -286,6 +286,7 @@ Public Class clsLocalizer
 
         If File.Exists(dateiname) Then
             Dim myFilereader As New StreamReader(dateiname)
+            Try
             Dim aktDatensatz As String = "" ' zeile, in der aktuell gearbeitet wird
             ' Skips the header line that Export writes.
             myFilereader.ReadLine() ' erste zeile lesen 
@@ -318,7 +319,9 @@ Public Class clsLocalizer
             End With
             da.Update(mytextTabelle)
 
-            myFilereader.Close()
+            Finally
+                myFilereader.Close()
+            End Try
         End If
 
     End Sub
@@ -331,6 +334,7 @@ Public Class clsLocalizer
         Dim dateiname = System.IO.Path.Combine(dateipfad, ResourceFile & "_" & mySprache & ".csv")
         ' False overwrites an existing file.
         Dim aktfilestream As New StreamWriter(dateiname, False, Encoding.UTF8)
+        Try
         With mytextTabelle
 
             ' The header holds the first two column names plus the language. Import skips it.
@@ -364,6 +368,8 @@ Public Class clsLocalizer
         End With
         da.Update(mytextTabelle)
         aktfilestream.Flush()
-        aktfilestream.Close()
+        Finally
+            aktfilestream.Close()
+        End Try
     End Sub
 End Class
