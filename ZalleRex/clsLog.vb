@@ -68,7 +68,7 @@ Public Class clsLog
         ' The folder and an empty file are created up front, so later appends do not fail on a
         ' missing directory.
         If Not File.Exists(myLogFilename) Then
-            If Not Directory.Exists(Path.GetDirectoryName(myLogFilename)) Then
+            If Path.GetDirectoryName(myLogFilename) <> "" AndAlso Not Directory.Exists(Path.GetDirectoryName(myLogFilename)) Then
                 Directory.CreateDirectory(Path.GetDirectoryName(myLogFilename))
             End If
             myLogFile = File.CreateText(myLogFilename)
@@ -186,7 +186,8 @@ Public Class clsLog
     End Sub
     Public Sub save()
         ' LogEintrage speichern
-        If myLogFilename = "" Then
+        Dim xmlFilename As String = myLogFilename
+        If xmlFilename = "" Then
             Dim dialog As New SaveFileDialog()
 
             With dialog
@@ -197,23 +198,23 @@ Public Class clsLog
                 .FilterIndex = 1
                 .Title = "Save Logfile "
                 If .ShowDialog = DialogResult.OK Then
-                    myLogFilename = dialog.FileName
+                    xmlFilename = dialog.FileName
                 Else
                     Exit Sub
                 End If
             End With
 
         End If
-        ' This replaces the stored file name, so later log calls append their text lines to the
-        ' .xml path.
-        myLogFilename = System.IO.Path.ChangeExtension(myLogFilename, ".xml")
+        ' The stored file name is kept, so later log calls still append their text lines to the
+        ' text log.
+        xmlFilename = System.IO.Path.ChangeExtension(xmlFilename, ".xml")
         Me.LogEintraege.TrimToSize()
         Dim LogEintraege As Array
         ' Copied into a typed LogEintrag array so the XML serializer sees the structure type
         ' rather than plain objects.
         LogEintraege = Array.CreateInstance(GetType(LogEintrag), Me.LogEintraege.Count)
         Me.LogEintraege.CopyTo(LogEintraege)
-        SaveObjecttoFile(LogEintraege, myLogFilename, "Projekt", ".xml", myLogStylesheetname)
+        SaveObjecttoFile(LogEintraege, xmlFilename, "Projekt", ".xml", myLogStylesheetname)
     End Sub
     Private Function ReplaceParameter(ByVal Parameter As Object, ByVal text As String) As String
         If Not Parameter Is Nothing Then ' Parameter ersetzen
@@ -264,6 +265,7 @@ Public Class clsLog
             aktform = New clsfrmLog
         Else
             aktform = Control.FromHandle(New System.IntPtr(frmhwnd))
+            If aktform Is Nothing Then aktform = New clsfrmLog
         End If
 
         ' Saves before the form is filled. With no file name set, this shows the save dialog

@@ -32,7 +32,8 @@ Public Class clsfrmLog
             System.IO.File.Copy(stylesheet, css, True)
         End If
         With Me.ctlWebBrowser
-            .Navigate(aktLog.LogFilename)
+            ' The log's save writes its entries beside the text log, as .xml.
+            .Navigate(IO.Path.ChangeExtension(aktLog.LogFilename, ".xml"))
         End With
     End Sub
 
