@@ -59,7 +59,8 @@ Public Class clsMCButtonCollectioneditor
 
     Protected Overrides Sub DestroyInstance(ByVal instance As Object)
         Itemcount -= 1
-        MsgBox("Destroy Instance clsCollectioneditor")
+        Debug.WriteLine("Destroy Instance clsCollectioneditor")
+        MyBase.DestroyInstance(instance)
     End Sub
 
     Protected Overrides Function CreateInstance(ByVal itemType As System.Type) As Object
@@ -84,7 +85,7 @@ Public Class clsMCButtonCollectioneditor
             closing = True
             Return result
         Else
-            Return MyBase.EditValue(provider, value)
+            Return MyBase.EditValue(context, provider, value)
         End If
 
 
