@@ -49,13 +49,17 @@ Public Class clsNavButtonEditor
             ergebnis = btnedit.Edit(value)
             'Listitemwerte ändern
             Try
-                ' When the edited instance is an ArrayList, the old entry is replaced. Remove
-                ' drops the first equal entry and Add appends, so the edited button moves to the
-                ' end of the list. Any other instance type raises InvalidCastException, which is
+                ' When the edited instance is an ArrayList, the old entry is replaced. The first
+                ' equal entry is overwritten at its position; if none is found, the result is
+                ' appended. Any other instance type raises InvalidCastException, which is
                 ' ignored.
                 With CType(context.Instance, ArrayList)
-                    .Remove(value)
-                    .Add(ergebnis)
+                    Dim idx As Integer = .IndexOf(value)
+                    If idx >= 0 Then
+                        .Item(idx) = ergebnis
+                    Else
+                        .Add(ergebnis)
+                    End If
                 End With
 
             Catch inex As InvalidCastException
