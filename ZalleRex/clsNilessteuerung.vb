@@ -313,7 +313,7 @@ Public Class clsNilessteuerung
                 Case eNilesKommandoVolume.increment, eNilesKommandoVolume.decrement
                     .Remove("Volume")
                 Case Else
-                    .Remove("Volume")
+                    .Add("Volume")
             End Select
         End With
     End Sub
