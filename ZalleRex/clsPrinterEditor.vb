@@ -42,6 +42,8 @@ Public Class clsPrinterEditor
             End If
         Catch ex As Exception
             Return value
+        Finally
+            pd.Dispose()
         End Try
     End Function
 
