@@ -520,9 +520,9 @@
         Wert = CSng(Me.BeispielwertSkaliert(Nothing))
 
         Try
-            ' The bounds are converted to Integer, so fractional limits are rounded. A bound that
+            ' The bounds are converted to Single, so fractional limits are kept. A bound that
             ' cannot be converted leaves the result False. Other exceptions propagate.
-            If Wert >= CInt(Min) And Wert <= CInt(max) Then ok = True
+            If Wert >= CSng(Min) And Wert <= CSng(max) Then ok = True
         Catch ex As InvalidCastException
 
         End Try
@@ -620,7 +620,7 @@
             Case eSTAQuelle.ReglerSoll
                 txt &= "RS" & myRegler.ToString
             Case eSTAQuelle.Schwellwert
-                txt &= "SW" & myRegler.ToString
+                txt &= "SW" & (CInt(mySchwellwertNr) + 1).ToString
             Case Else
                 GlobalKonstsVars.Info.log("ungültige Quelle in clsQuelleLCN.tostring :" & myAnzeigeQuelle.ToString)
         End Select
