@@ -266,6 +266,8 @@ Public Class clsQuelleXantech
                     Return 2018529792L + myZoneNr
                 Case eXantechQuellsignalart.Volume
                     Return 2018922240L + myZoneNr
+                Case eXantechQuellsignalart.Mute
+                    Return 2018333952L + myZoneNr
             End Select
         End Get
     End Property
