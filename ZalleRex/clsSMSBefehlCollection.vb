@@ -103,12 +103,12 @@ Public Class clsSMSBefehlCollection
 
     Public Function Add(ByVal value As clsSMSBefehl) As Integer
         Dim index As Integer
-        ' Enforced for all user levels. When full, a message is shown and 0 is returned, which
-        ' is the same value as a successful add at index 0.
+        ' Enforced for all user levels. When full, a message is shown and -1 is returned.
         If List.Count < maxSMSBefehle Then
             index = List.Add(value)
         Else
             GlobalKonstsVars.Info.ShowInfo("M_1021")
+            index = -1
         End If
         Return index
     End Function
@@ -141,14 +141,14 @@ Public Class clsSMSBefehlCollection
     End Function
 
     ''' <summary>
-    ''' Uses Add(value), which applies the limit to every level. A list grown past 10 by a
-    ''' higher user level is cut to 10 in the copy, with a message.
+    ''' Adds the copies directly to the list, so a list grown past 10 by a
+    ''' higher user level is copied whole.
     ''' </summary>
     Public Function Clone() As Object Implements ICloneable.Clone
         Dim kopie As New clsSMSBefehlCollection(Parent)
         kopie.Parent = Parent
         For Each befehl As clsSMSBefehl In Me
-            kopie.Add(CType(befehl.Clone, clsSMSBefehl))
+            kopie.List.Add(CType(befehl.Clone, clsSMSBefehl))
         Next
         Return kopie
     End Function
