@@ -145,6 +145,7 @@ Public Class clsSerialCom
         ' The upper bound is Length, so the array has one spare byte that is never sent: "ABC"
         ' gives 4 bytes, of which 3 are written.
         Dim bsend(sSendString.Length) As Byte
+        ComResult = eComResult.OK
         For i As Integer = 0 To sSendString.Length - 1
             bsend(i) = Asc(sSendString(i))
         Next
@@ -163,8 +164,7 @@ Public Class clsSerialCom
                 .ReadTimeout = TimeoutMS
                 .Write(bsend, 0, sSendString.Length)
                 Application.DoEvents()
-                ' Without an expected response nothing is read and ComResult is not reset, so the
-                ' value from the previous call is returned.
+                ' Without an expected response nothing is read and ComResult stays OK.
                 If (ExpectedResponse <> "") Then
                     ' sSendString is ByRef, so the caller's string is replaced by the one
                     ' character received. Chr(21) is the ASCII NAK.
