@@ -98,7 +98,7 @@ Public Class clsSimpleCollectionEditor
             closing = True
             Return result
         Else
-            Return MyBase.EditValue(provider, value)
+            Return value
         End If
 
 
