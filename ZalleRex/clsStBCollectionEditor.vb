@@ -38,11 +38,11 @@ Public Class clsStBCollectionEditor
         Dim provInfos As Object
 
         If context Is Nothing OrElse provider Is Nothing OrElse context.Instance Is Nothing Then
-            Return MyBase.EditValue(provider, value)
+            Return value
         End If
         edSvc = CType(provider.GetService(GetType(IWindowsFormsEditorService)), IWindowsFormsEditorService)
         If edSvc Is Nothing Then
-            Return MyBase.EditValue(provider, value)
+            Return value
         End If
 
         ' The grid entry is collapsed late bound; it is the context (Mono's grid passes a service
