@@ -36,7 +36,7 @@ Public Class clsSteuerbefehl
             ' "<auto>" marks a name built from the command type and command; any other value is
             ' returned as set.
             If myBezeichnung = "<auto>" Then
-                Return myBefehlsart.ToString & " " & myKommando.ToString
+                Return String.Concat(Befehlsart, " ", myKommando)
             Else
                 Return myBezeichnung
             End If
@@ -52,8 +52,8 @@ Public Class clsSteuerbefehl
         ' MemberwiseClone copies references, so the type and command are cloned again to keep the
         ' copy independent. Assigning Befehlsart also clears the copy's cached device.
         b = MemberwiseClone()
-        b.Befehlsart = myBefehlsart.Clone
-        b.Kommando = myKommando.Clone
+        If Not myBefehlsart Is Nothing Then b.Befehlsart = myBefehlsart.Clone
+        If Not myKommando Is Nothing Then b.Kommando = myKommando.Clone
 
         Return b
     End Function
@@ -63,6 +63,10 @@ Public Class clsSteuerbefehl
         ' Results are bit flags joined with Or, so the worst finding from either part survives.
         validate = myKommando.validate(aktlog)
         aktBefehlsart = Befehlsart
+        If aktBefehlsart Is Nothing Then
+            aktlog.log("/" & myKommando.ToString, "M_1073", 2, Me)
+            Return validate Or GlobalKonstsVars.eValidateResult.Warnung
+        End If
         validate = validate Or aktBefehlsart.validate(aktlog)
 
         ' A missing device is logged and reported only as a warning.
@@ -84,13 +88,14 @@ Public Class clsSteuerbefehl
         Divers.AddAttribute2XMLNode(xmlB, "local", myLocalizer.localize("Beschreibung", ""))
         xmlB.InnerText = myBeschreibung
         Knoten.AppendChild(xmlB)
-        ' If writing the type or command fails, the error is swallowed and the node is returned
+        ' If writing the type or command fails, the error is shown and the node is returned
         ' with only the description.
         Try
             Knoten.AppendChild(Befehlsart.toXMLDoc(XMLDoc, Nothing))
             Knoten.AppendChild(myKommando.toXMLDoc(XMLDoc, Nothing))
         Catch ex
             Debug.WriteLine("fehler")
+            GlobalKonstsVars.Info.ShowFehler(ex)
         End Try
         Return Knoten
     End Function
@@ -249,14 +254,14 @@ Public Class clsSteuerbefehl
             Dim toplevelp As Object
 
             ' With individuell the type is stored here and created lazily from the first list
-            ' entry. With geerbt the graphic container's type is used, then the page's. If neither
+            ' entry, if a list is available. With geerbt the graphic container's type is used, then the page's. If neither
             ' is found the result is Nothing.
             Select Case myQuelleBefehlsart
                 Case GlobalKonstsVars.eDatenQuelle.individuell
-                    If myBefehlsart Is Nothing Then
+                    If myBefehlsart Is Nothing AndAlso Not BefehlsartList Is Nothing Then
                         myBefehlsart = DirectCast(BefehlsartList.Item(0).clone, clsBefehlsart)
                     End If
-                    myBefehlsart.Parent = Me
+                    If Not myBefehlsart Is Nothing Then myBefehlsart.Parent = Me
                 Case GlobalKonstsVars.eDatenQuelle.geerbt
                     toplevelp = GetToplevelParent("clsGrafikObjektContainer")
                     If Not toplevelp Is Nothing Then
