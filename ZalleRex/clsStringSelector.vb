@@ -34,8 +34,8 @@ Public Class clsStringSelector
         Dim ctlSSelector As New ctlStringselector()
 
         Dim attrib As DropDownSourceCollectionAttribute = directcast((context.PropertyDescriptor.Attributes(GetType(DropDownSourceCollectionAttribute))), DropDownSourceCollectionAttribute)
-        ' Without the attribute the property is set to Nothing, not left at its old value.
-        If attrib Is Nothing Then Return Nothing
+        ' Without the attribute the property is left at its old value.
+        If attrib Is Nothing Then Return value
         ctlSSelector.Auswahlliste = attrib(context.Instance)
         ctlSSelector.Editvalue = value
         ' endEdit closes the drop-down. DropDownControl blocks until then or until focus
