@@ -82,11 +82,13 @@ Public Class clsTC_Enum
   End Function
   Public Overrides Function ConvertFrom(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal culture As System.Globalization.CultureInfo, ByVal value As Object) As Object
     Try
-      ' Parses the value name, not the localized text, ignoring case. Anything that cannot be
-      ' parsed becomes 0.
+      ' Parses the value name, ignoring case, else the localized text. Anything that cannot be
+      ' parsed is rejected.
       Return [Enum].Parse(myEnumType, CType(value, String), True)
     Catch ex As Exception
-      Return 0
+      Dim p As Integer = CInt(ConvertFromLocalString(CType(value, String)))
+      If p = -1 Then Throw
+      Return [Enum].ToObject(myEnumType, p)
     End Try
 
   End Function
