@@ -188,9 +188,9 @@ Public Overridable ReadOnly Property Objekttyp() As String
 
         If Not myStatus = eStatus.issaved Then
             ' The parent is saved before this object is marked saved. The parent's result is
-            ' returned, but the status becomes issaved even when that result is False.
+            ' returned, and the status becomes issaved only when that result is True.
             If Not myParent Is Nothing Then retvalue = myParent.save()
-            Status = eStatus.issaved
+            If retvalue Then Status = eStatus.issaved
             If myEventsenabled Then
                 RaiseEvent SaveComplete(myBezeichnung)
             End If
