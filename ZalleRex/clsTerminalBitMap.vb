@@ -166,15 +166,17 @@ Public Class clsTerminalBitmap : Inherits clsTerminalElement
                 destName = IO.Path.Combine(mypath, destName)
                 ' FileMode.Create overwrites a file with the same id.
                 activeFS = New FileStream(destName, FileMode.Create)
-                activeBinaryWriter = New BinaryWriter(activeFS)
+                Try
+                    activeBinaryWriter = New BinaryWriter(activeFS)
 
-                'Seek to the offset position 
-                activeBinaryWriter.BaseStream.Seek(0, SeekOrigin.Begin)
-                'write to file 
-                activeBinaryWriter.Write(RawBMPData)
-
-                ' Closing the stream flushes the written bytes and releases the file.
-                activeFS.Close()
+                    'Seek to the offset position 
+                    activeBinaryWriter.BaseStream.Seek(0, SeekOrigin.Begin)
+                    'write to file 
+                    activeBinaryWriter.Write(RawBMPData)
+                Finally
+                    ' Closing the stream flushes the written bytes and releases the file.
+                    activeFS.Close()
+                End Try
 
         End Select
 
