@@ -30,6 +30,7 @@ Public Class clsTimeEditor
             Return MyBase.EditValue(provider, value)
         End If
 
+        If DTPicker IsNot Nothing Then DTPicker.Dispose()
         DTPicker = New DateTimePicker
 
         With DTPicker
@@ -46,7 +47,7 @@ Public Class clsTimeEditor
                 .Value = .Value.Date.Add(TimeSpan.FromTicks(CType(value, TimeSpan).Ticks Mod TimeSpan.TicksPerDay))
 
             End If
-            If TypeOf value Is Date Then
+            If TypeOf value Is Date AndAlso CDate(value) >= .MinDate Then
                 .Value = CDate(value)
             End If
         End With
