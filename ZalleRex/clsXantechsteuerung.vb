@@ -310,8 +310,8 @@ Public Class clsXantechsteuerung
                 myArrayList.Add("KommandoZiel")
                 myArrayList.Add("KommandoVolume")
                 ' Both helpers edit this same list, so they must run after the Add calls.
-                ' FillVisibleKommandozielPropsliste runs last, so in ausVariable mode it hides the
-                ' KommandoVolume added above.
+                ' FillVisibleKommandozielPropsliste runs last and shows or hides Variable
+                ' according to the target mode.
                 FillVisibleVolumePropsliste()
                 FillVisibleKommandozielPropsliste()
             Case eXantechKommando.Power
@@ -358,7 +358,6 @@ Public Class clsXantechsteuerung
                 myArrayList.Remove("Variable")
             Case eXantechKommandoZiel.ausVariable
                 myArrayList.Remove("Ausgang")
-                myArrayList.Remove("KommandoVolume")
                 myArrayList.Add("Variable")
         End Select
         myArrayList = Nothing
@@ -367,8 +366,8 @@ Public Class clsXantechsteuerung
     ''' <summary>
     ''' Builds the ESC-framed form of the command. Port 1 is framed with ESC "!E", port 2 with ESC
     ''' "2O" and port 3 with ESC "3O". For any other port no Case matches and the unframed text
-    ''' stays, which for Zielsetzen is still "". Here the input comes before SS, e.g. input 3 and
-    ''' zone 2 give "!3SS2+", while CreateBefehl puts the zone first.
+    ''' stays, which for Zielsetzen is still "". Here, as in CreateBefehl, the zone comes before SS,
+    ''' e.g. input 3 and zone 2 give "!2SS3+".
     ''' </summary>
     Public Overrides Function CreateBefehlGALDEVIK() As String
         Dim myText As String = ""
@@ -378,7 +377,7 @@ Public Class clsXantechsteuerung
             Case eXantechKommando.Zielmerken
                 myText = vbEsc & "v!" & myVariableNr & "," & myZoneNr.ToString & ";"
             Case eXantechKommando.Zielsetzen
-                Dim myAppendStr As String = "!" & myEingangNr.ToString & "SS" & myZoneNr.ToString & "+"
+                Dim myAppendStr As String = "!" & myZoneNr.ToString & "SS" & myEingangNr.ToString & "+"
                 ' The separator is derived from the text it encloses, so it has to be computed
                 ' once that text is final. myText is still "" at this point, so only the appended
                 ' part counts.
@@ -419,9 +418,9 @@ Public Class clsXantechsteuerung
                     Case eXantechKommandoVolume.direktsetzen
                         myText = "!" & myZoneNr.ToString & "VO" & myVolumewert.ToString & "+"
                     Case eXantechKommandoVolume.mute
-                        ' Unlike CreateBefehl, the mute part here carries the volume value, e.g.
-                        ' zone 2 and value 0 give "!2MT0+".
-                        myText = "!" & myZoneNr.ToString & "MT" & myVolumewert.ToString & "+"
+                        ' As in CreateBefehl, the mute part carries no volume value, e.g.
+                        ' zone 2 gives "!2MT+".
+                        myText = "!" & myZoneNr.ToString & "MT+"
                 End Select
                 Select Case myKommandoziel
                     Case eXantechKommandoZiel.ausVariable
@@ -430,10 +429,9 @@ Public Class clsXantechsteuerung
                         myText = vbEsc & "v%" & myVariableNr & "," & CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port.ToString
                         myText = myText & "," & trennzeichen & myappend & trennzeichen
                     Case eXantechKommandoZiel.direkt
-                        ' The zone number goes in front of the "!" command, e.g. zone 2 with
-                        ' volume 20 gives "2!2VO20+" before framing. The separator is computed
-                        ' from this prefixed text.
-                        myText = myZoneNr.ToString & myText
+                        ' The "!" command already holds the zone number, e.g. zone 2 with
+                        ' volume 20 gives "!2VO20+" before framing. The separator is computed
+                        ' from this text.
                         Dim trennzeichen As String = Divers.CreateTrennzeichen(myText)
                         ' 1 weg. In GALDEVIK sind die Einheiten von 0-2 indexiert
                         ' In Xantech von 1-3 dagegen. 
@@ -580,10 +578,11 @@ Public Class clsXantechsteuerung
         Dim myresult As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.ok
         Select Case Me.myKommando
             Case eXantechKommando.Volume
-                ' Volume must lie in 1..38 in every volume mode, even increment, decrement and
-                ' mute, where the value is not sent. The default 0 fails this check until a value
-                ' is entered.
-                myresult = myresult Or Divers.CheckWert(myVolumewert, 1, 38, "Volume", GlobalKonstsVars.eValidateResult.Warnung, aktlog, Me, True)
+                ' Volume must lie in 0..38 in direktsetzen mode, the only mode that sends the
+                ' value.
+                If myKommandoVolume = eXantechKommandoVolume.direktsetzen Then
+                    myresult = myresult Or Divers.CheckWert(myVolumewert, 0, 38, "Volume", GlobalKonstsVars.eValidateResult.Warnung, aktlog, Me, True)
+                End If
             Case eXantechKommando.KeypadButton
                 ' Keypad must lie in 0..3 and the button in 3..40. The field defaults 0 and 3 sit
                 ' on the lower bounds.
