@@ -3,12 +3,22 @@ Imports System.Windows.Forms
 Friend Class clsfrmAbout
     Inherits System.Windows.Forms.Form
 
+    Private mOEMLogo As System.Drawing.Bitmap
+
     Private Sub about_timer_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles about_timer.Tick
         Me.Close()
     End Sub
 
     Private Sub About_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Click
         Me.Close()
+    End Sub
+
+    Private Sub About_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If mOEMLogo IsNot Nothing Then
+            Me.ctlOEMlogo.Image = Nothing
+            mOEMLogo.Dispose()
+            mOEMLogo = Nothing
+        End If
     End Sub
 
     Private Sub About_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -30,7 +40,10 @@ Friend Class clsfrmAbout
             If sFiles.Length > 0 Then
                 ' Only the first match is used; GetFiles guarantees no order among several logo
                 ' files.
-                Me.ctlOEMlogo.Image = New System.Drawing.Bitmap(sFiles(0))
+                Using bmpFile As New System.Drawing.Bitmap(sFiles(0))
+                    mOEMLogo = New System.Drawing.Bitmap(bmpFile)
+                End Using
+                Me.ctlOEMlogo.Image = mOEMLogo
             End If
         Catch exp As Exception
         End Try
