@@ -70,6 +70,7 @@ Public Class clsfrmBaseEditor
         cmdOK.Select()   ' forces validate event
 
         Me.StartPosition = FormStartPosition.CenterParent
+        canceled = True
         ' Blocks until Close. The result below depends only on canceled, not on the dialog result.
         Me.ShowDialog()
 
@@ -117,7 +118,9 @@ Public Class clsfrmBaseEditor
         Dim Prüfliste As New clsLog
         ' An object that is itself validateable is checked as a whole. Its list elements are
         ' checked only when it is not. The interface name is matched ignoring case.
-        If Not Editvalue.GetType.GetInterface("iBEvalidateable", True) Is Nothing Then
+        If Editvalue Is Nothing Then
+            '--------------- kein Objekt -> alle ok
+        ElseIf Not Editvalue.GetType.GetInterface("iBEvalidateable", True) Is Nothing Then
             '---------------------- objekt ist selbst iBEvalidateable
             ergebnis = CType(Editvalue, iBEvalidateable).validate(Prüfliste)
         ElseIf Not Editvalue.GetType().GetInterface("iList", True) Is Nothing Then
@@ -157,9 +160,9 @@ Public Class clsfrmBaseEditor
 
     Private Sub cmdzwischenspeichern_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdzwischenspeichern.Click
         Call Me.ReadProperties()
-        ' No new copy is made. Both fields refer to the same object until ReadProperties assigns
-        ' another one, so a later cancel returns the applied state.
-        Me.OrigValue = Me.Editvalue
+        ' A separate copy of the applied state is kept, so a later cancel returns the applied
+        ' state and not later unapplied edits.
+        If Not Me.Editvalue Is Nothing Then Me.OrigValue = Me.Editvalue.clone() Else Me.OrigValue = Nothing
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
