@@ -83,15 +83,18 @@ Public Class clsfrmEigenschaften
         Try
             ' Status der Objekte nachziehen:
             For Each tmp In ctlEigenschaften.SelectedObjects
-                tmp.status = eStatus.ischanged
-                tmp.updatelook()
+                Try
+                    tmp.status = eStatus.ischanged
+                    tmp.updatelook()
+                Catch exObj As System.MissingMemberException
+                End Try
             Next
 
             Me.ctlEigenschaften.Refresh()
 
         Catch ex As System.MissingMemberException
         End Try
-        ' Saving is enabled even when the loop ended early.
+        ' Saving is enabled even when some objects lack these members.
         cmdSpeichern.Enabled = True
 
     End Sub
