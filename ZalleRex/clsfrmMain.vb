@@ -183,8 +183,8 @@ Public Class clsfrmMain
     Dim bDscont_found As Boolean = True
     ControlCount = 0
     frmEigenschaften.DockPanel = Nothing
-    ' Each successful detach restarts the walk at the first pane, because the pane and control
-    ' collections being walked change as content is detached.
+    ' A pane whose walk ends on a successful detach restarts the walk at the first pane, because
+    ' the pane and control collections being walked change as content is detached.
     While i < ctlDockPanel.Panes.Count
       Debug.WriteLine("Panecount : " & ctlDockPanel.Panes.Count)
       Pane = ctlDockPanel.Panes(i)
@@ -192,6 +192,7 @@ Public Class clsfrmMain
       ControlCount = Pane.Controls.Count
       bDscont_found = False
       While j < Pane.Controls.Count
+        bDscont_found = False
         Try
           Debug.WriteLine(Pane.Controls(Pane.Controls.Count - 1).Name)
           ' Always takes the last control of the pane. A control that is not DockContent fails
