@@ -157,7 +157,7 @@ Public Class clsfrmObjekte
 					Try 
 						GlobalKonstsVars.aktGeraet.AddObject(aktObjektdatei)
 					Catch ex As Exception
-						
+						Msgbox (ex.Message)
 					End Try
 				End If
 			Case eObjektSelectmode.viaProperty
