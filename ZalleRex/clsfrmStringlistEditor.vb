@@ -50,11 +50,11 @@ Partial Public Class clsfrmStringlistEditor
     ''' result origValue is handed back.
     ''' </summary>
     Public Function SelectString(ByVal origValue As Object) As clsTerminalElement
-        txtTerminalstring.Text = CType(origValue, String)
+        txtTerminalstring.Text = Convert.ToString(origValue)
         If Me.ShowDialog() = DialogResult.OK Then
             Return myselectedStringelement
         Else
-            Return CType(origValue, clsTerminalElement)
+            Return TryCast(origValue, clsTerminalElement)
         End If
     End Function
 
