@@ -312,6 +312,7 @@ Public Class ctlBefehlslistenEditor
         FillStbZielRegisterliste()
         ShowZielProperties()
 
+        RaiseEvent ListeChanged()
 
     End Sub
 
@@ -323,7 +324,7 @@ Public Class ctlBefehlslistenEditor
 
         Dim SL As System.Collections.ICollection = CType(Editvalue, System.Collections.ICollection)
 
-        If SL.Count = 0 Then
+        If SL Is Nothing OrElse SL.Count = 0 Then
             mnucopy.Enabled = False
             mnucopyAll.Enabled = False
 
@@ -334,7 +335,7 @@ Public Class ctlBefehlslistenEditor
         End If
 
 
-        If TEClipboard.Count = 0 Then
+        If TEClipboard.Count = 0 OrElse SL Is Nothing Then
             mnuPaste.Enabled = False
             mnuAppend.Enabled = False
         Else
@@ -363,6 +364,8 @@ Public Class ctlBefehlslistenEditor
 
         FillStbZielRegisterliste()
         ShowZielProperties()
+
+        RaiseEvent ListeChanged()
 
     End Sub
 
