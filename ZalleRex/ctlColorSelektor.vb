@@ -130,6 +130,7 @@ Public Class ctlColorSelektor
         pTransparent = Nothing
         ' Clearing g makes the next ShowValue create its own bitmap for ctlAktcolor; otherwise it
         ' would keep drawing into the bitmap just given to ctlTransparent.
+        g.Dispose()
         g = Nothing
 
         ' Group labels appear only when the palette reaches into their range.
@@ -285,6 +286,7 @@ Public Class ctlColorSelektor
             Else
                 Dim tempBrush As SolidBrush = New SolidBrush(Me.myEditvalue)
                 g.FillRectangle(tempBrush, 0, 0, .Width, .Height)
+                tempBrush.Dispose()
             End If
 
             .BackgroundImage = tempBMP
@@ -406,9 +408,9 @@ Public Class ctlColorSelektor
 
         Divers.SetControlsBeschriftung(Me, Nothing, "")
 
-        ' A palette assigned before Load is used as given. An empty one gets the 32 default
-        ' colors.
-        If myPalette.Count = 0 Then ' es wurde noch keine Palette zugewiesen
+        ' A palette assigned before Load is used as given. A missing or empty one gets the 32
+        ' default colors.
+        If myPalette Is Nothing OrElse myPalette.Count = 0 Then ' es wurde noch keine Palette zugewiesen
             CreatePalette()
         End If
 
