@@ -82,7 +82,8 @@ Partial Public Class ctlDALRETROTimerlistEdit
     Private Sub ShowTimerProperties()
         If Me.CtlTimerliste.SelectedItemText <> "" Then
             Me.aktTimer = Me.myselectedObject.Find(Me.CtlTimerliste.SelectedItemText)
-
+        Else
+            Me.aktTimer = Nothing
         End If
         If Not Me.aktTimer Is Nothing Then
             Me.ctlTimerProperties.SelectedObject = Me.aktTimer
@@ -100,13 +101,21 @@ Partial Public Class ctlDALRETROTimerlistEdit
     End Sub
 
 
+    Private Function NextTimerName() As String
+        Dim n As Integer = Me.myselectedObject.Count + 1
+        While Not Me.myselectedObject.Find("Timer" & n.ToString) Is Nothing
+            n += 1
+        End While
+        Return "Timer" & n.ToString
+    End Function
+
     Private Sub ctlTimerliste_SelectedIndexChanged() Handles CtlTimerliste.SelectedIndexChanged
         Me.ShowTimerProperties()
     End Sub
 
     Private Sub cmdAddTimer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddTimer.Click
         ' Only the plain user level is stopped here. Higher levels may keep adding.
-        If Me.myselectedObject.Count > Me.myselectedObject.maxTimer Then
+        If Me.myselectedObject.Count >= Me.myselectedObject.maxTimer Then
             If GlobalKonstsVars.aktUserlevel = GlobalKonstsVars.eUserLevel.user Then
                 GlobalKonstsVars.Info.ShowInfo(Me.myselectedObject.maxTimer, "M_1013", clsInfo.eMsgBoxFontsizes.standard, False, clsInfo.eInfoTyp.Hinweis)
                 Exit Sub
@@ -114,8 +123,8 @@ Partial Public Class ctlDALRETROTimerlistEdit
         End If
         Me.cmdAddTimer.Enabled = False
         Dim newTimer As New clsDALRETROTimer
-        ' The name is derived from the count: with 3 timers the new one is "Timer4".
-        newTimer.Bezeichnung = "Timer" & (Me.myselectedObject.Count + 1).ToString
+        ' The name starts from the count: with 3 timers the new one is "Timer4" unless that name is taken.
+        newTimer.Bezeichnung = Me.NextTimerName()
         newTimer.Parent = Me.myselectedObject
 
         Me.myselectedObject.Add(newTimer)
@@ -146,13 +155,22 @@ Partial Public Class ctlDALRETROTimerlistEdit
         ' ShowProperties reselects index 0, so the old index is restored to keep the renamed timer
         ' selected.
         Dim i As Integer = Me.CtlTimerliste.SelectedIndex
+        ' A copy made by Clone carries this handler too and is renamed before it is added; only
+        ' the shown timer's own rename moves its entry in the button's list.
+        If Not Me.myTimerbutton Is Nothing AndAlso Not Me.aktTimer Is Nothing AndAlso Me.aktTimer.Bezeichnung = NewBezeichnung Then
+            Me.ReadProperties()
+            Dim idx As Integer = CType(Me.myTimerbutton, Interfaces.iBETimerbutton).anzuzeigendeTimer.IndexOf(OldBezeichnung)
+            If idx >= 0 Then
+                CType(Me.myTimerbutton, Interfaces.iBETimerbutton).anzuzeigendeTimer(idx) = NewBezeichnung
+            End If
+        End If
         Me.ShowProperties()
         Me.CtlTimerliste.SelectedIndex = i
     End Sub
 
     Private Sub cmdCopyTimer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopyTimer.Click
         Dim newTimer As clsDALRETROTimer
-        If Me.myselectedObject.Count > Me.myselectedObject.maxTimer Then
+        If Me.myselectedObject.Count >= Me.myselectedObject.maxTimer Then
 
             If GlobalKonstsVars.aktUserlevel = GlobalKonstsVars.eUserLevel.user Then
                 GlobalKonstsVars.Info.ShowInfo(Me.myselectedObject.maxTimer, "M_1013", clsInfo.eMsgBoxFontsizes.standard, False, clsInfo.eInfoTyp.Hinweis)
@@ -164,7 +182,7 @@ Partial Public Class ctlDALRETROTimerlistEdit
         If Not Me.aktTimer Is Nothing Then
             ' The copy gets its own name because timers are looked up by name through Find.
             newTimer = CType(Me.aktTimer.Clone, clsDALRETROTimer)
-            newTimer.Bezeichnung = "Timer" & (Me.myselectedObject.Count + 1).ToString
+            newTimer.Bezeichnung = Me.NextTimerName()
             newTimer.Parent = Me.myselectedObject
 
             Me.myselectedObject.Add(newTimer)
