@@ -69,10 +69,12 @@ Public Class ctlDALRETROTriggerlistEdit
 
     End Sub
     Private Sub ShowTriggerProperties()
-        ' With no selected text, the previous aktTrigger stays shown.
+        ' With no selected text, no trigger is current and none is shown.
         If CtlTriggerliste.SelectedItemText <> "" Then
             ' Assigning aktTrigger moves the BezeichnungChanged handler to the new trigger.
             aktTrigger = CtlTriggerliste.SelectedItem
+        Else
+            aktTrigger = Nothing
         End If
 
 
