@@ -113,7 +113,7 @@ Partial Public Class ctlDirectoryTree
 
         ' Create a node for the basis path.
         n = New TreeNode
-        n.Text = System.IO.Path.GetFileNameWithoutExtension(myBasisPfad)
+        n.Text = System.IO.Path.GetFileName(myBasisPfad)
         n.ImageIndex = 0
         n.SelectedImageIndex = 0
         n.Tag = myBasisPfad
@@ -127,7 +127,7 @@ Partial Public Class ctlDirectoryTree
                 ' tree at once.
                 ctlListeObjekte.ExpandAll()
             Case Else
-                If lastnodeIndex > 0 And lastnodeIndex < ctlListeObjekte.Nodes.Count Then
+                If lastnodeIndex >= 0 And lastnodeIndex < ctlListeObjekte.Nodes.Count Then
                     ctlListeObjekte.Nodes(lastnodeIndex).ExpandAll()
                 Else
                     Dim n2 As TreeNode
@@ -267,6 +267,7 @@ Partial Public Class ctlDirectoryTree
     Private Sub ctlListeObjekte_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctlListeObjekte.DoubleClick
         Dim evargs As eObjektTreeEventArgs
 
+        If ctlListeObjekte.SelectedNode Is Nothing Then Exit Sub
         ' Tag holds the full folder path that was set when the node was created.
         evargs = New eObjektTreeEventArgs(True, ctlListeObjekte.SelectedNode.Tag, ctlListeObjekte.SelectedNode.Text)
         RaiseEvent DoubleClick(Me, evargs)
