@@ -26,7 +26,8 @@ Public Class ctlDragDropListview
             Return Me.ctlImageList
         End Get
         Set(ByVal value As ImageList)
-            ctlImageList = Me.ctlImageList
+            ctlImageList = value
+            ctlInternalListview.LargeImageList = value
         End Set
     End Property
     Public Property MinElementCount() As Integer
@@ -64,6 +65,7 @@ Public Class ctlDragDropListview
     Private Sub FillListview()
         If Not Me.aktGeraet Is Nothing Then
             Me.ctlInternalListview.Items.Clear()
+            Me.ctlImageList.Images.Clear()
             For Each Seitendatei As String In Me.mySeitenliste
                 AddSeite(Seitendatei)
             Next
