@@ -5,6 +5,18 @@ Imports System.ComponentModel
     Private myBasisPfad As String
     Private Mousedownposition As Point
     Private aktDrageffekt As DragDropEffects = DragDropEffects.All
+    Private myDragIcon As IntPtr = IntPtr.Zero
+    ''' <summary>
+    ''' Frees the icon handle that Bitmap.GetHicon made for the drag cursor. user32 is there on
+    ''' Windows only, so elsewhere (Mono) nothing is called.
+    ''' </summary>
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return False
+        Return DestroyIconWin32(hIcon)
+    End Function
+    <System.Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="DestroyIcon")> _
+    Private Shared Function DestroyIconWin32(ByVal hIcon As IntPtr) As Boolean
+    End Function
     ''' <summary>
     ''' one closes the other top-level nodes when a node is expanded, all expands the whole tree
     ''' after each Fill, and multiple leaves the expansion to the user.
@@ -245,7 +257,9 @@ Imports System.ComponentModel
                 If lastnodeIndex >= 0 And lastnodeIndex < ctlListeObjekte.Nodes.Count Then
 
                     Me.ctlListeObjekte.Nodes(lastnodeIndex).ExpandAll()
-                Else : For Each knt As Windows.Forms.TreeNode In Me.ctlListeObjekte.Nodes
+                Else
+                    lastnodeIndex = -1
+                    For Each knt As Windows.Forms.TreeNode In Me.ctlListeObjekte.Nodes
                         If knt.Text = mylastnode Then
                             knt.ExpandAll()
 
@@ -665,6 +679,7 @@ Imports System.ComponentModel
                             End Select
                             sender.Enabled = True
                             Me.Cursor = Cursors.Default
+                            If myDragIcon <> IntPtr.Zero Then DestroyIcon(myDragIcon) : myDragIcon = IntPtr.Zero
                         End If
                     Case Else
 
@@ -743,11 +758,18 @@ Imports System.ComponentModel
                     MakeImageGrayscale(Preview)
                 Case Else
             End Select
-            If IO.File.Exists(icoFilename) Then dgfx.DrawIcon(New Icon(icoFilename), 0, 0)
+            If IO.File.Exists(icoFilename) Then
+                Using ico As New Icon(icoFilename)
+                    dgfx.DrawIcon(ico, 0, 0)
+                End Using
+            End If
 
-            GetDragCursor = New Cursor(Preview.GetHicon)
+            Dim hIcon As IntPtr = Preview.GetHicon
+            GetDragCursor = New Cursor(hIcon)
+            myDragIcon = hIcon
 
             dgfx.Dispose()
+            Preview.Dispose()
 
 
         Catch ex As Exception
@@ -766,7 +788,9 @@ Imports System.ComponentModel
         ' built stays in place.
         If Not e.Effect = aktDrageffekt Then
             aktDrageffekt = e.Effect
+            Dim oldIcon As IntPtr = myDragIcon
             Cursor.Current = GetDragCursor(e.Effect)
+            If oldIcon <> IntPtr.Zero And oldIcon <> myDragIcon Then DestroyIcon(oldIcon)
         End If
 
     End Sub
