@@ -31,6 +31,9 @@ Private Sub SetaktFilelistControl()
     If Not aktctlFilelist Is Nothing Then
         aktctlFilelist.Visible = False
     End If
+    If Not GlobalKonstsVars.aktGeraet.SubDirs.ContainsKey(myobjektListTyp) Then
+        Exit Sub
+    End If
 
     Select Case myobjektListTyp
         Case GlobalKonstsVars.eObjektListTyp.Bilder
@@ -73,10 +76,11 @@ Private Sub SetaktFilelistControl()
     ' BringToFront puts the list at index 0 of Controls, so it is docked last and Fill takes only
     ' the space the tree, splitter and bar leave free.
     With aktctlFilelist
+        ' A list is filled the first time it is shown or when its path changes; otherwise category
+        ' switches keep its old contents.
+        Dim mustFill As Boolean = Not .isFilled OrElse .Basispfad <> Me.myBasispfad
         .Basispfad = Me.myBasispfad
-        ' A list is filled only the first time it is shown; later category switches keep its old
-        ' contents, and only a folder double-click reloads it.
-        If Not .isFilled Then
+        If mustFill Then
             .Fill()
         End If
         .Dock = DockStyle.Fill
