@@ -104,6 +104,8 @@ Partial Public Class ctlProgressinfo
 
 	Private Sub ctlTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ctlTimer.Tick
 		Inc()
-		ctlTimer.Enabled = True
+		If ctlFortschritt.Value < ctlFortschritt.Maximum Then
+			ctlTimer.Enabled = True
+		End If
 	End Sub
 End Class
