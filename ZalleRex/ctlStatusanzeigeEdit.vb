@@ -64,7 +64,9 @@ Public Class ctlStatusanzeigeEdit
                 '' autoupdate
                 If ctlacDescriptor("AutoUpdate") Is Nothing Then
                     Me.ctlAutoupdate.Visible = False
+                    Me.ctlAutoupdate.Checked = myselectedObject.AutoUpdate
                 Else
+                    Me.ctlAutoupdate.Visible = True
                     Me.ctlAutoupdate.Text = ctlacDescriptor("AutoUpdate").DisplayName
                     Me.ctlToolTip.SetToolTip(Me.ctlAutoupdate, ctlacDescriptor("AutoUpdate").Description)
                     Me.ctlAutoupdate.Checked = myselectedObject.AutoUpdate
@@ -73,7 +75,9 @@ Public Class ctlStatusanzeigeEdit
                 '' global
                 If ctlacDescriptor("Global") Is Nothing Then
                     Me.ctlGlobal.Visible = False
+                    Me.ctlGlobal.Checked = myselectedObject.Global
                 Else
+                    Me.ctlGlobal.Visible = True
                     Me.ctlToolTip.SetToolTip(Me.ctlGlobal, ctlacDescriptor("Global").Description)
                     Me.ctlGlobal.Text = ctlacDescriptor("Global").DisplayName
 
@@ -93,7 +97,11 @@ Public Class ctlStatusanzeigeEdit
                     End If
                 Else
                     Me.ctlQuelleAnzeigequelle.Visible = False
+                    RemoveHandler ctlQuelleAnzeigequelle.CheckedChanged, AddressOf ctlQuelleAnzeigequelle_CheckedChanged
                     Me.ctlQuelleAnzeigequelle.Checked = False
+                    AddHandler ctlQuelleAnzeigequelle.CheckedChanged, AddressOf ctlQuelleAnzeigequelle_CheckedChanged
+                    Me.ctlAnzeigeQuelle.Enabled = True
+                    Me.cboAnzeigequelle.Enabled = True
                 End If
 
                 '' Anzeigequelle
@@ -126,6 +134,7 @@ Public Class ctlStatusanzeigeEdit
             End With
             bFillflag = False
         Else
+            bFillflag = True
             Me.txtBezeichnung.Text = ""
             Me.txtBeschreibung.Text = ""
         End If
@@ -153,6 +162,7 @@ Public Class ctlStatusanzeigeEdit
     ''' Changes the object's source mode but raises no ItemChanged.
     ''' </summary>
     Private Sub ctlQuelleAnzeigequelle_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ctlQuelleAnzeigequelle.CheckedChanged
+        If myselectedObject Is Nothing Then Exit Sub
         '' anzeigequelle geerbt/individuell
         '' im selected object speichern
         If Me.ctlQuelleAnzeigequelle.Checked Then
