@@ -134,13 +134,13 @@ Public Class ctlStatusbereicheEdit
     Private Sub mnuAddBereich_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAddBereich.Click
         Me.mnuAddBereich.Enabled = False
         Me.AddBereich()
-        Me.mnuAddBereich.Enabled = True
+        Me.SetContextmenue()
     End Sub
 
     Private Sub mnuDeleteBereich_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDeleteBereich.Click
         Me.mnuDeleteBereich.Enabled = False
         Me.DeleteBereich()
-        Me.mnuDeleteBereich.Enabled = True
+        Me.SetContextmenue()
     End Sub
 
     ''' <summary>
@@ -151,6 +151,7 @@ Public Class ctlStatusbereicheEdit
     Private Sub AddBereich()
         'löse eine stufe runter aus dem aktbereich (bandbreite so groß wie 1 stufe)
         'hole aktwert und skaliere rund
+        If Me.myaktBereich Is Nothing Then Exit Sub
         Dim newBereich As clsLCNBaseStatusbereich = Me.myaktBereich.Clone
 
         With Me.myAnzeigequelle
@@ -190,6 +191,7 @@ Public Class ctlStatusbereicheEdit
     End Sub
 
     Private Sub DeleteBereich()
+        If Me.myaktBereich Is Nothing Then Exit Sub
         If GlobalKonstsVars.Info.ask(Me.myaktBereich.Untergrenze.ToString & " - " & Me.myaktBereich.Obergrenze.ToString, "M_1019", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             'Bereich muß oberen oder unteren nachbarn überhaupt haben wenn nicht Bereichsname gleichsetzen:
 
@@ -251,6 +253,7 @@ Public Class ctlStatusbereicheEdit
     End Sub
 
     Private Sub Divider_Mouseup(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
         Me.myDragoffset = -1
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Dim AktPos As Integer = DirectCast(sender, Control).Left + CInt(DirectCast(sender, Control).Width / 2)
@@ -269,7 +272,7 @@ Public Class ctlStatusbereicheEdit
             With Me.myleftNeighbour
                 .Obergrenze = Me.myAnzeigequelle.PrevBeispielwertSkaliert(myBeispiel)
                 If .Obergrenze < .Untergrenze Then
-                    .Obergrenze = Me.myAnzeigequelle.PrevBeispielwertSkaliert(.Untergrenze)
+                    .Obergrenze = Me.myAnzeigequelle.NearestBeispielwertSkaliert(.Untergrenze + Me.myBereichRaster)
                 End If
             End With
         Catch ex As Exception
@@ -488,16 +491,23 @@ Public Class ctlStatusbereicheEdit
                     RaiseEvent aktBereichChanged(Me.myaktBereich)
                     Exit Sub
                 End If
+                Exit Sub
             Else
                 Debug.WriteLine("Beispielwert ausserhalb Bereich")
             End If
         Next
+        Me.myaktBereich = Nothing
+        Me.ctlBereichmarker.Visible = False
+        Me.lblBereichmarker.Text = ""
     End Sub
 
     <System.ComponentModel.Browsable(False)> _
     Public Sub PaintBereiche()
         ' Clear also removes the marker and its label, so both are re-added and every divider is
         ' rebuilt from the ranges.
+        For c As Integer = Me.ctlBereichpanel.Controls.Count - 1 To 0 Step -1
+            If TypeOf Me.ctlBereichpanel.Controls(c) Is PictureBox Then Me.ctlBereichpanel.Controls(c).Dispose()
+        Next
         Me.ctlBereichpanel.Controls.Clear()
         Me.ctlBereichmarker.Text = ""
         Me.ctlBereichpanel.Controls.Add(Me.ctlBereichmarker)
@@ -534,7 +544,9 @@ Public Class ctlStatusbereicheEdit
         ' changes.
         If Not myaktBereich Is Nothing Then
             'Vorschau aktualisieren
+            Dim oldPreview As System.Drawing.Image = Me.ctlPreview.Image
             Me.ctlPreview.Image = Me.myaktBereich.Preview(New System.Drawing.Size(ctlPreview.Width, ctlPreview.Height))
+            If Not oldPreview Is Nothing AndAlso Not oldPreview Is Me.ctlPreview.Image Then oldPreview.Dispose()
         End If
 
         Me.ctlTooltip.SetToolTip(Me.ctlBeispielwert, "roh: " & ctlBeispielwert.Value.ToString & ",skaliert: " & Me.myAnzeigequelle.BeispielwertSkaliert(Nothing).ToString)
