@@ -216,20 +216,20 @@ Public Class ctlSteuerbefehlEdit
     End Sub
 
     ''' <summary>
-    ''' Not guarded by bFillflag, so the Checked changes made in ShowProperties also write
-    ''' QuelleBefehlsart.
+    ''' The Checked changes made in ShowProperties update the controls, but QuelleBefehlsart is
+    ''' only written while bFillflag is not set.
     ''' </summary>
     Private Sub ctlQuelleBefehlsart_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctlQuelleBefehlsart.CheckedChanged
         If ctlQuelleBefehlsart.Checked = True Then
             ctlBefehlsart.Enabled = False
             cboBefehlsartList.Enabled = False
-            If Not myselectedObject Is Nothing Then
+            If Not myselectedObject Is Nothing AndAlso Not bFillflag Then
                 myselectedObject.QuelleBefehlsart = GlobalKonstsVars.eDatenQuelle.geerbt
             End If
         Else
             ctlBefehlsart.Enabled = True
             cboBefehlsartList.Enabled = True
-            If Not myselectedObject Is Nothing Then
+            If Not myselectedObject Is Nothing AndAlso Not bFillflag Then
                 myselectedObject.QuelleBefehlsart = GlobalKonstsVars.eDatenQuelle.individuell
             End If
         End If
