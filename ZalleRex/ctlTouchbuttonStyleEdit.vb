@@ -22,11 +22,11 @@ Public Class ctlTouchbuttonStyleEdit
             Return myselectedObject
         End Get
         Set(ByVal Value As clsDALRETROBaseTouchbuttonStyle)
-            myselectedObject = Value
             ' Nothing is ignored, and the controls keep showing the previous object. The order of
             ' the three calls matters: the final call reads Darstellung, which ShowProperties has
             ' already put into the combo.
-            If myselectedObject IsNot Nothing Then
+            If Value IsNot Nothing Then
+                myselectedObject = Value
                 SetLocalBeschriftung()
                 ShowProperties()
                 EnableButtondarstellungControls()
@@ -218,8 +218,9 @@ Public Class ctlTouchbuttonStyleEdit
         ' current spin box value.
         ReadProperties()
         With myselectedObject
-
+            Dim oldImage As System.Drawing.Image = ctlButtonpreview.Image
             ctlButtonpreview.Image = CType(.Preview(caktSize, "Vorschau", State, .Darstellung), System.Drawing.Image)
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             ctlButtonpreview.SizeMode = PictureBoxSizeMode.CenterImage
         End With
     End Sub
