@@ -233,6 +233,23 @@ Public Class EditorTests
         Assert.Equal(New Byte() {0, 2, 107, 3, 233, 3}, File.ReadAllBytes(Path.Combine(gelesen.Projektausgabepfad, "Timer", "T001.tmr")))
     End Sub
 
+    ' A timer that has no command yet is written without the commands of the timer before it.
+    <Fact>
+    Public Sub DeviceTimerWithoutCommandSendsNoneOfTheTimerBefore()
+        For Each name In {"Timer1", "Timer2"}
+            geraet.Timer.Add(New clsDALRETROTimer With {.Bezeichnung = name, .Parent = geraet.Timer})
+        Next
+        Dim ziele = CType(geraet.Timer(0), clsDALRETROTimer).Ziele
+        ziele.Add()
+        CType(CType(ziele(0), clsSteuerbefehl).Kommando, clsDALRETROSeitenwechsel).Zielseite = "Start"
+        GetType(clsDALRETROGeraet).GetField("myTerminalStrings", BF).SetValue(geraet, New clsTerminalElementList(eTerminalElementListType.Strings))
+        GetType(clsQUAREZO).GetField("myTerminalMakros", BF).SetValue(geraet, New clsTerminalElementList(eTerminalElementListType.MMACROS))
+        geraet.Timer.SaveTimersettings(geraet.Projektausgabepfad, geraet, eJaNein.Nein)
+        Dim strings = geraet.TerminalStrings.Cast(Of clsTerminalElement)
+        Assert.StartsWith(ChrW(1) & "zTimer1", strings.Single(Function(s) s.TerminalID = 1001).Text)
+        Assert.Equal("", strings.Single(Function(s) s.TerminalID = 1002).Text)
+    End Sub
+
     ' An object added to the start page, as the page designer adds one from a template (with a size).
     Private Function Neu(Of T As clsGrafikObjekt)(objekt As T) As T
         objekt.Begrenzung.Bounds = New Rectangle(0, 0, 80, 40)
