@@ -334,6 +334,16 @@ Public Class EditorTests
         Assert.Equal("Zum Start", geleseneLeiste.Buttonliste.Cast(Of clsDALRETRONavigationsbutton).Single.Beschriftung)
     End Sub
 
+    ' More pages than the display takes even at the smallest button width: the preview still ends.
+    <Fact>
+    Public Sub NavigationBarWithMorePagesThanTheDisplayTakesIsDrawn()
+        Dim leiste = Neu(New clsDALRETRONavigationsLeiste)
+        leiste.Seitenliste = New ArrayList(Enumerable.Range(1, 40).Select(Function(i) "Seite" & i).ToArray)
+        Dim vorschau = Threading.Tasks.Task.Run(Function() leiste.Preview(leiste.Begrenzung.Bounds.Size))
+        Assert.True(vorschau.Wait(TimeSpan.FromSeconds(30)), "the preview never ends")
+        Assert.Equal(80, vorschau.Result.Width)
+    End Sub
+
     <Fact>
     Public Sub InputOfAPeripheralIsRenamedInTheDictionaryEditor()
         Dim extron As New clsDeviceExtron
