@@ -191,6 +191,22 @@ Public Class EditorTests
         Assert.Equal({"Tuer=T1"}, Makros())
     End Sub
 
+    ' "neu" under the name of a macro that exists, overwriting it ("Ja"): that macro takes the new text,
+    ' and the list gets no second one.
+    <Fact>
+    Public Sub NewMacroUnderAnExistingNameOverwritesIt()
+        Makroeditor(Makro("Licht", "L1an"))
+        Info = New clsInfo
+        Makroeditor(Sub(f)
+                        Teil(Of Button)(f, "cmdMakroNeu").PerformClick()
+                        Teil(Of TextBox)(f, "txtMakroname").Text = "Licht"
+                        Teil(Of TextBox)(f, "txtMakrotext").Text = "L1aus"
+                        Ja()
+                        Teil(Of Button)(f, "cmdMakroSpeichern").PerformClick()
+                    End Sub)
+        Assert.Equal({"Licht=L1aus"}, Makros())
+    End Sub
+
     ' Answers the next message box with its first button (Yes).
     Private Shared Sub Ja()
         Dim antwort As New Timer With {.Interval = 50}
