@@ -521,6 +521,16 @@ Public Class EditorTests
         Assert.Equal("Alarm im Flur", sms.SMSText)
     End Sub
 
+    ' An IR code holding "*", the first delimiter, is framed in the sequence the output sends by one it
+    ' does not hold.
+    <Fact>
+    Public Sub IrCodeIsFramedByADelimiterItDoesNotHold()
+        aktUserlevel = eUserLevel.advanced ' the IR code is shown from this level on
+        Peripheriebefehl(Of clsLCNInfrarotSenden)(New clsDeviceIRTrans, Sub(grid) Setzen(grid, "IRKommando.IRCode", "12*34"))
+        Dim befehl = Gelesen(Of clsDALRETROSteuerbutton)().BefehleKurz.Cast(Of clsSteuerbefehl).Single
+        Assert.Equal(ChrW(27) & "!EA12*34A", befehl.BefehlsSequenz)
+    End Sub
+
     <Fact>
     Public Sub ThresholdsAreCheckedInTheFlagEditor()
         Dim schwellwerte = Peripheriebefehl(Of clsLCNSchwellwerte)(New clsDeviceLCNKonverter,
