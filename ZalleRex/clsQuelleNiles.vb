@@ -105,6 +105,8 @@ Public Class clsQuelleNiles
                 Return Nothing
             Catch ex2 As NullReferenceException
                 Return Nothing
+            Catch ex3 As MissingMemberException
+                Return Nothing
             End Try
         End Get
     End Property
@@ -319,7 +321,7 @@ Public Class clsQuelleNiles
         Set(ByVal Value As Object)
             ' Recomputed only on an actual change, because the Zone and activeZone limits come
             ' from the parent's device lists.
-            If Not Value.equals(myParent) Then
+            If Not Object.Equals(Value, myParent) Then
                 myParent = Value
                 SetInputMinMax()
             End If
