@@ -106,6 +106,8 @@ Public Class clsQuelleXantech
                 Return Nothing
             Catch ex2 As NullReferenceException
                 Return Nothing
+            Catch ex3 As MissingMemberException
+                Return Nothing
             End Try
         End Get
     End Property
@@ -298,7 +300,7 @@ Public Class clsQuelleXantech
         Set(ByVal Value As Object)
             ' Recomputed only on an actual change, because the Zone limit comes from the parent's
             ' device input list.
-            If Not Value.equals(myParent) Then
+            If Not Object.Equals(Value, myParent) Then
                 myParent = Value
                 SetInputMinMax()
             End If
