@@ -113,6 +113,7 @@ Public Class clsDALRETROBaseMediacontrol
                 Try
                     System.IO.File.Copy(src, Dest, True)
                 Catch e As System.IO.IOException
+                    GlobalKonstsVars.Info.ShowFehler(e)
                 End Try
             Else
                 myLog.log(myMediendatei, "E_1003", clsLog.eLogEintragsTyp.Fehler, Me)
