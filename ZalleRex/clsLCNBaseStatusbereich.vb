@@ -450,11 +450,11 @@ Public Class clsLCNBaseStatusbereich
                 filename2 = DestPfad & "\" & myBild
                 If System.IO.File.Exists(filename1) Then
                     Try
-                        ' An IOException leaves the destination as it was and the export
-                        ' continues. Other exceptions, such as missing access rights, still
-                        ' propagate.
+                        ' An IOException is reported and the export continues. Other exceptions,
+                        ' such as missing access rights, still propagate.
                         System.IO.File.Copy(filename1, filename2, True)
                     Catch ex As System.IO.IOException
+                        GlobalKonstsVars.Info.ShowFehler(ex)
                     End Try
                 End If
             End If
