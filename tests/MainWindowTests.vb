@@ -47,6 +47,15 @@ Public Class MainWindowTests
         Assert.Equal(New Rectangle(40, 30, 700, 500), New clsKonfigLokal(Cfg).FensterPos)
     End Sub
 
+    ' The last project (as opening one of its devices sets it) keeps its umlaut at the next start.
+    <Fact>
+    Public Sub ExitSavesTheLastProjectWithItsUmlaut()
+        Hauptfenster()
+        KonfigLokal.lastProjekt = "Küche"
+        Menue("mnuFileEnd").PerformClick()
+        Assert.Equal("Küche", New clsKonfigLokal(Cfg).lastProjekt)
+    End Sub
+
     ' With a device open its pages and tool windows are docked: they are detached and the program ends.
     <Fact>
     Public Sub ExitWithAnOpenDeviceEnds()
