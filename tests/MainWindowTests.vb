@@ -260,6 +260,19 @@ Public Class MainWindowTests
         End Try
     End Sub
 
+    ' Once the log window has saved the device log as Log.xml, later entries still go to Log.txt.
+    <Fact>
+    Public Sub DeviceLogKeepsWritingItsTextLogAfterTheLogWindowSavedIt()
+        Dim log As New clsLog(data.Folder & "\Projekte\P\D\Log.txt", "D")
+        log.Show()
+        Try
+            log.log("Seite fehlt", clsLog.eLogEintragsTyp.Fehler, Nothing)
+            Assert.Contains("Seite fehlt", File.ReadAllText(Path.Combine(data.Folder, "Projekte", "P", "D", "Log.txt")))
+        Finally
+            Application.OpenForms.OfType(Of clsfrmLog).ToList.ForEach(Sub(f) f.Dispose())
+        End Try
+    End Sub
+
     ' Mono's browser has no print preview: "drucken" shows its error and the log window stays usable.
     <Fact>
     Public Sub LogPrintErrorGoesToTheErrorDialog()
