@@ -266,6 +266,19 @@ Public Class EditorTests
         Assert.Equal("", strings.Single(Function(s) s.TerminalID = 1002).Text)
     End Sub
 
+    ' Closed by its window's close box, the editor hands back the value it was given, as Abbrechen does.
+    <Fact>
+    Public Sub EditorClosedWithoutOkLeavesTheValueAsItWas()
+        TestData.AnswerDialog(Of clsfrmDALRETROTimerlistEditor)(
+            Sub(f)
+                Teil(Of Button)(f, "cmdAddTimer").PerformClick()
+                f.Close()
+            End Sub)
+        Bearbeiten(geraet, "Timer")
+        Speichern()
+        Assert.Empty(GeraetGelesen().Timer)
+    End Sub
+
     ' An object added to the start page, as the page designer adds one from a template (with a size).
     Private Function Neu(Of T As clsGrafikObjekt)(objekt As T) As T
         objekt.Begrenzung.Bounds = New Rectangle(0, 0, 80, 40)
