@@ -279,6 +279,27 @@ Public Class EditorTests
         Assert.Empty(GeraetGelesen().Timer)
     End Sub
 
+    ' Timers are found by name: a copy made after a removal gets a name that no other timer has.
+    <Fact>
+    Public Sub TimerCopiedAfterARemovalGetsANameOfItsOwn()
+        Info = New clsInfo
+        TestData.AnswerDialog(Of clsfrmDALRETROTimerlistEditor)(
+            Sub(f)
+                Teil(Of Button)(f, "cmdAddTimer").PerformClick()
+                Teil(Of Button)(f, "cmdadd").PerformClick()
+                Setzen(Teil(Of PropertyGrid)(f, "ctlKommando"), "Zielseite", "Start")
+                Teil(Of Button)(f, "cmdCopyTimer").PerformClick()
+                Alle(f).OfType(Of ctlStringselector).Single.SelectedIndex = 0
+                Ja()
+                Teil(Of Button)(f, "cmdRemoveTimer").PerformClick()
+                Teil(Of Button)(f, "cmdCopyTimer").PerformClick()
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(geraet, "Timer")
+        Speichern()
+        Assert.Equal({"Timer2", "Timer3"}, GeraetGelesen().Timer.Cast(Of clsDALRETROTimer).Select(Function(t) t.Bezeichnung))
+    End Sub
+
     ' An object added to the start page, as the page designer adds one from a template (with a size).
     Private Function Neu(Of T As clsGrafikObjekt)(objekt As T) As T
         objekt.Begrenzung.Bounds = New Rectangle(0, 0, 80, 40)
