@@ -489,6 +489,43 @@ Public Class EditorTests
         Assert.Equal(WELRONEX.MetaDraw.ObjectTypes.Picture, zeichnung.ObjType)
     End Sub
 
+    ' In the Bereiche editor a divider dragged with the left button moves the bounds of the areas beside it;
+    ' a right click on another divider afterwards leaves every area as it is.
+    <Fact>
+    Public Sub RightClickOnAnAreaDividerLeavesTheAreasAsTheyAre()
+        geraet.Devices.Add(New clsDeviceLCNKonverter)
+        Dim anzeige = Neu(CType(LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "Buttons", "Statusanzeige.sta"), "TE_QUAREZO"), clsDALRETROStatusanzeige))
+        Bearbeiten(anzeige, "AnzeigeQuelle", Sub(c) CType(c, ListBox).SelectedItem = CType(c, ListBox).Items.OfType(Of clsQuelleLCN).Single)
+        Dim vorher, nachher As String()
+        Dim fehler As Exception = Nothing
+        TestData.AnswerDialog(Of clsfrmDALRETROStatusanzeigeEditor)(
+            Sub(f)
+                Dim edit = Teil(Of ctlStatusbereicheEdit)(f, "ctlStatusbereicheEdit")
+                Dim maus = Sub(knopf As MouseButtons, ereignis As String, teiler As Integer)
+                               Dim d = Teil(Of Panel)(f, "ctlBereichpanel").Controls.OfType(Of PictureBox).OrderBy(Function(p) p.Left).ElementAt(teiler)
+                               GetType(Control).GetMethod(ereignis, BF).Invoke(d, {New MouseEventArgs(knopf, 1, 2, 2, 0)})
+                           End Sub
+                Try
+                    Teil(Of Button)(f, "cmdAddBereich").PerformClick()
+                    Dim wert = Teil(Of TrackBar)(f, "ctlBeispielwert")
+                    wert.Value = wert.Maximum * 3 \ 4
+                    Teil(Of Button)(f, "cmdAddBereich").PerformClick()
+                    maus(MouseButtons.Left, "OnMouseDown", 0)
+                    maus(MouseButtons.Left, "OnMouseUp", 0)
+                    vorher = edit.Bereiche.Cast(Of Object).Select(Function(b) b.ToString).ToArray
+                    maus(MouseButtons.Right, "OnMouseUp", 1)
+                    nachher = edit.Bereiche.Cast(Of Object).Select(Function(b) b.ToString).ToArray
+                Catch ex As Exception
+                    fehler = ex
+                End Try
+                Teil(Of Button)(f, "cmdAbbruch").PerformClick()
+            End Sub)
+        Bearbeiten(anzeige, "Bereiche")
+        If fehler IsNot Nothing Then Throw fehler
+        Assert.Equal(3, vorher.Length)
+        Assert.Equal(vorher, nachher)
+    End Sub
+
     ' The page designer opens an object's own editor on a double click.
     <Fact>
     Public Sub ObjectIsEditedInItsEditorFromThePageDesigner()
