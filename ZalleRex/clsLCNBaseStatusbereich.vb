@@ -450,11 +450,11 @@ Public Class clsLCNBaseStatusbereich
                 filename2 = DestPfad & "\" & myBild
                 If System.IO.File.Exists(filename1) Then
                     Try
-                        ' An IOException leaves the destination as it was and the export
-                        ' continues. Other exceptions, such as missing access rights, still
-                        ' propagate.
+                        ' An IOException is reported and the export continues. Other exceptions,
+                        ' such as missing access rights, still propagate.
                         System.IO.File.Copy(filename1, filename2, True)
                     Catch ex As System.IO.IOException
+                        GlobalKonstsVars.Info.ShowFehler(ex)
                     End Try
                 End If
             End If
@@ -475,9 +475,9 @@ Public Class clsLCNBaseStatusbereich
         Knoten.AppendChild(tmpElement)
         tmpElement = XMLDoc.CreateElement("Aktion")
         AddAttribute2XMLNode(tmpElement, "local", myLocalizer.localize("Aktion"))
-        ' Aktion must have been assigned before export, because the field starts as Nothing and
-        ' this call uses it directly.
-        myAktion.toXMLDoc(XMLDoc, tmpElement)
+        ' The field starts as Nothing; without an assigned Aktion the element is written without
+        ' action content.
+        If Not myAktion Is Nothing Then myAktion.toXMLDoc(XMLDoc, tmpElement)
         Knoten.AppendChild(tmpElement)
         Return Knoten
     End Function

@@ -191,6 +191,22 @@ Public Class EditorTests
         Assert.Equal({"Tuer=T1"}, Makros())
     End Sub
 
+    ' "neu" under the name of a macro that exists, overwriting it ("Ja"): that macro takes the new text,
+    ' and the list gets no second one.
+    <Fact>
+    Public Sub NewMacroUnderAnExistingNameOverwritesIt()
+        Makroeditor(Makro("Licht", "L1an"))
+        Info = New clsInfo
+        Makroeditor(Sub(f)
+                        Teil(Of Button)(f, "cmdMakroNeu").PerformClick()
+                        Teil(Of TextBox)(f, "txtMakroname").Text = "Licht"
+                        Teil(Of TextBox)(f, "txtMakrotext").Text = "L1aus"
+                        Ja()
+                        Teil(Of Button)(f, "cmdMakroSpeichern").PerformClick()
+                    End Sub)
+        Assert.Equal({"Licht=L1aus"}, Makros())
+    End Sub
+
     ' Answers the next message box with its first button (Yes).
     Private Shared Sub Ja()
         Dim antwort As New Timer With {.Interval = 50}
@@ -231,6 +247,57 @@ Public Class EditorTests
         gelesen.Timer.SaveTimersettings(gelesen.Projektausgabepfad, gelesen, eJaNein.Nein)
         ' not active, Tuesday, 14:35 as minutes (875) and the timer's macro 1001, low bytes first
         Assert.Equal(New Byte() {0, 2, 107, 3, 233, 3}, File.ReadAllBytes(Path.Combine(gelesen.Projektausgabepfad, "Timer", "T001.tmr")))
+    End Sub
+
+    ' A timer that has no command yet is written without the commands of the timer before it.
+    <Fact>
+    Public Sub DeviceTimerWithoutCommandSendsNoneOfTheTimerBefore()
+        For Each name In {"Timer1", "Timer2"}
+            geraet.Timer.Add(New clsDALRETROTimer With {.Bezeichnung = name, .Parent = geraet.Timer})
+        Next
+        Dim ziele = CType(geraet.Timer(0), clsDALRETROTimer).Ziele
+        ziele.Add()
+        CType(CType(ziele(0), clsSteuerbefehl).Kommando, clsDALRETROSeitenwechsel).Zielseite = "Start"
+        GetType(clsDALRETROGeraet).GetField("myTerminalStrings", BF).SetValue(geraet, New clsTerminalElementList(eTerminalElementListType.Strings))
+        GetType(clsQUAREZO).GetField("myTerminalMakros", BF).SetValue(geraet, New clsTerminalElementList(eTerminalElementListType.MMACROS))
+        geraet.Timer.SaveTimersettings(geraet.Projektausgabepfad, geraet, eJaNein.Nein)
+        Dim strings = geraet.TerminalStrings.Cast(Of clsTerminalElement)
+        Assert.StartsWith(ChrW(1) & "zTimer1", strings.Single(Function(s) s.TerminalID = 1001).Text)
+        Assert.Equal("", strings.Single(Function(s) s.TerminalID = 1002).Text)
+    End Sub
+
+    ' Closed by its window's close box, the editor hands back the value it was given, as Abbrechen does.
+    <Fact>
+    Public Sub EditorClosedWithoutOkLeavesTheValueAsItWas()
+        TestData.AnswerDialog(Of clsfrmDALRETROTimerlistEditor)(
+            Sub(f)
+                Teil(Of Button)(f, "cmdAddTimer").PerformClick()
+                f.Close()
+            End Sub)
+        Bearbeiten(geraet, "Timer")
+        Speichern()
+        Assert.Empty(GeraetGelesen().Timer)
+    End Sub
+
+    ' Timers are found by name: a copy made after a removal gets a name that no other timer has.
+    <Fact>
+    Public Sub TimerCopiedAfterARemovalGetsANameOfItsOwn()
+        Info = New clsInfo
+        TestData.AnswerDialog(Of clsfrmDALRETROTimerlistEditor)(
+            Sub(f)
+                Teil(Of Button)(f, "cmdAddTimer").PerformClick()
+                Teil(Of Button)(f, "cmdadd").PerformClick()
+                Setzen(Teil(Of PropertyGrid)(f, "ctlKommando"), "Zielseite", "Start")
+                Teil(Of Button)(f, "cmdCopyTimer").PerformClick()
+                Alle(f).OfType(Of ctlStringselector).Single.SelectedIndex = 0
+                Ja()
+                Teil(Of Button)(f, "cmdRemoveTimer").PerformClick()
+                Teil(Of Button)(f, "cmdCopyTimer").PerformClick()
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        Bearbeiten(geraet, "Timer")
+        Speichern()
+        Assert.Equal({"Timer2", "Timer3"}, GeraetGelesen().Timer.Cast(Of clsDALRETROTimer).Select(Function(t) t.Bezeichnung))
     End Sub
 
     ' An object added to the start page, as the page designer adds one from a template (with a size).
@@ -315,6 +382,16 @@ Public Class EditorTests
         Dim geleseneLeiste = Gelesen(Of clsDALRETRONavigationsLeiste)()
         Assert.Equal({"Start"}, geleseneLeiste.Seitenliste.Cast(Of String))
         Assert.Equal("Zum Start", geleseneLeiste.Buttonliste.Cast(Of clsDALRETRONavigationsbutton).Single.Beschriftung)
+    End Sub
+
+    ' More pages than the display takes even at the smallest button width: the preview still ends.
+    <Fact>
+    Public Sub NavigationBarWithMorePagesThanTheDisplayTakesIsDrawn()
+        Dim leiste = Neu(New clsDALRETRONavigationsLeiste)
+        leiste.Seitenliste = New ArrayList(Enumerable.Range(1, 40).Select(Function(i) "Seite" & i).ToArray)
+        Dim vorschau = Threading.Tasks.Task.Run(Function() leiste.Preview(leiste.Begrenzung.Bounds.Size))
+        Assert.True(vorschau.Wait(TimeSpan.FromSeconds(30)), "the preview never ends")
+        Assert.Equal(80, vorschau.Result.Width)
     End Sub
 
     <Fact>
@@ -412,6 +489,43 @@ Public Class EditorTests
         Assert.Equal(WELRONEX.MetaDraw.ObjectTypes.Picture, zeichnung.ObjType)
     End Sub
 
+    ' In the Bereiche editor a divider dragged with the left button moves the bounds of the areas beside it;
+    ' a right click on another divider afterwards leaves every area as it is.
+    <Fact>
+    Public Sub RightClickOnAnAreaDividerLeavesTheAreasAsTheyAre()
+        geraet.Devices.Add(New clsDeviceLCNKonverter)
+        Dim anzeige = Neu(CType(LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "Buttons", "Statusanzeige.sta"), "TE_QUAREZO"), clsDALRETROStatusanzeige))
+        Bearbeiten(anzeige, "AnzeigeQuelle", Sub(c) CType(c, ListBox).SelectedItem = CType(c, ListBox).Items.OfType(Of clsQuelleLCN).Single)
+        Dim vorher, nachher As String()
+        Dim fehler As Exception = Nothing
+        TestData.AnswerDialog(Of clsfrmDALRETROStatusanzeigeEditor)(
+            Sub(f)
+                Dim edit = Teil(Of ctlStatusbereicheEdit)(f, "ctlStatusbereicheEdit")
+                Dim maus = Sub(knopf As MouseButtons, ereignis As String, teiler As Integer)
+                               Dim d = Teil(Of Panel)(f, "ctlBereichpanel").Controls.OfType(Of PictureBox).OrderBy(Function(p) p.Left).ElementAt(teiler)
+                               GetType(Control).GetMethod(ereignis, BF).Invoke(d, {New MouseEventArgs(knopf, 1, 2, 2, 0)})
+                           End Sub
+                Try
+                    Teil(Of Button)(f, "cmdAddBereich").PerformClick()
+                    Dim wert = Teil(Of TrackBar)(f, "ctlBeispielwert")
+                    wert.Value = wert.Maximum * 3 \ 4
+                    Teil(Of Button)(f, "cmdAddBereich").PerformClick()
+                    maus(MouseButtons.Left, "OnMouseDown", 0)
+                    maus(MouseButtons.Left, "OnMouseUp", 0)
+                    vorher = edit.Bereiche.Cast(Of Object).Select(Function(b) b.ToString).ToArray
+                    maus(MouseButtons.Right, "OnMouseUp", 1)
+                    nachher = edit.Bereiche.Cast(Of Object).Select(Function(b) b.ToString).ToArray
+                Catch ex As Exception
+                    fehler = ex
+                End Try
+                Teil(Of Button)(f, "cmdAbbruch").PerformClick()
+            End Sub)
+        Bearbeiten(anzeige, "Bereiche")
+        If fehler IsNot Nothing Then Throw fehler
+        Assert.Equal(3, vorher.Length)
+        Assert.Equal(vorher, nachher)
+    End Sub
+
     ' The page designer opens an object's own editor on a double click.
     <Fact>
     Public Sub ObjectIsEditedInItsEditorFromThePageDesigner()
@@ -476,6 +590,16 @@ Public Class EditorTests
                 Bearbeiten(Nothing, "SMSText", grid:=grid)
             End Sub)
         Assert.Equal("Alarm im Flur", sms.SMSText)
+    End Sub
+
+    ' An IR code holding "*", the first delimiter, is framed in the sequence the output sends by one it
+    ' does not hold.
+    <Fact>
+    Public Sub IrCodeIsFramedByADelimiterItDoesNotHold()
+        aktUserlevel = eUserLevel.advanced ' the IR code is shown from this level on
+        Peripheriebefehl(Of clsLCNInfrarotSenden)(New clsDeviceIRTrans, Sub(grid) Setzen(grid, "IRKommando.IRCode", "12*34"))
+        Dim befehl = Gelesen(Of clsDALRETROSteuerbutton)().BefehleKurz.Cast(Of clsSteuerbefehl).Single
+        Assert.Equal(ChrW(27) & "!EA12*34A", befehl.BefehlsSequenz)
     End Sub
 
     <Fact>

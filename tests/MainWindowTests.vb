@@ -47,6 +47,15 @@ Public Class MainWindowTests
         Assert.Equal(New Rectangle(40, 30, 700, 500), New clsKonfigLokal(Cfg).FensterPos)
     End Sub
 
+    ' The last project (as opening one of its devices sets it) keeps its umlaut at the next start.
+    <Fact>
+    Public Sub ExitSavesTheLastProjectWithItsUmlaut()
+        Hauptfenster()
+        KonfigLokal.lastProjekt = "Küche"
+        Menue("mnuFileEnd").PerformClick()
+        Assert.Equal("Küche", New clsKonfigLokal(Cfg).lastProjekt)
+    End Sub
+
     ' With a device open its pages and tool windows are docked: they are detached and the program ends.
     <Fact>
     Public Sub ExitWithAnOpenDeviceEnds()
@@ -246,6 +255,19 @@ Public Class MainWindowTests
             Assert.Contains("Seite fehlt", xml)
             Assert.True(File.Exists(Path.Combine(data.Folder, "Projekte", "P", "D", "LogStylesheet.xsl")))
             Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Single.Text)
+        Finally
+            Application.OpenForms.OfType(Of clsfrmLog).ToList.ForEach(Sub(f) f.Dispose())
+        End Try
+    End Sub
+
+    ' Once the log window has saved the device log as Log.xml, later entries still go to Log.txt.
+    <Fact>
+    Public Sub DeviceLogKeepsWritingItsTextLogAfterTheLogWindowSavedIt()
+        Dim log As New clsLog(data.Folder & "\Projekte\P\D\Log.txt", "D")
+        log.Show()
+        Try
+            log.log("Seite fehlt", clsLog.eLogEintragsTyp.Fehler, Nothing)
+            Assert.Contains("Seite fehlt", File.ReadAllText(Path.Combine(data.Folder, "Projekte", "P", "D", "Log.txt")))
         Finally
             Application.OpenForms.OfType(Of clsfrmLog).ToList.ForEach(Sub(f) f.Dispose())
         End Try
