@@ -125,12 +125,12 @@ Public Class clsDALRETROSteuerbefehlCollection
     Dim typ As Type
     Dim asb As Object
 
-    ' The limit is maxSteuerbefehlziele for normal users, double that for zugang2 and 99 for
+    ' The limit is maxSteuerbefehlziele for normal users, double that for advanced users and 99 for
     ' admin. With the default of 3 this gives 3, 6 or 99. Only this overload checks the limit.
     ' Add(value) always adds.
     MAXBefehlsziele = maxSteuerbefehlziele
     Select Case GlobalKonstsVars.aktUserlevel
-      Case GlobalKonstsVars.eUserLevel.admin
+      Case GlobalKonstsVars.eUserLevel.advanced
         MAXBefehlsziele *= 2
       Case GlobalKonstsVars.eUserLevel.admin
         MAXBefehlsziele = 99

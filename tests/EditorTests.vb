@@ -249,6 +249,21 @@ Public Class EditorTests
         Assert.Equal(New Byte() {0, 2, 107, 3, 233, 3}, File.ReadAllBytes(Path.Combine(gelesen.Projektausgabepfad, "Timer", "T001.tmr")))
     End Sub
 
+    ' A command list takes three targets from a user and twice that from an advanced user.
+    <Fact>
+    Public Sub CommandTargetsAreLimitedByTheUserLevel()
+        Info = New clsInfo With {.ShowInfoMessages = False}
+        geraet.Timer.Add(New clsDALRETROTimer With {.Bezeichnung = "Timer1", .Parent = geraet.Timer})
+        Dim ziele = CType(geraet.Timer(0), clsDALRETROTimer).Ziele
+        Dim Anzahl = Function(stufe As eUserLevel)
+                         aktUserlevel = stufe
+                         Do While ziele.Add() >= 0
+                         Loop
+                         Return ziele.Count
+                     End Function
+        Assert.Equal({3, 6}, {Anzahl(eUserLevel.user), Anzahl(eUserLevel.advanced)})
+    End Sub
+
     ' A timer that has no command yet is written without the commands of the timer before it.
     <Fact>
     Public Sub DeviceTimerWithoutCommandSendsNoneOfTheTimerBefore()
