@@ -115,15 +115,15 @@ Public Class clsDALRETROBaseNavigationsLeiste
     End Sub
 
     Public Overrides Sub UpdateLook()
-        Dim bounds As New Rectangle(0, 0, CType(Me.myBegrenzung.Breite, Integer), CType(Me.myBegrenzung.Hoehe, Integer))
+        Dim bounds As New Rectangle(0, 0, Me.myBegrenzung.Breite, Me.myBegrenzung.Hoehe)
         Dim hbmp As Bitmap = Nothing
 
         ' Drawing only happens when a MetaDraw control is attached.
-        If CBool(myMDraw Is Nothing) = False Then
+        If myMDraw IsNot Nothing Then
             With myMDraw
                 MyBase.UpdateLook()
                 hbmp = Me.Preview(bounds.Size)
-                .LoadPicture(CObj(hbmp), WELRONEX.MetaDraw.PictureSource.Picture)
+                .LoadPicture(hbmp, WELRONEX.MetaDraw.PictureSource.Picture)
                 .BackColor = Farbe_transparent
                 .BackStyle = WELRONEX.MetaDraw.BackStyle.Transparent
                 .ObjSetBounds(Me.myBegrenzung.Bounds)
@@ -251,12 +251,12 @@ Public Class clsDALRETROBaseNavigationsLeiste
         Get
             ' Without a parent there is no page source and Nothing is returned; a parent without
             ' pages gives an empty list.
-            If CBool(CBool(myParent Is Nothing) = False) Then
+            If myParent IsNot Nothing Then
                 Dim neusl As New ArrayList
-                If CBool(myParent.Seitenliste Is Nothing) = False Then
+                If myParent.Seitenliste IsNot Nothing Then
                     For Each c As clsTerminalElement In myParent.Seitenliste
                         ' Entries starting with "<" are submenu entries, not pages.
-                        If CBool(Left(c.Text, 1) <> "<") = True Then
+                        If Left(c.Text, 1) <> "<" Then
                             neusl.Add(c.Text)
                         End If
                     Next
@@ -306,11 +306,11 @@ Public Class clsDALRETROBaseNavigationsLeiste
                 Select Case myAusrichtung
                     Case eLageNavLeiste.horizontal
                         .Begrenzung.YPos = Me.myBegrenzung.YPos
-                        .Begrenzung.XPos = Me.myBegrenzung.XPos + CInt(i * (buttonBreite + myButtonAbstand))
+                        .Begrenzung.XPos = Me.myBegrenzung.XPos + i * (buttonBreite + myButtonAbstand)
                     Case eLageNavLeiste.vertikal
                         ' Vertical bars stack from the bottom up, e.g. YPos 0, height 100, button
                         ' 40, gap 20: button 0 at 60, button 1 at 0.
-                        .Begrenzung.YPos = CInt(Me.myBegrenzung.YPos + Me.myBegrenzung.Hoehe - buttonHoehe - i * (.Begrenzung.Hoehe + myButtonAbstand))
+                        .Begrenzung.YPos = Me.myBegrenzung.YPos + Me.myBegrenzung.Hoehe - buttonHoehe - i * (.Begrenzung.Hoehe + myButtonAbstand)
                         .Begrenzung.XPos = Me.myBegrenzung.XPos
                 End Select
             End With

@@ -346,14 +346,14 @@ Public Class clsDALRETROBaseStatusanzeige
 		validate = MyBase.validate(aktlog)
 		'Prüfen, ob das Device der Statusanzeige gefunden wird
 		If FindMyDevice() = False Then
-			aktlog.log(CType(myAnzeigeQuelle, Object).ToString, "M_1074", clsLog.eLogEintragsTyp.Warnung, Me)
-			validate = CType(validate Or GlobalKonstsVars.eValidateResult.Warnung, GlobalKonstsVars.eValidateResult)
+			aktlog.log(myAnzeigeQuelle.ToString, "M_1074", clsLog.eLogEintragsTyp.Warnung, Me)
+			validate = validate Or GlobalKonstsVars.eValidateResult.Warnung
 		End If
-		validate = CType(validate Or myAnzeigeQuelle.validate(aktlog), GlobalKonstsVars.eValidateResult)
+		validate = validate Or myAnzeigeQuelle.validate(aktlog)
 		For Each akt As clsLCNBaseStatusbereich In myBereiche
 			' Parent is set before each range validates, because the range works through it.
 			akt.Parent = Me
-			validate = CType(validate Or akt.validate(aktlog), GlobalKonstsVars.eValidateResult)
+			validate = validate Or akt.validate(aktlog)
 		Next
 		Return validate
 	End Function

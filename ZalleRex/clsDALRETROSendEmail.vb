@@ -34,7 +34,7 @@ Imports System.Drawing.Design
         Dim ret As String = "E:"
         Dim tmpauth As clsMailserver.eMailAuthentication
         If Not myParent Is Nothing Then
-            tmpMailserver = CType(CType(myParent, clsSteuerbefehl).Device, Object).mailserver
+            tmpMailserver = CType(myParent, clsSteuerbefehl).Device.mailserver
             ret &= "To:" & myTo & ControlChars.Lf
             ret &= "From:" & tmpMailserver.Mailadresse & ControlChars.Lf
             ret &= "Subject:" & mySubject & ControlChars.Lf

@@ -282,7 +282,7 @@ Public Class clsGrafikObjekt
         ' through File, which follows the backslash path on Mono too. MDraw must not be Nothing here.
         Dim newBitmap As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(KonfigLokal.Anwendungsverzeichnis & "notfound.bmp")))
         With Me.MDraw
-            .LoadPicture(CObj(newBitmap), Picture)
+            .LoadPicture(newBitmap, Picture)
             ' The ID now points at the placeholder picture just loaded.
             myMDrawID = .Current
         End With

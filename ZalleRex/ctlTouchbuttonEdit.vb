@@ -81,7 +81,7 @@ Public Class ctlTouchbuttonEdit
         Me.lblSize.Text = oPropColl("Begrenzung").DisplayName
 
         ' Size and position are shown only for user levels above 2.
-        If CInt(aktUserlevel) > eUserLevel.admin Then
+        If aktUserlevel > eUserLevel.admin Then
             lblSize.Visible = True
             ctlBegrenzung.Visible = True
         Else
