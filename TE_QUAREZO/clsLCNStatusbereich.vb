@@ -719,8 +719,8 @@ Public Class clsLCNStatusbereich
         ' The order check (Untergrenze above Obergrenze is reported) runs on Untergrenze after it has
         ' been limited and before Obergrenze is limited.
         res = res Or ZalleRex.Divers.CheckWert( _
-        CType(Me.myUntergrenze, Object), _
-        CType(Me.myObergrenze, Object), _
+        Me.myUntergrenze, _
+        Me.myObergrenze, _
         "Untergrenze", "Obergrenze", _
          ZalleRex.GlobalKonstsVars.eCheckwertVergleich.größer, _
          ZalleRex.GlobalKonstsVars.eValidateResult.Bearbeitet, aktlog, Me)
@@ -735,8 +735,8 @@ Public Class clsLCNStatusbereich
         myObergrenze = CType(aktVal, Single)
         ' Min above Max is reported before either is limited to the allowed range below.
         res = res Or ZalleRex.Divers.CheckWert( _
-        CType(Me.myMin, Object), _
-        CType(Me.myMax, Object), _
+        Me.myMin, _
+        Me.myMax, _
         "Min", "Max", _
          ZalleRex.GlobalKonstsVars.eCheckwertVergleich.größer, _
          ZalleRex.GlobalKonstsVars.eValidateResult.Bearbeitet, aktlog, Me)

@@ -109,7 +109,7 @@ Partial Public Class clsQUAREZO
                 Reloadnecessary = True
                 ID = 1101 ' Start-ID für normale Seiten
 
-                For Each L In CType(ItemList, ArrayList)
+                For Each L In ItemList
                     ctlL.Inc(L.bezeichnung)
                     L.TerminalID = ID
                     mySeitenliste.Item(L.Bezeichnung).TerminalID = ID
@@ -121,7 +121,7 @@ Partial Public Class clsQUAREZO
                 ' the first gets 1102.
                 ID = 1101 ' Start-ID für normale Seiten
                 ' Scan Liste, deviceIDs die größer sind
-                For Each L In CType(ItemList, ArrayList)
+                For Each L In ItemList
                     ' Copies the ID read from the page file into the list entry, so both hold the
                     ' same ID.
                     mySeitenliste.Item(L.Bezeichnung).TerminalID = L.TerminalID
@@ -136,7 +136,7 @@ Partial Public Class clsQUAREZO
                 ' Only pages without an ID (0 or less) are renumbered and saved back to their
                 ' files. Reloadnecessary then makes open page forms reload at the end, so they
                 ' show the new IDs.
-                For Each L In CType(ItemList, ArrayList)
+                For Each L In ItemList
                     If L.TerminalID <= 0 Then
                         ctlL.Inc(L.bezeichnung)
                         L.TerminalID = ID
@@ -155,7 +155,7 @@ Partial Public Class clsQUAREZO
             CreateUhrStellmakro()
             Geraeteflags = 0
             ctlI.Inc("Create Pages")
-            For Each L In CType(ItemList, ArrayList)
+            For Each L In ItemList
                 Application.DoEvents()
                 If Info.ProgressCanceled Then Exit For
                 ' The attribute state is reset for every page, so values set by the previous page

@@ -572,14 +572,14 @@ Partial Public Class clsQUAREZO
                     Case clsSerialCom.eComResult.OK
                         myBlockOK = True
                     Case clsSerialCom.eComResult.NACK
-                        If CInt(aktUserlevel) > eUserLevel.admin Then
+                        If aktUserlevel > eUserLevel.admin Then
                             myLog.log("NACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                         End If
                         Wiederholung += 1
                         myBlockOK = False
 
                     Case Else
-                        If CInt(aktUserlevel) > eUserLevel.admin Then
+                        If aktUserlevel > eUserLevel.admin Then
                             myLog.log("missing SYN for " & IO.Path.GetFileName(Src) & " / " & myComResult.ToString, clsLog.eLogEintragsTyp.Info, Me)
                         End If
                 End Select
@@ -593,13 +593,13 @@ Partial Public Class clsQUAREZO
                 Case clsSerialCom.eComResult.OK
                     myBlockOK = True
                 Case clsSerialCom.eComResult.NACK
-                    If CInt(aktUserlevel) > eUserLevel.admin Then
+                    If aktUserlevel > eUserLevel.admin Then
                         myLog.log("NACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                     End If
                     Wiederholung += 1
                     myBlockOK = False
                 Case Else
-                    If CInt(aktUserlevel) > eUserLevel.admin Then
+                    If aktUserlevel > eUserLevel.admin Then
                         myLog.log("missing ACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                     End If
                     ' A missing ACK is answered with "0;" so the terminal leaves its receive state
@@ -736,7 +736,7 @@ Partial Public Class clsQUAREZO
         ' The terminal status line is padded to 30 characters so that a shorter name fully
         ' overwrites the previous text.
         SerialCom.Sendtext(ESC & "GP5,110;" & ESC & "GT" & ("Directory : " & Sourcedir.Name).PadRight(TIMEOUTTIMEREINSTELLUNG), "", 500)
-        If CInt(aktUserlevel) > eUserLevel.admin Then
+        If aktUserlevel > eUserLevel.admin Then
             myLog.log("transmit directory : " & Sourcedir.Name & ";" & Sourcedir.GetFiles.Length.ToString & " files", clsLog.eLogEintragsTyp.Info, Me)
         End If
         For Each fl As IO.FileInfo In (Sourcedir.GetFiles)

@@ -229,7 +229,7 @@ Partial Public Class clsQUAREZO
         ShowStatusinfo(1, "Seitenliste veröffentlichen.....")
 
         If Not frmSeiten Is Nothing Then
-            frmSeiten.FillSeitenListe(CType(Me, clsGeraet))
+            frmSeiten.FillSeitenListe(Me)
         End If
 
         ShowStatusinfo(1, "Startseite laden.....")
