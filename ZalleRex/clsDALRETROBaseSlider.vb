@@ -73,9 +73,7 @@ Public Class clsDALRETROBaseSlider
     End Function
 
     Public Overrides Function validate(ByRef aktlog As clsLog) As GlobalKonstsVars.eValidateResult
-        Dim retval As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.ok
-        retval = MyBase.validate(aktlog)
-        Return retval
+        Return MyBase.validate(aktlog)
     End Function
 
     Public Overrides Sub FillVisiblePropsListe()

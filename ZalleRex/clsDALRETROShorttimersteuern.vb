@@ -111,10 +111,8 @@ Public Class clsDALRETROShorttimersteuern
     End Function
 
     Public Overrides Function validate(ByRef aktlog As clsLog) As GlobalKonstsVars.eValidateResult
-        Dim ValidRes As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.ok
         ' No checks of its own beyond those of the base class.
-        ValidRes = MyBase.validate(aktlog)
-        Return ValidRes
+        Return MyBase.validate(aktlog)
     End Function
 
 #End Region

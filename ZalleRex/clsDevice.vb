@@ -113,9 +113,7 @@ Public Class clsDevice
     ''' original, so list changes show in both.
     ''' </summary>
     Overridable Function Clone() As Object Implements System.ICloneable.Clone
-        Dim Zielobjekt As Object = Nothing
-        Zielobjekt = MemberwiseClone()
-        Return Zielobjekt
+        Return MemberwiseClone()
     End Function
 
     Overridable Sub AfterDeserialize() Implements Interfaces.IBEhierarchical.AfterDeserialize

@@ -44,9 +44,7 @@ Public Class clsStringSelector
         edsvc.DropDownControl(ctlSSelector)
 
         ' The result is read only after DropDownControl has returned.
-        value = ctlSSelector.Editvalue
-
-        Return value
+        Return ctlSSelector.Editvalue
     End Function
 
     Private Sub handleSelection()

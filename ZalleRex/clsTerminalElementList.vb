@@ -353,11 +353,9 @@ Public Class clsTerminalElementList : Inherits ArrayList : Implements Interfaces
     End Function
 
     Public Function CreateRCMetaPointer(ByRef StartAdresse As Long) As String
-        Dim tabelle As String = ""
         ' A single entry holding the element count at StartAdresse. StartAdresse is not
         ' advanced.
-        tabelle &= Divers.CreateRCTabelleneintrag(StartAdresse, Count)
-        Return tabelle
+        Return Divers.CreateRCTabelleneintrag(StartAdresse, Count)
     End Function
 
     ''' <summary>
