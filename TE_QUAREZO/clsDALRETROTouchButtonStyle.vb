@@ -198,18 +198,18 @@ Public Class clsDALRETROTouchButtonStyle
     End Function
 
     Public Overrides Function clone() As Object
-        Dim me2 As New clsDALRETROTouchButtonStyle
+        Dim Kopie As clsDALRETROTouchButtonStyle
         ' MemberwiseClone copies references only. The format objects are cloned afterwards so the
         ' copy does not share colour and text formats with the original.
-        me2 = MemberwiseClone()
-        With me2
+        Kopie = MemberwiseClone()
+        With Kopie
             .ButtonFarbe = CType(CType(myFarbe, clsFormatFarbe).Clone(), clsFormatFarbeText)
             .ButtonFarbePressed = CType(CType(myFarbePressed, clsFormatFarbe).Clone(), clsFormatFarbeText)
             .ButtonFarbeSimple = CType(CType(myFarbeSimpleButton, clsFormatFarbe).Clone(), clsFormatFarbeSimpleButton)
             .TextFormat = CType(myFormatText.Clone(), clsFormatText)
             .TextFormatRaster = CType(myFormatRasterText.Clone(), clsFormatRasterText)
         End With
-        Return me2
+        Return Kopie
     End Function
 
 

@@ -720,7 +720,6 @@ Partial Public Class clsQUAREZO
 
     Private Function SaveDir2CF(ByVal srcdir As String, ByVal destdir As String, ByVal Exclude As ArrayList, ByVal recursive As Boolean, ByVal copyEmptyfiles As Boolean, ByVal ctlFortschritt As ctlProgressinfo) As Boolean
         Dim Result As Boolean = True
-        Dim dateiOK As Boolean
         Dim copyfile As Boolean
         If Exclude Is Nothing Then
             Exclude = New ArrayList
@@ -764,9 +763,8 @@ Partial Public Class clsQUAREZO
                     If aktUserlevel = eUserLevel.admin Then
                         Info.ShowFehler(ex)
                     End If
-                    dateiOK = False
                     ' An exception ends the whole folder upload with False at once.
-                    Return dateiOK
+                    Return False
                 End Try
             End If
         Next
