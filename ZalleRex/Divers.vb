@@ -971,8 +971,8 @@ Public Module Divers
 
         'S/Z Controlcodes ersetzen
         Befehl = Replace(Befehl, "<ESC>", vbEsc)
-        Befehl = Replace(Befehl, "<CR>", Chr(13))
-        Befehl = Replace(Befehl, "<LF>", Chr(10))
+        Befehl = Replace(Befehl, "<CR>", vbCr)
+        Befehl = Replace(Befehl, "<LF>", vbLf)
 
         ' The named codes were replaced before this scan, so <ESC>, <CR> and <LF> typed as plain
         ' text also become control characters.
