@@ -25,25 +25,25 @@ Public Class clsDeviceSMSMC35
 	Public Overrides Function CreateProjectStartSequence(ByRef Parameter As Object) As Object
     Dim SMS_Init As String = ""
     Dim SMS_MakroStart As String = ""
-    SMS_Init = "at" & Chr(13) & "p5" & Chr(13) & "at+cfun=1,1" & Chr(13) & "p5" & Chr(13) & "P5" & Chr(13)
+    SMS_Init = "at" & vbCr & "p5" & vbCr & "at+cfun=1,1" & vbCr & "p5" & vbCr & "P5" & vbCr
     SMS_MakroStart &= ESC & "GP0,230;" & ESC & "GTReset SMS-Modul" & Chr(4)
     SMS_MakroStart &= ESC & "GP160,230;" & ESC & "VM0,,,,10,,,,*" & SMS_Init & "*"
 
-    SMS_Init = "at" & Chr(13) & "p5" & Chr(13) & "atE0" & Chr(13) & "p5" & Chr(13)
+    SMS_Init = "at" & vbCr & "p5" & vbCr & "atE0" & vbCr & "p5" & vbCr
     SMS_MakroStart &= ESC & "GP0,220;" & ESC & "GTStart SMS-Init" & Chr(4)
     SMS_MakroStart &= ESC & "GP160,220;" & ESC & "VM0,,,,10,,,,*" & SMS_Init & "*"
 
     ' The PIN is inserted as stored, without any check.
-    SMS_Init = "at+cpin=" & mySMSPIN & Chr(13)
-    SMS_Init &= "p15" & Chr(13)
+    SMS_Init = "at+cpin=" & mySMSPIN & vbCr
+    SMS_Init &= "p15" & vbCr
     SMS_MakroStart &= ESC & "GP0,210;" & ESC & "GTEinloggen...." & Chr(4)
     SMS_MakroStart &= ESC & "GP160,210;" & ESC & "VM0,,,,10,,,,*" & SMS_Init & "*"
 
-    SMS_Init = "at+" & "cmgf=1" & Chr(13) & "p5" & Chr(13)
+    SMS_Init = "at+" & "cmgf=1" & vbCr & "p5" & vbCr
     SMS_MakroStart &= ESC & "GP0,200;" & ESC & "GTKonfiguration" & Chr(4)
     SMS_MakroStart &= ESC & "GP160,200;" & ESC & "VM0,,,,10,,,,*" & SMS_Init & "*"
 
-    SMS_Init = "at" & Chr(13) & "p5" & Chr(13) & "P5" & Chr(13)
+    SMS_Init = "at" & vbCr & "p5" & vbCr & "P5" & vbCr
     SMS_MakroStart &= ESC & "GP0,190;" & ESC & "GTMoment bitte ..." & Chr(4)
     SMS_MakroStart &= ESC & "GP160,190;" & ESC & "VM0,,,,10,,,,*" & SMS_Init & "*"
 

@@ -58,14 +58,14 @@ Partial Public Class clsQUAREZO
             myLog.log("TE Version : " & Application.ProductVersion & " / " & Lizenz.UserName, Nothing)
 
             myTerminalStrings = New clsTerminalElementList(eTerminalElementListType.Strings)
-            myTerminalStrings.nextTerminalID = 1100 ' IDs ab 1100
+            myTerminalStrings.nextTerminalID = STARTSEITENSTRINGS ' IDs ab 1100
             myUsedTerminalRasterFonts = New clsTerminalElementList(eTerminalElementListType.FONTS)
             myUsedTerminalRasterFonts.nextTerminalID = 10 ' IDs für UserRasterfonts ab 10, 0,4,9 sind fix
             myTerminalBitmaps = New clsTerminalElementList(eTerminalElementListType.BITMAPS)
             myTerminalMedia = New clsTerminalElementList(eTerminalElementListType.cTerminalMedia)
             myTerminalSounds = New clsTerminalElementList(eTerminalElementListType.cTerminalSounds)
             myTerminalMakros = New clsTerminalElementList(eTerminalElementListType.MMACROS)
-            myTerminalMakros.nextTerminalID = 2000 ' Ids für Mainscreens ab 2000
+            myTerminalMakros.nextTerminalID = STARTCONTROLMAKROS ' Ids für Mainscreens ab 2000
             Navigationsziele = New clsTerminalElementList((eTerminalElementListType.Strings))
 
             ' In mode all, every user macro is marked as used. In mode usedOnly the counters are

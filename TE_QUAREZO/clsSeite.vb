@@ -386,7 +386,7 @@ Public Class clsSeite
         For Each aktObj As clsTEObjekt In myTEObjekte
             ' Display objects with a TerminalID below 2000 are reset to -1 on every generation;
             ' only IDs of 2000 and above are kept.
-            If aktObj.TerminalID < 2000 Then aktObj.TerminalID = -1
+            If aktObj.TerminalID < clsQUAREZO.STARTCONTROLMAKROS Then aktObj.TerminalID = -1
         Next
         ' Reads the field, not the property, whose getter always returns False.
         If myBuslastoptimieren Then Statusanfragenbereinigen(myLog)
