@@ -344,7 +344,7 @@ Imports BE_Attribute
         End If
         Try
             System.IO.Directory.CreateDirectory(Transmitpfad)
-            Kopierliste = New ArrayList             '#2 - an .tmr-files gehen  -> keine tmr's senden
+            Kopierliste = New ArrayList
             ' Files with the .tmr extension are kept out of the copy when user settings must
             ' survive on the target.
             If Me.myTransmitOptions.KeepUsersettings Then Kopierliste.Add(".tmr")    'Usersettings dürfen nicht überschrieben werden

@@ -85,7 +85,7 @@ Public Class ctlBefehlslistenEditor
     Private Sub ShowZielProperties()
 
         If Editvalue.Count > 0 Then
-            If ctlStBZiele.SelectedIndex >= 0 Then 'Bugfix Oktober 2005
+            If ctlStBZiele.SelectedIndex >= 0 Then
 
                 ' The tab index is used as the list position. This holds because the tabs are
                 ' built in list order, one per entry.
