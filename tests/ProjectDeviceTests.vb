@@ -15,7 +15,7 @@ Public Class ProjectDeviceTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        ' Disposed without closing: Closing detaches the windows (RemoveDockForms), which is not these jobs.
+        ' Disposed without closing: Closing detaches the windows (RemoveDockForms), which these tests do not cover.
         If frmMain IsNot Nothing Then frmMain.Dispose()
         frmMain = Nothing
         frmAllgemein = Nothing
