@@ -272,7 +272,7 @@ Public Class clsDALRETROBaseNavigationsLeiste
 #Region "Aktionen"
 
     Public Sub SetButtonpositionen()
-        Dim wert As clsDALRETROBaseTouchbutton = New clsDALRETROBaseTouchbutton
+        Dim aktButton As clsDALRETROBaseTouchbutton = New clsDALRETROBaseTouchbutton
         Dim buttonHoehe As Integer = 0
         Dim buttonBreite As Integer = 0
         If mySeitenliste.Count > 0 Then
@@ -298,8 +298,8 @@ Public Class clsDALRETROBaseNavigationsLeiste
         ' With an empty page list the sizes stay 0, and any buttons still in the list are set to
         ' zero size.
         For i As Integer = 0 To myButtonliste.Count - 1
-            wert = CType(myButtonliste(i), clsDALRETROBaseTouchbutton)
-            With wert
+            aktButton = CType(myButtonliste(i), clsDALRETROBaseTouchbutton)
+            With aktButton
                 .Begrenzung.Breite = buttonBreite
                 .Begrenzung.Hoehe = buttonHoehe
 
@@ -346,7 +346,7 @@ Public Class clsDALRETROBaseNavigationsLeiste
 #Region "Transport"
     Public Overrides Function toXMLDoc(ByRef XMLDoc As Xml.XmlDocument, ByRef Knoten As Xml.XmlNode) As Xml.XmlNode
         Dim classname As String = Me.GetType().Name
-        Dim wert As Interfaces.iBENavigationsbutton
+        Dim aktButton As Interfaces.iBENavigationsbutton
 
         ' Knoten is ByRef, so a node created here is also handed back to the caller.
         If Knoten Is Nothing Then Knoten = XMLDoc.CreateElement("Nav")
@@ -371,9 +371,9 @@ Public Class clsDALRETROBaseNavigationsLeiste
         ChildNode = XMLDoc.CreateElement("Zielseite")
         AddAttribute2XMLNode(ChildNode, "local", myLocalizer.localize(classname & ".Zielseite", ""))
         ' Target pages are written in button order as one comma-separated list, e.g. "Start,Menu".
-        For Each wert In myButtonliste
+        For Each aktButton In myButtonliste
             If ChildNode.InnerText.Length > 0 Then ChildNode.InnerText = ChildNode.InnerText & ","
-            ChildNode.InnerText = ChildNode.InnerText & wert.Zielseite
+            ChildNode.InnerText = ChildNode.InnerText & aktButton.Zielseite
         Next
         Knoten.AppendChild(ChildNode)
 

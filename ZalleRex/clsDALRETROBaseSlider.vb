@@ -38,26 +38,26 @@ Public Class clsDALRETROBaseSlider
 
     Public Overrides Sub UpdateLook()
         Dim myBoundsreal As Rectangle
-        Dim graphicsObj As System.Drawing.Bitmap = Nothing
+        Dim Vorschau As System.Drawing.Bitmap = Nothing
         ' The size is captured before MyBase.UpdateLook and written back after it, so the base
         ' call cannot change the slider's width and height.
         myBoundsreal = New Rectangle(0, 0, myBegrenzung.Breite, myBegrenzung.Hoehe)
         If Not myMDraw Is Nothing Then
             With myMDraw
                 MyBase.UpdateLook()
-                graphicsObj = Me.Preview
+                Vorschau = Me.Preview
                 myBegrenzung.Hoehe = myBoundsreal.Height
                 myBegrenzung.Breite = myBoundsreal.Width
                 ' The preview bitmap is loaded from memory and disposed at the end of this method.
                 ' Bounds use its size, placed at the current left and top in device pixels.
-                .LoadPicture(graphicsObj, WELRONEX.MetaDraw.PictureSource.Picture)
-                .ObjSetBounds(New Rectangle(myBegrenzung.Bounds.Left, myBegrenzung.Bounds.Top, graphicsObj.Width, graphicsObj.Height), WELRONEX.MetaDraw.CoordType.Pixels)
+                .LoadPicture(Vorschau, WELRONEX.MetaDraw.PictureSource.Picture)
+                .ObjSetBounds(New Rectangle(myBegrenzung.Bounds.Left, myBegrenzung.Bounds.Top, Vorschau.Width, Vorschau.Height), WELRONEX.MetaDraw.CoordType.Pixels)
                 Me.MDrawID = .Current
             End With
         End If
-        ' With no MetaDraw attached, nothing is drawn and graphicsObj stays Nothing.
-        If graphicsObj IsNot Nothing Then
-            graphicsObj.Dispose()
+        ' With no MetaDraw attached, nothing is drawn and Vorschau stays Nothing.
+        If Vorschau IsNot Nothing Then
+            Vorschau.Dispose()
         End If
     End Sub
 

@@ -121,7 +121,7 @@ Public Class clsDALRETROSteuerbefehlCollection
     '****************************************************************************************
     Dim MAXBefehlsziele As Integer
 
-    Dim ausloeser As clsGeraet
+    Dim Geraet As clsGeraet
     Dim typ As Type
     Dim asb As Object
 
@@ -142,9 +142,9 @@ Public Class clsDALRETROSteuerbefehlCollection
       ' The status is set to changed before the device lookup, so it stays changed even when no
       ' device is found and -1 is returned.
       Me.Status = GlobalKonstsVars.eStatus.ischanged
-      ausloeser = TryCast(Me.GetToplevelParent(), clsGeraet)
-      If Not ausloeser Is Nothing Then
-        typ = ausloeser.GetType
+      Geraet = TryCast(Me.GetToplevelParent(), clsGeraet)
+      If Not Geraet Is Nothing Then
+        typ = Geraet.GetType
         ' The command type is created by name in the device's own assembly and namespace. That
         ' namespace must therefore contain clsSteuerbefehlDALRETRO.
         asb = typ.Assembly.CreateInstance(typ.Namespace & ".clsSteuerbefehlDALRETRO")

@@ -159,13 +159,13 @@ Public Class clsLCNRelais
 
     Public Overrides Function Clone() As Object
         Dim objClone As New clsLCNRelais
-        Dim objHelp As clsLCNRelais.eLCNRelaisMode
+        Dim Relaismodus As clsLCNRelais.eLCNRelaisMode
         objClone = CType(MyBase.Clone, clsLCNRelais)
         ' The clone gets its own list, so changing its relays leaves this instance unchanged; all
         ' nine slots are copied so indexes still line up.
         objClone.myRelais = New System.Collections.ArrayList
-        For Each objHelp In myRelais
-            objClone.Relais.Add(objHelp)
+        For Each Relaismodus In myRelais
+            objClone.Relais.Add(Relaismodus)
         Next
         Return objClone
     End Function

@@ -171,7 +171,7 @@ Public Class clsfrmSerKommando
         Dim strText As String = ""
         Dim Prüfsumme As Integer
         Dim strLen As Integer
-        Dim x2 As Integer
+        Dim i As Integer
         Dim ex As IO.IOException
 
         ' Only IOExceptions are caught here.
@@ -227,8 +227,8 @@ Public Class clsfrmSerKommando
                 ' = 516, which is 4 after mod 256.
                 strText = Chr(&H6) & Chr(&H0) & Chr(&HFF) & Chr(&HFF) & Mid(strIR, 7)
                 Prüfsumme = 0
-                For x2 = 0 To strText.Length - 1
-                    Prüfsumme += Asc(strText.Substring(x2, 1)) '= Ascii von "Text"...
+                For i = 0 To strText.Length - 1
+                    Prüfsumme += Asc(strText.Substring(i, 1)) '= Ascii von "Text"...
                 Next
 
                 Prüfsumme = Prüfsumme Mod 256
