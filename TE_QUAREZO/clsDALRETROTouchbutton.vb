@@ -102,9 +102,9 @@ Public Class clsDALRETROTouchbutton
     Private Function DesignerButtontoGALDEVIKMakro(ByRef ObjektID As Integer, ByRef Geraet As Object) As String
 
 
-        Dim myZList As clsTerminalElement
+        Dim Terminalmakro As clsTerminalElement
         Dim Bildmakro As String
-        Dim pressedz As Integer
+        Dim MakroID As Integer
         Dim BildmakroGedrueckt, tmpMakro As String
         Dim tmpNamebutton As String
 
@@ -114,7 +114,7 @@ Public Class clsDALRETROTouchbutton
         End If
 
         tmpMakro = ""
-        pressedz = 0
+        MakroID = 0
 
         '
         ' Makro erstellen für Grafik nach Pressed bzw Active
@@ -144,11 +144,11 @@ Public Class clsDALRETROTouchbutton
         ' 1. Klick Makro aufbewahren für spätere Verwendung
         tmpNamebutton = myParent.bezeichnung & "_" & myBezeichnung
 
-        myZList = New clsTerminalElement(tmpNamebutton & "_Kurz", Bildmakro)
+        Terminalmakro = New clsTerminalElement(tmpNamebutton & "_Kurz", Bildmakro)
         ' das Makro in der Geräteliste der Makros verewigen
-        pressedz = Geraet.Terminalmakros.add(myZList)
+        MakroID = Geraet.Terminalmakros.add(Terminalmakro)
 
-        tmpMakro &= pressedz
+        tmpMakro &= MakroID
         ' 3. unPressed Makro (Datenfeld lang)
         Select Case Me.GetType.Name
 
@@ -161,9 +161,9 @@ Public Class clsDALRETROTouchbutton
 
             Case Else
 
-                myZList = New clsTerminalElement(tmpNamebutton & "_lang", "")
+                Terminalmakro = New clsTerminalElement(tmpNamebutton & "_lang", "")
                 ' das Makro in der Geräteliste der Makros verewigen
-                pressedz = Geraet.Terminalmakros.add(myZList)
+                MakroID = Geraet.Terminalmakros.add(Terminalmakro)
 
                 tmpMakro &= ",<MakroID_lang>"
 
@@ -171,21 +171,21 @@ Public Class clsDALRETROTouchbutton
 
 
         ' 2. los Makro aufbewahren für spätere Verwendung
-        myZList = New clsTerminalElement(tmpNamebutton & "_los", Bildmakro)
+        Terminalmakro = New clsTerminalElement(tmpNamebutton & "_los", Bildmakro)
         ' das Makro in der Geräteliste der Makros verewigen
-        pressedz = Geraet.Terminalmakros.add(myZList)
+        MakroID = Geraet.Terminalmakros.add(Terminalmakro)
 
-        tmpMakro = tmpMakro & "," & pressedz
+        tmpMakro = tmpMakro & "," & MakroID
 
         '
         ' 4. auf DOWN Makro (Datenfeld tief)
         '
-        myZList = New clsTerminalElement(tmpNamebutton & "_down", BildmakroGedrueckt)
+        Terminalmakro = New clsTerminalElement(tmpNamebutton & "_down", BildmakroGedrueckt)
         ' das Makro in der Geräteliste der Makros verewigen
-        pressedz = Geraet.Terminalmakros.add(myZList)
+        MakroID = Geraet.Terminalmakros.add(Terminalmakro)
 
         ' The field order after the mode is short press, long press, release, down.
-        DesignerButtontoGALDEVIKMakro = tmpMakro & "," & pressedz & ";"
+        DesignerButtontoGALDEVIKMakro = tmpMakro & "," & MakroID & ";"
 
     End Function
 
@@ -193,8 +193,8 @@ Public Class clsDALRETROTouchbutton
 
         Dim isWhite As Boolean = False
 
-        Dim myZList As clsTerminalElement
-        Dim pressedz As Integer
+        Dim Terminalmakro As clsTerminalElement
+        Dim MakroID As Integer
         Dim tmpMakro As String = ""
         Dim tmpNamebutton As String
 
@@ -209,7 +209,7 @@ Public Class clsDALRETROTouchbutton
                 Rahmenindex = myParent.Palette.Paletteindex(CType(Buttondarstellung.ButtonFarbeSimple, clsFormatFarbeSimpleButton).Rahmen)
                 Vordergrundindex = myParent.Palette.Paletteindex(CType(Buttondarstellung.ButtonFarbeSimple, clsFormatFarbeSimpleButton).Vordergrund)
                 Invertierungsindex = myParent.Palette.Paletteindex(CType(Buttondarstellung.ButtonFarbeSimple, clsFormatFarbeSimpleButton).Invertierung)
-                pressedz = 0
+                MakroID = 0
                 ' When all three palette indices are 255, mode 3 is used instead of 4.
                 If Rahmenindex = 255 And Vordergrundindex = 255 And Invertierungsindex = 255 Then isWhite = True
 
@@ -240,11 +240,11 @@ Public Class clsDALRETROTouchbutton
 
         tmpNamebutton = myParent.bezeichnung & "_" & myBezeichnung
 
-        myZList = New clsTerminalElement(tmpNamebutton & "_Kurz", "")
+        Terminalmakro = New clsTerminalElement(tmpNamebutton & "_Kurz", "")
         ' das Makro in der Geräteliste der Makros verewigen
-        pressedz = Geraet.Terminalmakros.add(myZList)
+        MakroID = Geraet.Terminalmakros.add(Terminalmakro)
 
-        tmpMakro &= pressedz
+        tmpMakro &= MakroID
 
         Select Case Me.GetType.Name
 
@@ -256,16 +256,16 @@ Public Class clsDALRETROTouchbutton
             Case Else
 
                 ' wird für unPressed verwendet (& lang)
-                myZList = New clsTerminalElement(tmpNamebutton & "_lang", "")
+                Terminalmakro = New clsTerminalElement(tmpNamebutton & "_lang", "")
                 ' das Makro in der Geräteliste der Makros verewigen
-                pressedz = Geraet.Terminalmakros.add(myZList)
+                MakroID = Geraet.Terminalmakros.add(Terminalmakro)
 
                 tmpMakro &= ",<MakroID_lang>"
 
                 ' wird für Pressed verwendet (& los)
-                myZList = New clsTerminalElement(tmpNamebutton & "_los", "")
+                Terminalmakro = New clsTerminalElement(tmpNamebutton & "_los", "")
                 ' das Makro in der Geräteliste der Makros verewigen
-                pressedz = Geraet.Terminalmakros.add(myZList)
+                MakroID = Geraet.Terminalmakros.add(Terminalmakro)
 
                 ' The release field also holds a literal placeholder.
                 tmpMakro &= ",<MakroID_los>,;"

@@ -202,19 +202,19 @@ Partial Public Class clsQUAREZO
         Dim retcmd As clsSteuerbefehlDALRETRO = Nothing
         Dim kmd As clsKommando
         Dim tstr As String = ""
-        Dim ts As Long = -1
+        Dim Makronummer As Long = -1
 
         ' Each key event reads its own pair of columns: a free-text command and a macro number.
         Select Case Tastenevent
             Case eTE2Tastenevent.kurz
                 tstr = r("Befehl_press")
-                ts = r("Makro_press")
+                Makronummer = r("Makro_press")
             Case eTE2Tastenevent.lang
                 tstr = r("Befehl_hold")
-                ts = r("Makro_hold")
+                Makronummer = r("Makro_hold")
             Case eTE2Tastenevent.los
                 tstr = r("Befehl_release")
-                ts = r("Makro_release")
+                Makronummer = r("Makro_release")
         End Select
 
         If tstr <> "" Then
@@ -227,9 +227,9 @@ Partial Public Class clsQUAREZO
 
         ' A macro number above 0 replaces any command built from the text. Nothing is returned
         ' when the text is empty and the number is not above 0.
-        If ts > 0 Then
+        If Makronummer > 0 Then
             kmd = New clsGALDEVIKMakro
-            CType(kmd, clsGALDEVIKMakro).Makronummer = ts
+            CType(kmd, clsGALDEVIKMakro).Makronummer = Makronummer
             retcmd = New clsSteuerbefehlDALRETRO
             retcmd.Kommando = kmd
         End If

@@ -525,10 +525,10 @@ Partial Public Class clsQUAREZO
     End Function
 
     Public Overrides Function Transmit(ByRef Ziel As Object) As Boolean
-        Dim tOptions As clsTransmitOptions.eTransmitMethode = CType(myTransmitOptions, clsTransmitOptions).Methode
+        Dim Methode As clsTransmitOptions.eTransmitMethode = CType(myTransmitOptions, clsTransmitOptions).Methode
         ' A memory card is handled by the base class; every other method goes over the serial
         ' link.
-        Select Case tOptions
+        Select Case Methode
             Case clsTransmitOptions.eTransmitMethode.Speicherkarte
                 Return MyBase.Transmit(Ziel)
             Case Else ' alles andere geht ab hier über die serielle Schnittstelle

@@ -684,7 +684,7 @@ Partial Public Class clsQUAREZO
     End Function
 
     Public Function SaveBlock2CF(ByVal Block As Byte(), ByVal Anzahl As Integer) As Boolean
-        Dim lng As Long = 65535
+        Dim Pruefsumme As Long = 65535
         Dim Offset As Integer
         Dim FileOk As Boolean = True
         Dim BlockArray As Byte()
@@ -695,7 +695,7 @@ Partial Public Class clsQUAREZO
         ReDim BlockArray(Anzahl - 1)
 
         For Offset = 0 To Anzahl - 1
-            lng += CLng(Block(Offset))
+            Pruefsumme += CLng(Block(Offset))
             BlockArray(Offset) = Block(Offset)
         Next
         ' Frame order: the byte count and a comma, then the raw bytes, then the checksum. Only the
@@ -706,7 +706,7 @@ Partial Public Class clsQUAREZO
         ' The checksum starts at 65535 and adds every byte; only the low 16 bits are sent, as 4
         ' hex digits. Example: bytes 1 and 2 give 65538 = &H10002, which is sent as ",0002,". The
         ' start value keeps the sum at 4 or more hex digits, so the padding never takes effect.
-        Mytext = "," & Right("0000" & Hex(lng), 4) & ","
+        Mytext = "," & Right("0000" & Hex(Pruefsumme), 4) & ","
 
         If SerialCom.Sendtext(Mytext, Chr(6), 3000) <> clsSerialCom.eComResult.OK Then
             FileOk = False
