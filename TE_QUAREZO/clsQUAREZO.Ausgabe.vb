@@ -58,14 +58,14 @@ Partial Public Class clsQUAREZO
             myLog.log("TE Version : " & Application.ProductVersion & " / " & Lizenz.UserName, Nothing)
 
             myTerminalStrings = New clsTerminalElementList(eTerminalElementListType.Strings)
-            myTerminalStrings.nextTerminalID = 1100 ' IDs ab 1100
+            myTerminalStrings.nextTerminalID = STARTSEITENSTRINGS ' IDs ab 1100
             myUsedTerminalRasterFonts = New clsTerminalElementList(eTerminalElementListType.FONTS)
             myUsedTerminalRasterFonts.nextTerminalID = 10 ' IDs für UserRasterfonts ab 10, 0,4,9 sind fix
             myTerminalBitmaps = New clsTerminalElementList(eTerminalElementListType.BITMAPS)
             myTerminalMedia = New clsTerminalElementList(eTerminalElementListType.cTerminalMedia)
             myTerminalSounds = New clsTerminalElementList(eTerminalElementListType.cTerminalSounds)
             myTerminalMakros = New clsTerminalElementList(eTerminalElementListType.MMACROS)
-            myTerminalMakros.nextTerminalID = 2000 ' Ids für Mainscreens ab 2000
+            myTerminalMakros.nextTerminalID = STARTCONTROLMAKROS ' Ids für Mainscreens ab 2000
             Navigationsziele = New clsTerminalElementList((eTerminalElementListType.Strings))
 
             ' In mode all, every user macro is marked as used. In mode usedOnly the counters are
@@ -109,7 +109,7 @@ Partial Public Class clsQUAREZO
                 Reloadnecessary = True
                 ID = 1101 ' Start-ID für normale Seiten
 
-                For Each L In CType(ItemList, ArrayList)
+                For Each L In ItemList
                     ctlL.Inc(L.bezeichnung)
                     L.TerminalID = ID
                     mySeitenliste.Item(L.Bezeichnung).TerminalID = ID
@@ -121,7 +121,7 @@ Partial Public Class clsQUAREZO
                 ' the first gets 1102.
                 ID = 1101 ' Start-ID für normale Seiten
                 ' Scan Liste, deviceIDs die größer sind
-                For Each L In CType(ItemList, ArrayList)
+                For Each L In ItemList
                     ' Copies the ID read from the page file into the list entry, so both hold the
                     ' same ID.
                     mySeitenliste.Item(L.Bezeichnung).TerminalID = L.TerminalID
@@ -136,7 +136,7 @@ Partial Public Class clsQUAREZO
                 ' Only pages without an ID (0 or less) are renumbered and saved back to their
                 ' files. Reloadnecessary then makes open page forms reload at the end, so they
                 ' show the new IDs.
-                For Each L In CType(ItemList, ArrayList)
+                For Each L In ItemList
                     If L.TerminalID <= 0 Then
                         ctlL.Inc(L.bezeichnung)
                         L.TerminalID = ID
@@ -155,7 +155,7 @@ Partial Public Class clsQUAREZO
             CreateUhrStellmakro()
             Geraeteflags = 0
             ctlI.Inc("Create Pages")
-            For Each L In CType(ItemList, ArrayList)
+            For Each L In ItemList
                 Application.DoEvents()
                 If Info.ProgressCanceled Then Exit For
                 ' The attribute state is reset for every page, so values set by the previous page
@@ -525,10 +525,10 @@ Partial Public Class clsQUAREZO
     End Function
 
     Public Overrides Function Transmit(ByRef Ziel As Object) As Boolean
-        Dim tOptions As clsTransmitOptions.eTransmitMethode = CType(myTransmitOptions, clsTransmitOptions).Methode
+        Dim Methode As clsTransmitOptions.eTransmitMethode = CType(myTransmitOptions, clsTransmitOptions).Methode
         ' A memory card is handled by the base class; every other method goes over the serial
         ' link.
-        Select Case tOptions
+        Select Case Methode
             Case clsTransmitOptions.eTransmitMethode.Speicherkarte
                 Return MyBase.Transmit(Ziel)
             Case Else ' alles andere geht ab hier über die serielle Schnittstelle

@@ -572,14 +572,14 @@ Partial Public Class clsQUAREZO
                     Case clsSerialCom.eComResult.OK
                         myBlockOK = True
                     Case clsSerialCom.eComResult.NACK
-                        If CInt(aktUserlevel) > eUserLevel.admin Then
+                        If aktUserlevel > eUserLevel.admin Then
                             myLog.log("NACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                         End If
                         Wiederholung += 1
                         myBlockOK = False
 
                     Case Else
-                        If CInt(aktUserlevel) > eUserLevel.admin Then
+                        If aktUserlevel > eUserLevel.admin Then
                             myLog.log("missing SYN for " & IO.Path.GetFileName(Src) & " / " & myComResult.ToString, clsLog.eLogEintragsTyp.Info, Me)
                         End If
                 End Select
@@ -593,13 +593,13 @@ Partial Public Class clsQUAREZO
                 Case clsSerialCom.eComResult.OK
                     myBlockOK = True
                 Case clsSerialCom.eComResult.NACK
-                    If CInt(aktUserlevel) > eUserLevel.admin Then
+                    If aktUserlevel > eUserLevel.admin Then
                         myLog.log("NACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                     End If
                     Wiederholung += 1
                     myBlockOK = False
                 Case Else
-                    If CInt(aktUserlevel) > eUserLevel.admin Then
+                    If aktUserlevel > eUserLevel.admin Then
                         myLog.log("missing ACK for " & IO.Path.GetFileName(Src), clsLog.eLogEintragsTyp.Info, Me)
                     End If
                     ' A missing ACK is answered with "0;" so the terminal leaves its receive state
@@ -684,7 +684,7 @@ Partial Public Class clsQUAREZO
     End Function
 
     Public Function SaveBlock2CF(ByVal Block As Byte(), ByVal Anzahl As Integer) As Boolean
-        Dim lng As Long = 65535
+        Dim Pruefsumme As Long = 65535
         Dim Offset As Integer
         Dim FileOk As Boolean = True
         Dim BlockArray As Byte()
@@ -695,7 +695,7 @@ Partial Public Class clsQUAREZO
         ReDim BlockArray(Anzahl - 1)
 
         For Offset = 0 To Anzahl - 1
-            lng += CLng(Block(Offset))
+            Pruefsumme += CLng(Block(Offset))
             BlockArray(Offset) = Block(Offset)
         Next
         ' Frame order: the byte count and a comma, then the raw bytes, then the checksum. Only the
@@ -706,7 +706,7 @@ Partial Public Class clsQUAREZO
         ' The checksum starts at 65535 and adds every byte; only the low 16 bits are sent, as 4
         ' hex digits. Example: bytes 1 and 2 give 65538 = &H10002, which is sent as ",0002,". The
         ' start value keeps the sum at 4 or more hex digits, so the padding never takes effect.
-        Mytext = "," & Right("0000" & Hex(lng), 4) & ","
+        Mytext = "," & Right("0000" & Hex(Pruefsumme), 4) & ","
 
         If SerialCom.Sendtext(Mytext, Chr(6), 3000) <> clsSerialCom.eComResult.OK Then
             FileOk = False
@@ -720,7 +720,6 @@ Partial Public Class clsQUAREZO
 
     Private Function SaveDir2CF(ByVal srcdir As String, ByVal destdir As String, ByVal Exclude As ArrayList, ByVal recursive As Boolean, ByVal copyEmptyfiles As Boolean, ByVal ctlFortschritt As ctlProgressinfo) As Boolean
         Dim Result As Boolean = True
-        Dim dateiOK As Boolean
         Dim copyfile As Boolean
         If Exclude Is Nothing Then
             Exclude = New ArrayList
@@ -736,7 +735,7 @@ Partial Public Class clsQUAREZO
         ' The terminal status line is padded to 30 characters so that a shorter name fully
         ' overwrites the previous text.
         SerialCom.Sendtext(ESC & "GP5,110;" & ESC & "GT" & ("Directory : " & Sourcedir.Name).PadRight(TIMEOUTTIMEREINSTELLUNG), "", 500)
-        If CInt(aktUserlevel) > eUserLevel.admin Then
+        If aktUserlevel > eUserLevel.admin Then
             myLog.log("transmit directory : " & Sourcedir.Name & ";" & Sourcedir.GetFiles.Length.ToString & " files", clsLog.eLogEintragsTyp.Info, Me)
         End If
         For Each fl As IO.FileInfo In (Sourcedir.GetFiles)
@@ -764,9 +763,8 @@ Partial Public Class clsQUAREZO
                     If aktUserlevel = eUserLevel.admin Then
                         Info.ShowFehler(ex)
                     End If
-                    dateiOK = False
                     ' An exception ends the whole folder upload with False at once.
-                    Return dateiOK
+                    Return False
                 End Try
             End If
         Next

@@ -115,15 +115,15 @@ Public Class clsDALRETROBaseNavigationsLeiste
     End Sub
 
     Public Overrides Sub UpdateLook()
-        Dim bounds As New Rectangle(0, 0, CType(Me.myBegrenzung.Breite, Integer), CType(Me.myBegrenzung.Hoehe, Integer))
+        Dim bounds As New Rectangle(0, 0, Me.myBegrenzung.Breite, Me.myBegrenzung.Hoehe)
         Dim hbmp As Bitmap = Nothing
 
         ' Drawing only happens when a MetaDraw control is attached.
-        If CBool(myMDraw Is Nothing) = False Then
+        If myMDraw IsNot Nothing Then
             With myMDraw
                 MyBase.UpdateLook()
                 hbmp = Me.Preview(bounds.Size)
-                .LoadPicture(CObj(hbmp), WELRONEX.MetaDraw.PictureSource.Picture)
+                .LoadPicture(hbmp, WELRONEX.MetaDraw.PictureSource.Picture)
                 .BackColor = Farbe_transparent
                 .BackStyle = WELRONEX.MetaDraw.BackStyle.Transparent
                 .ObjSetBounds(Me.myBegrenzung.Bounds)
@@ -251,12 +251,12 @@ Public Class clsDALRETROBaseNavigationsLeiste
         Get
             ' Without a parent there is no page source and Nothing is returned; a parent without
             ' pages gives an empty list.
-            If CBool(CBool(myParent Is Nothing) = False) Then
+            If myParent IsNot Nothing Then
                 Dim neusl As New ArrayList
-                If CBool(myParent.Seitenliste Is Nothing) = False Then
+                If myParent.Seitenliste IsNot Nothing Then
                     For Each c As clsTerminalElement In myParent.Seitenliste
                         ' Entries starting with "<" are submenu entries, not pages.
-                        If CBool(Left(c.Text, 1) <> "<") = True Then
+                        If Left(c.Text, 1) <> "<" Then
                             neusl.Add(c.Text)
                         End If
                     Next
@@ -272,7 +272,7 @@ Public Class clsDALRETROBaseNavigationsLeiste
 #Region "Aktionen"
 
     Public Sub SetButtonpositionen()
-        Dim wert As clsDALRETROBaseTouchbutton = New clsDALRETROBaseTouchbutton
+        Dim aktButton As clsDALRETROBaseTouchbutton = New clsDALRETROBaseTouchbutton
         Dim buttonHoehe As Integer = 0
         Dim buttonBreite As Integer = 0
         If mySeitenliste.Count > 0 Then
@@ -298,19 +298,19 @@ Public Class clsDALRETROBaseNavigationsLeiste
         ' With an empty page list the sizes stay 0, and any buttons still in the list are set to
         ' zero size.
         For i As Integer = 0 To myButtonliste.Count - 1
-            wert = CType(myButtonliste(i), clsDALRETROBaseTouchbutton)
-            With wert
+            aktButton = CType(myButtonliste(i), clsDALRETROBaseTouchbutton)
+            With aktButton
                 .Begrenzung.Breite = buttonBreite
                 .Begrenzung.Hoehe = buttonHoehe
 
                 Select Case myAusrichtung
                     Case eLageNavLeiste.horizontal
                         .Begrenzung.YPos = Me.myBegrenzung.YPos
-                        .Begrenzung.XPos = Me.myBegrenzung.XPos + CInt(i * (buttonBreite + myButtonAbstand))
+                        .Begrenzung.XPos = Me.myBegrenzung.XPos + i * (buttonBreite + myButtonAbstand)
                     Case eLageNavLeiste.vertikal
                         ' Vertical bars stack from the bottom up, e.g. YPos 0, height 100, button
                         ' 40, gap 20: button 0 at 60, button 1 at 0.
-                        .Begrenzung.YPos = CInt(Me.myBegrenzung.YPos + Me.myBegrenzung.Hoehe - buttonHoehe - i * (.Begrenzung.Hoehe + myButtonAbstand))
+                        .Begrenzung.YPos = Me.myBegrenzung.YPos + Me.myBegrenzung.Hoehe - buttonHoehe - i * (.Begrenzung.Hoehe + myButtonAbstand)
                         .Begrenzung.XPos = Me.myBegrenzung.XPos
                 End Select
             End With
@@ -346,7 +346,7 @@ Public Class clsDALRETROBaseNavigationsLeiste
 #Region "Transport"
     Public Overrides Function toXMLDoc(ByRef XMLDoc As Xml.XmlDocument, ByRef Knoten As Xml.XmlNode) As Xml.XmlNode
         Dim classname As String = Me.GetType().Name
-        Dim wert As Interfaces.iBENavigationsbutton
+        Dim aktButton As Interfaces.iBENavigationsbutton
 
         ' Knoten is ByRef, so a node created here is also handed back to the caller.
         If Knoten Is Nothing Then Knoten = XMLDoc.CreateElement("Nav")
@@ -371,9 +371,9 @@ Public Class clsDALRETROBaseNavigationsLeiste
         ChildNode = XMLDoc.CreateElement("Zielseite")
         AddAttribute2XMLNode(ChildNode, "local", myLocalizer.localize(classname & ".Zielseite", ""))
         ' Target pages are written in button order as one comma-separated list, e.g. "Start,Menu".
-        For Each wert In myButtonliste
+        For Each aktButton In myButtonliste
             If ChildNode.InnerText.Length > 0 Then ChildNode.InnerText = ChildNode.InnerText & ","
-            ChildNode.InnerText = ChildNode.InnerText & wert.Zielseite
+            ChildNode.InnerText = ChildNode.InnerText & aktButton.Zielseite
         Next
         Knoten.AppendChild(ChildNode)
 
