@@ -485,7 +485,7 @@ Public Class ctlStatusbereicheEdit
                         End If
                     End If
                     tmpcurBereich.Visible = True
-                    Me.ctlPreview.Image = Me.myaktBereich.Preview(New System.Drawing.Size(ctlPreview.Width, ctlPreview.Height))
+                    Me.VorschauZeigen()
 
                     tmpcurBereich = Nothing
                     RaiseEvent aktBereichChanged(Me.myaktBereich)
@@ -535,6 +535,15 @@ Public Class ctlStatusbereicheEdit
         'Die Berechnungen werden beim change Event gemacht
     End Sub
 
+    ''' <summary>
+    ''' Shows the current range's preview and disposes the one it replaces.
+    ''' </summary>
+    Private Sub VorschauZeigen()
+        Dim oldPreview As System.Drawing.Image = Me.ctlPreview.Image
+        Me.ctlPreview.Image = Me.myaktBereich.Preview(New System.Drawing.Size(ctlPreview.Width, ctlPreview.Height))
+        If Not oldPreview Is Nothing AndAlso Not oldPreview Is Me.ctlPreview.Image Then oldPreview.Dispose()
+    End Sub
+
     Private Sub ctlBeispielwert_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ctlBeispielwert.ValueChanged
         ' The sample is stored before matching because SetAktBereich matches against the source's
         ' sample.
@@ -544,9 +553,7 @@ Public Class ctlStatusbereicheEdit
         ' changes.
         If Not myaktBereich Is Nothing Then
             'Vorschau aktualisieren
-            Dim oldPreview As System.Drawing.Image = Me.ctlPreview.Image
-            Me.ctlPreview.Image = Me.myaktBereich.Preview(New System.Drawing.Size(ctlPreview.Width, ctlPreview.Height))
-            If Not oldPreview Is Nothing AndAlso Not oldPreview Is Me.ctlPreview.Image Then oldPreview.Dispose()
+            Me.VorschauZeigen()
         End If
 
         Me.ctlTooltip.SetToolTip(Me.ctlBeispielwert, "roh: " & ctlBeispielwert.Value.ToString & ",skaliert: " & Me.myAnzeigequelle.BeispielwertSkaliert(Nothing).ToString)
