@@ -301,10 +301,10 @@ Public Class clsInfo
                 End If
 
             End With
-            frm.Dispose()
             myFont.Dispose()
 
         End If
+        frm.Dispose()
 
         ' Logging runs whatever the show mode is, so messages hidden by dontshow are still written
         ' to the log.
