@@ -259,9 +259,9 @@ Public Class clsfrmAllgemein
     ''' </summary>
     Private Sub cmdCreaetGeraetAusgabe_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCreaetGeraetAusgabe.Click
         EnableGeraeteControls(False)
+        Dim savedGeraet As clsGeraet = Nothing
         Try
             If ctlGeraeteListe.SelectedItems.Count > 0 Then
-                Dim savedGeraet As clsGeraet = Nothing
                 ' The open device and its user form are saved, and its backups are suspended while
                 ' output is created.
                 If Not aktGeraet Is Nothing Then
@@ -306,6 +306,9 @@ Public Class clsfrmAllgemein
         Catch ex As Exception
             Info.ProgressEnd("")
             Info.ShowFehler(ex)
+            bFillFlag = False
+            aktGeraet = savedGeraet
+            If Not savedGeraet Is Nothing Then savedGeraet.allowBackup = True
         End Try
         EnableGeraeteControls(True)
     End Sub
@@ -601,6 +604,8 @@ Public Class clsfrmAllgemein
         Catch ex As Exception
             Info.ShowFehler(ex)
             Info.ProgressEnd("")
+            bFillFlag = False
+            If Not aktGeraet Is Nothing Then aktGeraet.allowBackup = True
         End Try
         EnableGeraeteControls(True)
     End Sub

@@ -154,6 +154,29 @@ Public Class OutputTests
         Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Single.Text)
     End Sub
 
+    ' Gerät erstellen and Gerät übertragen on a device whose folder was removed outside the program show the
+    ' error and leave the open device as it was, with its backups on, and the device list answering.
+    <Fact>
+    Public Sub FailedOutputLeavesTheOpenDeviceAndTheListAsBefore()
+        Dim offen = NeuesGeraet("Bad")
+        aktGeraet = offen
+        Dim geraet = NeuesGeraet("Flur")
+        Dim uebersicht = Me.Uebersicht(geraet)
+        Directory.Delete(geraet.Basispfad.Replace("\", "/"), True)
+        For Each knopf In {uebersicht.cmdCreaetGeraetAusgabe, uebersicht.cmdTransmitGeraet}
+            Dim fehler = False
+            TestData.AnswerDialog(Of ExceptionHandling.frmExceptionInfo)(Sub(f)
+                                                                             fehler = True
+                                                                             f.Close()
+                                                                         End Sub)
+            knopf.PerformClick()
+            Assert.True(fehler)
+            Assert.Same(offen, aktGeraet)
+            Assert.True(offen.allowBackup)
+            Assert.False(uebersicht.bFillFlag)
+        Next
+    End Sub
+
     ' Support-E-Mail: a backup of the device, its file on the clipboard to attach to the mail (no mail
     ' program starts here: Mono finds none for mailto:, and the message saying so is not shown).
     <Fact>
