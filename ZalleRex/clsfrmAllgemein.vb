@@ -284,9 +284,10 @@ Public Class clsfrmAllgemein
                     ' Shortens the log title to the tail of Basispfad. InStrRev searches backwards
                     ' from 30 characters before the end, so Kuerzen is the last backslash at or
                     ' before that point, and Right keeps everything after it. For a 70-character
-                    ' path with that backslash at 35, 35 characters remain. If no backslash is
-                    ' found, Kuerzen is 0 and the whole path is kept.
-                    Dim Kuerzen As Integer = InStrRev(.Basispfad, "\", Len(.Basispfad) - 30)
+                    ' path with that backslash at 35, 35 characters remain. If the path has 30
+                    ' characters or fewer, or no backslash is found, Kuerzen is 0 and the whole
+                    ' path is kept.
+                    Dim Kuerzen As Integer = If(Len(.Basispfad) > 30, InStrRev(.Basispfad, "\", Len(.Basispfad) - 30), 0)
                     .myLog.log(Strings.Right(.Basispfad, Len(.Basispfad) - Kuerzen) & "\Log.xml", "M_1103", clsLog.eLogEintragsTyp.Info, Me)
                     .myLog.Show()
                 End With
@@ -581,7 +582,7 @@ Public Class clsfrmAllgemein
                             ' Same shortening as in cmdCreaetGeraetAusgabe_Click. Since the
                             ' backslash lies at least 30 characters before the end, the title
                             ' always keeps at least the last 30 characters.
-                            Kuerzen = InStrRev(.Basispfad, "\", Len(.Basispfad) - 30)
+                            Kuerzen = If(Len(.Basispfad) > 30, InStrRev(.Basispfad, "\", Len(.Basispfad) - 30), 0)
                             .myLog.log(Strings.Right(.Basispfad, Len(.Basispfad) - Kuerzen) & "\Log.xml", "M_1103", clsLog.eLogEintragsTyp.Info, Me)
                             .myLog.Show()
                         End With

@@ -154,6 +154,31 @@ Public Class OutputTests
         Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Single.Text)
     End Sub
 
+    ' Gerät erstellen and Gerät übertragen show the device's log also when its folder's path is short (under 30
+    ' characters, as D:\M\Haus\Flur).
+    <Fact>
+    Public Sub OutputShowsTheLogOfADeviceInAShortFolder()
+        Dim geraet = NeuesGeraet("Flur")
+        Assert.InRange(geraet.Basispfad.Length, 1, 29)
+        Dim uebersicht = Me.Uebersicht(geraet)
+        Dim fehler As String = Nothing
+        ' an error box would be closed from this timer's ticks (it stops with the test)
+        Using antwort As New Timer With {.Interval = 100}
+            AddHandler antwort.Tick, Sub()
+                                         For Each f In Application.OpenForms.OfType(Of ExceptionHandling.frmExceptionInfo).ToList
+                                             fehler = String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text))
+                                             f.Close()
+                                         Next
+                                     End Sub
+            antwort.Start()
+            For Each knopf In {uebersicht.cmdCreaetGeraetAusgabe, uebersicht.cmdTransmitGeraet}
+                knopf.PerformClick()
+                Assert.Null(fehler)
+                Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Last.Text)
+            Next
+        End Using
+    End Sub
+
     ' Gerät erstellen and Gerät übertragen on a device whose folder was removed outside the program show the
     ' error and leave the open device as it was, with its backups on, and the device list answering.
     <Fact>
