@@ -112,10 +112,13 @@ Public Class clsfrmDetailinfo
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        ' The button is disabled first so a second click cannot raise Canceled twice.
+        ' The button is disabled first so a second click cannot raise Canceled twice. Answered
+        ' No, the run goes on and the button is enabled again.
         cmdCancel.Enabled = False
         If GlobalKonstsVars.Info.ask("", "M_1080", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             RaiseEvent Canceled()
+        Else
+            cmdCancel.Enabled = True
         End If
     End Sub
 

@@ -154,6 +154,29 @@ Public Class OutputTests
         Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Single.Text)
     End Sub
 
+    ' In the progress window of Gerät erstellen, "abbrechen" answered with No goes on, and the button can
+    ' be pressed again.
+    <Fact>
+    Public Sub ProgressCancelAnsweredNoCanBePressedAgain()
+        Info.ProgressInit("M_1036", True)
+        Dim abbrechen = Application.OpenForms.OfType(Of clsfrmDetailinfo).Single.cmdCancel
+        Dim antwort As New Timer With {.Interval = 50}
+        AddHandler antwort.Tick, Sub()
+                                     For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
+                                         antwort.Dispose()
+                                         f.Controls.OfType(Of Button).Single(Function(k) k.Text = "No").PerformClick()
+                                     Next
+                                 End Sub
+        antwort.Start()
+        Try
+            abbrechen.PerformClick()
+            Assert.False(Info.ProgressCanceled)
+            Assert.True(abbrechen.Enabled)
+        Finally
+            Info.ProgressEnd("")
+        End Try
+    End Sub
+
     ' Gerät erstellen and Gerät übertragen show the device's log also when its folder's path is short (under 30
     ' characters, as D:\M\Haus\Flur).
     <Fact>
