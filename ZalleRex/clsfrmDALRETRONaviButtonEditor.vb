@@ -77,6 +77,9 @@ Public Class clsfrmDALRETRONaviButtonEditor
     End Sub
 
     Private Sub cboSeitenziel_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboSeitenziel.SelectedIndexChanged
+        ' While the editor fills its controls (bFillFlag), a change of selection writes nothing, so
+        ' the stored target is not overwritten before it is read.
+        If bFillFlag Then Exit Sub
         ' The target is written at once, and the labels and PIN row are rebuilt for it.
         Editvalue.Zielseite = Me.cboSeitenziel.Text
         Me.SetPropertiesbeschriftung()
