@@ -64,6 +64,8 @@ Public Class clsfrmDALRETRONaviButtonEditor
 
     Friend Overrides Sub ClearPropertiesDetail()
         Me.cboSeitenziel.DataSource = Nothing
+        ' ShowPropertiesDetail adds the pages one by one, so they are removed here.
+        Me.cboSeitenziel.Items.Clear()
     End Sub
 
     Friend Overrides Sub ReadPropertiesDetail()
