@@ -154,6 +154,77 @@ Public Class OutputTests
         Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Single.Text)
     End Sub
 
+    ' In the progress window of Gerät erstellen, "abbrechen" answered with No goes on, and the button can
+    ' be pressed again.
+    <Fact>
+    Public Sub ProgressCancelAnsweredNoCanBePressedAgain()
+        Info.ProgressInit("M_1036", True)
+        Dim abbrechen = Application.OpenForms.OfType(Of clsfrmDetailinfo).Single.cmdCancel
+        Dim antwort As New Timer With {.Interval = 50}
+        AddHandler antwort.Tick, Sub()
+                                     For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
+                                         antwort.Dispose()
+                                         f.Controls.OfType(Of Button).Single(Function(k) k.Text = "No").PerformClick()
+                                     Next
+                                 End Sub
+        antwort.Start()
+        Try
+            abbrechen.PerformClick()
+            Assert.False(Info.ProgressCanceled)
+            Assert.True(abbrechen.Enabled)
+        Finally
+            Info.ProgressEnd("")
+        End Try
+    End Sub
+
+    ' Gerät erstellen and Gerät übertragen show the device's log also when its folder's path is short (under 30
+    ' characters, as D:\M\Haus\Flur).
+    <Fact>
+    Public Sub OutputShowsTheLogOfADeviceInAShortFolder()
+        Dim geraet = NeuesGeraet("Flur")
+        Assert.InRange(geraet.Basispfad.Length, 1, 29)
+        Dim uebersicht = Me.Uebersicht(geraet)
+        Dim fehler As String = Nothing
+        ' an error box would be closed from this timer's ticks (it stops with the test)
+        Using antwort As New Timer With {.Interval = 100}
+            AddHandler antwort.Tick, Sub()
+                                         For Each f In Application.OpenForms.OfType(Of ExceptionHandling.frmExceptionInfo).ToList
+                                             fehler = String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text))
+                                             f.Close()
+                                         Next
+                                     End Sub
+            antwort.Start()
+            For Each knopf In {uebersicht.cmdCreaetGeraetAusgabe, uebersicht.cmdTransmitGeraet}
+                knopf.PerformClick()
+                Assert.Null(fehler)
+                Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Last.Text)
+            Next
+        End Using
+    End Sub
+
+    ' Gerät erstellen and Gerät übertragen on a device whose folder was removed outside the program show the
+    ' error and leave the open device as it was, with its backups on, and the device list answering.
+    <Fact>
+    Public Sub FailedOutputLeavesTheOpenDeviceAndTheListAsBefore()
+        Dim offen = NeuesGeraet("Bad")
+        aktGeraet = offen
+        Dim geraet = NeuesGeraet("Flur")
+        Dim uebersicht = Me.Uebersicht(geraet)
+        Directory.Delete(geraet.Basispfad.Replace("\", "/"), True)
+        For Each knopf In {uebersicht.cmdCreaetGeraetAusgabe, uebersicht.cmdTransmitGeraet}
+            Dim fehler = False
+            TestData.AnswerDialog(Of ExceptionHandling.frmExceptionInfo)(Sub(f)
+                                                                             fehler = True
+                                                                             f.Close()
+                                                                         End Sub)
+            knopf.PerformClick()
+            Assert.True(fehler)
+            Assert.Same(offen, aktGeraet)
+            Assert.True(offen.allowBackup)
+            Assert.False(uebersicht.bFillFlag)
+        Next
+    End Sub
+
     ' Support-E-Mail: a backup of the device, its file on the clipboard to attach to the mail (no mail
     ' program starts here: Mono finds none for mailto:, and the message saying so is not shown).
     <Fact>
