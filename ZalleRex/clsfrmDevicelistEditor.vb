@@ -153,7 +153,8 @@ Public Class clsfrmDevicelistEditor
         CType(Editvalue, clsDevicelist).Filter = clsDevicelist.eDevicetype.Serialdevice
 
         Dim show As Boolean = True
-        For Each dev As clsDeviceSerial In CType(Editvalue, clsDevicelist)
+        ' The loop walks a copy, so dropping a device below does not skip the one after it.
+        For Each dev As clsDeviceSerial In CType(Editvalue, clsDevicelist).Cast(Of clsDeviceSerial).ToArray
             imagefile = Application.StartupPath & "\device_" & dev.Devicetyp.ToString & ".ico"
             If File.Exists(imagefile) Then
                 ' A device whose port has no slot is reported and dropped from the list.

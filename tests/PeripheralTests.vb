@@ -59,6 +59,28 @@ Public Class PeripheralTests
         Assert.Equal({True, True, False}, belegt)
     End Sub
 
+    ' A peripheral on a port the device lacks (Com4 of three) is dropped from the list; the one after it
+    ' still shows on its slot.
+    <Fact>
+    Public Sub PeripheralOnAPortTheDeviceLacksIsDroppedAndTheNextStillShown()
+        Info = New clsInfo With {.ShowInfoMessages = False}
+        Dim geraet = CType(LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
+        For Each port In {4, 1}
+            Dim peripherie As New clsDeviceSerial
+            peripherie.ComSettings.Port = port
+            geraet.Devices.Add(peripherie)
+        Next
+        Dim belegt = False
+        TestData.AnswerDialog(Of clsfrmDevicelistEditor)(
+            Sub(frm)
+                belegt = TestData.AlleControls(frm).OfType(Of PictureBox).Single(Function(p) p.Name = "Dest1").Image IsNot Nothing
+                frm.cmdOK.PerformClick()
+            End Sub)
+        Dim liste = CType(New clsfrmDevicelistEditor().Edit(geraet.Devices), clsDevicelist)
+        Assert.True(belegt)
+        Assert.Equal({1}, liste.Cast(Of Object).OfType(Of clsDeviceSerial).Select(Function(d) d.ComSettings.Port))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Info = Nothing
         data.Dispose()
