@@ -190,7 +190,7 @@ Public Class clsfrmSerKommando
             Else
 
                 ' The bar counts down from 2*myMin = 10, one step per 500 ms tick, so it empties
-                ' after 5 seconds.
+                ' after 5 seconds, which ends the wait.
                 myMin = 5
                 With ctlFortschritt
                     .Maximum = 2 * myMin
@@ -205,9 +205,9 @@ Public Class clsfrmSerKommando
 
 
                 gotData = False
-                ' Only mySerial_DataReceived ends this loop. DoEvents keeps ctlTimer ticking and
-                ' the form painting while it waits.
-                While Not gotData
+                ' mySerial_DataReceived or the emptied bar ends this loop. DoEvents keeps ctlTimer
+                ' ticking and the form painting while it waits.
+                While Not gotData AndAlso ctlFortschritt.Value > 0
                     Application.DoEvents()
                 End While
 
@@ -236,7 +236,9 @@ Public Class clsfrmSerKommando
 
                 ' The length goes into a single leading character, so anything over 255 characters
                 ' is rejected.
-                If strLen > &HFF Then
+                If strLen = 0 Then
+                    Info.ShowInfo("M_1114")
+                ElseIf strLen > &HFF Then
                     txtBefehlscode.Text = "Error:IR-string too long"
                 Else
                     ' Stored layout: length of the raw reply, then the checksum, then the header

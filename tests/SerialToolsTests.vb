@@ -133,6 +133,23 @@ Public Class SerialToolsTests
         Assert.True(StandInSah("sent 0ea40600ffff1a2b3c4d5e6f7a8b"))
     End Sub
 
+    ' A learn the box answers with no code (no remote button pressed) ends once the bar has emptied,
+    ' with nothing learned, and the dialog can be closed.
+    <Fact>
+    Public Sub IRLearnWithoutAButtonPressedEndsWithNothingLearned()
+        StartStandIn("irtrans", "Com1", "--delay", "60")
+        Dim gelernt = "?"
+        TestData.AnswerDialog(Of clsfrmSerKommando)(
+            Sub(dlg)
+                Anlegen(dlg, "Sony", "TV", "Ein")
+                dlg.cmdIREinlesen.PerformClick()
+                gelernt = dlg.txtBefehlscode.Text
+                dlg.cmdCancel.PerformClick()
+            End Sub)
+        Verb(New clsDeviceIRTrans, "IR einlernen")
+        Assert.Equal("", gelernt)
+    End Sub
+
     ' "Kommandos" on a serial device; a command written in the decimal view is saved to the
     ' serial library and test-sent, and reaches the terminal as the command it stands for.
     <Fact>
