@@ -234,7 +234,7 @@ Public Class clsDALRETROBaseMediacontrol
                 MDrawID = CInt(.Current)
             End With
         End If
-        pic.Dispose()
+        If pic IsNot Nothing Then pic.Dispose()
 
     End Sub
     ''' <summary>

@@ -651,6 +651,13 @@ Public Class EditorTests
         Assert.True(File.Exists(Path.Combine(geraet.Basispfad, "Dateien", "Gong.wav")))
     End Sub
 
+    ' A media field that no page draws (no MetaDraw attached) saves, refreshing its look, without error.
+    <Fact>
+    Public Sub MediaFieldNotDrawnOnAPageSaves()
+        Dim feld As New clsDALRETROBaseMediacontrol With {.Medientyp = clsDALRETROBaseMediacontrol.eMediacontroltyp.Audio}
+        Assert.True(feld.Save())
+    End Sub
+
     ' A text property with the grid's own list (its converter's standard values), dropped down for
     ' the selected entry: the page's backlight target, from the targets the page offers.
     <Fact>
