@@ -262,13 +262,13 @@ Imports BE_Attribute
     End Property
     <ContextdependingAttribute(), BE_Attribute.UserLevelAttribute(BE_Attribute.UserLevelAttribute.eUserLevel.advanced), RefreshProperties(RefreshProperties.All), Editor(GetType(clsDropDownEditor), GetType(System.Drawing.Design.UITypeEditor)), DropDownSourceCollectionAttribute("BefehlsartList"), TypeConverter(GetType(clsTC_Custom))> Overridable Property Befehlsart() As clsBefehlsart
         Get
-            ' On first access the first entry of the device's command list is cloned. This
-            ' requires that list to be available and non-empty.
-            If myBefehlsart Is Nothing Then myBefehlsart = BefehlsartList.Item(0).clone
+            ' On first access the first entry of the device's command list is cloned; that list
+            ' must not be empty. Without a list (no device above) myBefehlsart stays Nothing.
+            If myBefehlsart Is Nothing AndAlso BefehlsartList IsNot Nothing Then myBefehlsart = BefehlsartList.Item(0).clone
 
             Select Case myQuelleDevice
                 Case 1 'eQuelleDevice.Parent
-                    myBefehlsart.Parent = Me
+                    If myBefehlsart IsNot Nothing Then myBefehlsart.Parent = Me
                     Return myBefehlsart
                 Case 0 'eQuelleDevice.individuell
                     If Not myParent Is Nothing Then

@@ -658,6 +658,13 @@ Public Class EditorTests
         Assert.True(feld.Save())
     End Sub
 
+    ' A graphics container with no device above it has no command kind to start from: it reads
+    ' Befehlsart as Nothing.
+    <Fact>
+    Public Sub ContainerWithoutDeviceReadsNoCommandKind()
+        Assert.Null(New clsBaseGrafikObjektContainer("Gruppe").Befehlsart)
+    End Sub
+
     ' A text property with the grid's own list (its converter's standard values), dropped down for
     ' the selected entry: the page's backlight target, from the targets the page offers.
     <Fact>
