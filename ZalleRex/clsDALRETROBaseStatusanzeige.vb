@@ -629,7 +629,10 @@ Public Class clsDALRETROBaseTimerList
 		Dim result As GlobalKonstsVars.eValidateResult = GlobalKonstsVars.eValidateResult.ok
 
 		' Exceeding maxTimer is logged as an error against the list's parent.
-		If Count > maxTimer Then aktlog.log(maxTimer, "M_1013", clsLog.eLogEintragsTyp.Fehler, Parent)
+		If Count > maxTimer Then
+			aktlog.log(maxTimer, "M_1013", clsLog.eLogEintragsTyp.Fehler, Parent)
+			result = result Or GlobalKonstsVars.eValidateResult.Fehler
+		End If
 		For Each akt As clsDALRETROTimer In Me
 			akt.Parent = Parent
 			' A timer with no targets gives a warning, and its empty Ziele is not validated.

@@ -281,6 +281,15 @@ Public Class EditorTests
         Assert.Equal("", strings.Single(Function(s) s.TerminalID = 1002).Text)
     End Sub
 
+    ' More timers than the device holds are an error in the check, as its log says.
+    <Fact>
+    Public Sub MoreTimersThanTheDeviceHoldsFailTheCheck()
+        For i = 0 To geraet.Timer.maxTimer
+            geraet.Timer.Add(New clsDALRETROTimer With {.Bezeichnung = "Timer" & i, .Parent = geraet.Timer})
+        Next
+        Assert.True(geraet.Timer.validate(New clsLog).HasFlag(eValidateResult.Fehler))
+    End Sub
+
     ' Closed by its window's close box, the editor hands back the value it was given, as Abbrechen does.
     <Fact>
     Public Sub EditorClosedWithoutOkLeavesTheValueAsItWas()
