@@ -19,9 +19,9 @@ Public Class clsfrmQuickInfo
     End Sub
 
     ''' <summary>
-    ''' Nothing shows a blank page. Otherwise the node's owner document is run through the
-    ''' stylesheet and the HTML is written into the browser. Init must run first, because it creates
-    ''' myXSLtransform.
+    ''' Nothing shows a blank page. Otherwise a copy of the node, in a document of its own, is run
+    ''' through the stylesheet and the HTML is written into the browser; the node stays where it
+    ''' is. Init must run first, because it creates myXSLtransform.
     ''' </summary>
     Public Sub ShowQuickInfoXML(ByVal QuickInfo As XmlNode)
         Dim strOutStream As New StringWriter
@@ -30,8 +30,8 @@ Public Class clsfrmQuickInfo
                 .Navigate("about:blank")
             End With
         Else
-            Dim XMLdoc As XmlDocument = QuickInfo.OwnerDocument
-            XMLdoc.AppendChild(QuickInfo)
+            Dim XMLdoc As New XmlDocument
+            XMLdoc.AppendChild(XMLdoc.ImportNode(QuickInfo, True))
 
             myXSLtransform.Transform(CType(XMLdoc, IXPathNavigable), Nothing, CType(strOutStream, TextWriter))
             With Me.ctlWebBrowser

@@ -161,6 +161,19 @@ Public Class MainWindowTests
         End Using
     End Sub
 
+    ' The panel shows a node that sits in a loaded document, and the node stays in its document.
+    <Fact>
+    Public Sub QuickInfoShowsANodeOfALoadedDocumentAndLeavesItThere()
+        Dim doc As New Xml.XmlDocument
+        doc.LoadXml("<Seite><TEObjekt>Knopf</TEObjekt></Seite>")
+        Dim knoten = doc.DocumentElement.FirstChild
+        Using panel As New clsfrmQuickInfo
+            panel.Init(Path.Combine(Application.StartupPath, "Hardware", "QUAREZO_MITSE_DOC.xsl"))
+            panel.ShowQuickInfoXML(knoten)
+        End Using
+        Assert.Same(doc.DocumentElement, knoten.ParentNode)
+    End Sub
+
     <Fact>
     Public Sub LanguageMenuRelabelsTheMainWindow()
         Sql("ZalleRex", "INSERT INTO TEXTE (ID, orig, Status, de, en) VALUES ('menue.mnuFile', 'Datei', 0, 'Datei', 'File')")
