@@ -281,6 +281,15 @@ Public Class EditorTests
         Assert.Equal("", strings.Single(Function(s) s.TerminalID = 1002).Text)
     End Sub
 
+    ' More timers than the device holds are an error in the check, as its log says.
+    <Fact>
+    Public Sub MoreTimersThanTheDeviceHoldsFailTheCheck()
+        For i = 0 To geraet.Timer.maxTimer
+            geraet.Timer.Add(New clsDALRETROTimer With {.Bezeichnung = "Timer" & i, .Parent = geraet.Timer})
+        Next
+        Assert.True(geraet.Timer.validate(New clsLog).HasFlag(eValidateResult.Fehler))
+    End Sub
+
     ' Closed by its window's close box, the editor hands back the value it was given, as Abbrechen does.
     <Fact>
     Public Sub EditorClosedWithoutOkLeavesTheValueAsItWas()
@@ -649,6 +658,20 @@ Public Class EditorTests
         Speichern()
         Assert.Equal("Gong.wav", Gelesen(Of clsDALRETROBaseMediacontrol)().Mediendatei)
         Assert.True(File.Exists(Path.Combine(geraet.Basispfad, "Dateien", "Gong.wav")))
+    End Sub
+
+    ' A media field that no page draws (no MetaDraw attached) saves, refreshing its look, without error.
+    <Fact>
+    Public Sub MediaFieldNotDrawnOnAPageSaves()
+        Dim feld As New clsDALRETROBaseMediacontrol With {.Medientyp = clsDALRETROBaseMediacontrol.eMediacontroltyp.Audio}
+        Assert.True(feld.Save())
+    End Sub
+
+    ' A graphics container with no device above it has no command kind to start from: it reads
+    ' Befehlsart as Nothing.
+    <Fact>
+    Public Sub ContainerWithoutDeviceReadsNoCommandKind()
+        Assert.Null(New clsBaseGrafikObjektContainer("Gruppe").Befehlsart)
     End Sub
 
     ' A text property with the grid's own list (its converter's standard values), dropped down for
