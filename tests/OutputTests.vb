@@ -159,7 +159,7 @@ Public Class OutputTests
     <Fact>
     Public Sub ProgressCancelAnsweredNoCanBePressedAgain()
         Info.ProgressInit("M_1036", True)
-        Dim abbrechen = Application.OpenForms.OfType(Of clsfrmDetailinfo).Single.cmdCancel
+        Dim abbrechen = Application.OpenForms.OfType(Of clsfrmDetailinfo).Last.cmdCancel ' the window ProgressInit opened
         Dim antwort As New Timer With {.Interval = 50}
         AddHandler antwort.Tick, Sub()
                                      For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
