@@ -177,7 +177,7 @@ Partial Public Class clsQUAREZO
                 If .Item("Bargraphlage") = 0 Then
                     statusbereich.LageBargraph = ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.Vertikal
                 Else
-                    statusbereich.LageBargraph = ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.Vertikal
+                    statusbereich.LageBargraph = ZalleRex.clsLCNBaseStatusbereich.estaLageBargraph.horizontal
                 End If
 
                 statusbereich.Rahmen = .Item("BargraphRahmen")

@@ -123,6 +123,25 @@ Public Class ImportTests
         Assert.Equal(3, TestData.AlleControls(designer).OfType(Of MetaDraw).Single.ObjCount(ObjHandle.Container))
     End Sub
 
+    ' A bar graph display on page "Licht" that lies horizontal in the old project (Bargraphlage 1).
+    <Fact>
+    Public Sub HorizontalBarGraphStaysHorizontal()
+        AltesProjekt("3.1.2")
+        Using con As New SqliteConnection("Data Source=" & Path.Combine(alt, "Demo.mdb"))
+            con.Open()
+            Sql(con, "INSERT INTO Objekte VALUES (4, 2, 'Statusanzeige', 'Balken', 0, 1, 2)")
+            Sql(con, "CREATE TABLE Statusanzeigen (Objekt_ID INTEGER, Format INTEGER, Quelle INTEGER, BargraphMin INTEGER, BargraphMax INTEGER, Bargraphlage INTEGER, BargraphRahmen INTEGER, UpdatebeiSeitenaufbau INTEGER, Pollrate INTEGER)")
+            Sql(con, "INSERT INTO Statusanzeigen VALUES (4, 2, 7, 0, 100, 1, 1, 1, 5)")
+        End Using
+        Using md As New MetaDraw
+            md.AddObject(clsDALRETROBaseShape.eShapeTypen.Rectangle, New Rectangle(20, 20, 200, 20))
+            md.ObjTag = "4/Statusanzeige"
+            md.SavePicture(Path.Combine(alt, "Licht.pge"), PictureSource.Picture, PictureType.MetaDraw)
+        End Using
+        Dim anzeige = Importieren().LoadSeitefromFile("Licht", New MetaDraw).TEObjekte.OfType(Of clsDALRETROStatusanzeige).Single
+        Assert.Equal(clsLCNBaseStatusbereich.estaLageBargraph.horizontal, anzeige.Bereiche(0).LageBargraph)
+    End Sub
+
     <Fact>
     Public Sub DatabaseOlderThan312IsRefused()
         AltesProjekt("3.1.1")
