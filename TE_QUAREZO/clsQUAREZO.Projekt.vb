@@ -204,8 +204,8 @@ Partial Public Class clsQUAREZO
         Catch exImport As Exception
             ZalleRex.GlobalKonstsVars.Info.ShowFehler(exImport, "Fehler bei Import")
         Finally
-            conn.Close()
-            adapter.Dispose()
+            If conn IsNot Nothing Then conn.Close()
+            If adapter IsNot Nothing Then adapter.Dispose()
             tabelle = Nothing
         End Try
         ' Runs after success, rejection or error alike, so the project is saved and the log is
