@@ -25,7 +25,6 @@ Public Class clsDeviceIRTrans
         myIR.Parent = Me
         Terminalstring = myIR.Kommandos.CollectBefehleGALDEVIK()
         Terminalmakro = New clsTerminalElement("IRBefehl_" & RecCounter.ToString, Terminalstring)
-        Geraet.Terminalmakros.add(Terminalmakro)
         .WriteLine(Geraet.Terminalmakros.add(Terminalmakro).ToString)
       Next
       .Flush()

@@ -93,6 +93,21 @@ Public Class OutputTests
         Assert.Equal(File.ReadAllBytes(Path.Combine(KonfigLokal.HardwarePfad, "storage.dat")), File.ReadAllBytes(Datei(ausgabe, "backup/storage.dat")))
     End Sub
 
+    ' An IRTrans with one received code: IRtrans.ini names the macro made for it, which the device's
+    ' macro list holds once.
+    <Fact>
+    Public Sub IRCodeGetsOneMacro()
+        Dim geraet = NeuesGeraet("Flur")
+        GetType(clsQUAREZO).GetField("myTerminalMakros", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(geraet,
+            New clsTerminalElementList(eTerminalElementListType.MMACROS) With {.nextTerminalID = 2000})
+        Dim ir As New clsDeviceIRTrans
+        ir.IRBefehle.Add(New clsIRBefehl With {.IRKommando = New clsIRTransKommando With {.IRCode = "12"}})
+        Directory.CreateDirectory(geraet.Projektausgabepfad.Replace("\", "/"))
+        ir.SaveIRBefehle(geraet.Projektausgabepfad, geraet)
+        Assert.Equal({"R:12,2000"}, File.ReadAllLines(Datei(geraet.Projektausgabepfad, "IRtrans.ini")))
+        Assert.Equal("IRBefehl_1", Assert.Single(geraet.Terminalmakros.Cast(Of clsTerminalElement)).Text)
+    End Sub
+
     <Fact>
     Public Sub UnlicensedBuildStopsBeyondThreePageEntries()
         Dim geraet = NeuesGeraet("Flur")
