@@ -142,7 +142,8 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
                         ' If the ID is no longer in the user macro list, a macro with the same
                         ' data is searched for, and its ID replaces the stored one.
                         If makro Is Nothing Then
-                            makroID = dalretro.UserMakros.Find(myMakrotext, clsTerminalElementList.eFindMode.Data).TerminalID
+                            makro = dalretro.UserMakros.Find(myMakrotext, clsTerminalElementList.eFindMode.Data)
+                            If makro IsNot Nothing Then makroID = makro.TerminalID
                             ' Name and found ID are the parameters of message M_1131.
                             InfoArray = System.Array.CreateInstance(GetType(String), 2)
                             InfoArray(0) = myMakroName
@@ -163,7 +164,7 @@ RefreshProperties(ComponentModel.RefreshProperties.All)> _
                                     aktlog.log(InfoArray, "M_1131", clsLog.eLogEintragsTyp.Warnung, Me)
                                 End If
                             End If
-                            myMakroTerminalID = makroID
+                            myMakroTerminalID = makro.TerminalID
                         End If
                         makro.used = 1
                     Catch ex As Exception

@@ -207,6 +207,26 @@ Public Class EditorTests
         Assert.Equal({"Licht=L1aus"}, Makros())
     End Sub
 
+    ' A command calling a user macro by its number, checked as the output checks it once that macro is
+    ' deleted: it calls the macro added again under its name and text, or one holding the same text.
+    <Fact>
+    Public Sub MacroCommandFollowsItsDeletedMacro()
+        Info = New clsInfo With {.ShowInfoMessages = False}
+        geraet.UserMakros.Add(New clsTerminalElement("Licht", "L1an"))
+        Dim befehl As New clsGALDEVIKMakro With {.Parent = geraet, .Executemode = clsGALDEVIKMakro.eExecutemode.indirect, .Makronummer = 5000}
+        Assert.Equal("L1an", befehl.Makrotext)
+        geraet.UserMakros.Remove("Licht")
+        Assert.Equal(eValidateResult.Warnung, befehl.validate(New clsLog))
+        Assert.Equal(ChrW(27) & "SCM5001;", befehl.CreateBefehl())
+        Assert.Equal("Licht=L1an", geraet.UserMakros.Cast(Of clsTerminalElement).Select(Function(m) m.Text & "=" & m.Data).Single)
+        geraet.UserMakros.Add(New clsTerminalElement("Auch", "L1an"))
+        geraet.UserMakros.Remove("Licht")
+        geraet.UserMakros.ClearUseCounter()
+        Assert.Equal(eValidateResult.Warnung, befehl.validate(New clsLog))
+        Assert.Equal(ChrW(27) & "SCM5002;", befehl.CreateBefehl())
+        Assert.Equal(1, geraet.UserMakros.Find("Auch", clsTerminalElementList.eFindMode.Text).used)
+    End Sub
+
     ' Answers the next message box with its first button (Yes).
     Private Shared Sub Ja()
         Dim antwort As New Timer With {.Interval = 50}
