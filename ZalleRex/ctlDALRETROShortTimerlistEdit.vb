@@ -120,7 +120,7 @@ Public Class ctlDALRETROShortTimerlistEdit
         Dim newTimer As clsDALRETROShortTimer
 
         ' Only ordinary users are stopped; other user levels may go past maxTimer.
-        If myselectedObject.Count > myselectedObject.maxTimer Then
+        If myselectedObject.Count >= myselectedObject.maxTimer Then
             If aktUserlevel = eUserLevel.user Then
                 Info.ShowInfo(myselectedObject.maxTimer, "M_1013", clsInfo.eMsgBoxFontsizes.standard, False, clsInfo.eInfoTyp.Hinweis)
                 Exit Sub
@@ -183,7 +183,7 @@ Public Class ctlDALRETROShortTimerlistEdit
 
         Dim newTimer As clsDALRETROShortTimer
 
-        If myselectedObject.Count > myselectedObject.maxTimer Then
+        If myselectedObject.Count >= myselectedObject.maxTimer Then
             If aktUserlevel = eUserLevel.user Then
                 Info.ShowInfo(myselectedObject.maxTimer, "M_1013", clsInfo.eMsgBoxFontsizes.standard, False, clsInfo.eInfoTyp.Hinweis)
                 Exit Sub

@@ -315,6 +315,31 @@ Public Class EditorTests
         Assert.Equal({"Timer2", "Timer3"}, GeraetGelesen().Timer.Cast(Of clsDALRETROTimer).Select(Function(t) t.Bezeichnung))
     End Sub
 
+    ' The short timer list control shown in a window of its own, on a list of the device.
+    Private Function Kurzzeittimer(liste As clsDALRETROBaseShortTimerList) As ctlDALRETROShortTimerlistEdit
+        Dim ctl As New ctlDALRETROShortTimerlistEdit With {.Dock = DockStyle.Fill}
+        Dim f As New Form
+        f.Controls.Add(ctl)
+        f.Show()
+        ctl.SelectedObject = liste
+        Return ctl
+    End Function
+
+    ' A user adds and copies short timers up to the list's maximum and no further.
+    <Fact>
+    Public Sub ShortTimersStopAtTheirMaximum()
+        Info = New clsInfo With {.ShowInfoMessages = False}
+        Dim liste As New clsDALRETROBaseShortTimerList(geraet)
+        Dim ctl = Kurzzeittimer(liste)
+        For i = 1 To liste.maxTimer
+            Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Next
+        Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Teil(Of Button)(ctl, "cmdCopyTimer").PerformClick()
+        Assert.Equal(liste.maxTimer, liste.Count)
+        ctl.FindForm.Dispose()
+    End Sub
+
     ' An object added to the start page, as the page designer adds one from a template (with a size).
     Private Function Neu(Of T As clsGrafikObjekt)(objekt As T) As T
         objekt.Begrenzung.Bounds = New Rectangle(0, 0, 80, 40)
