@@ -111,6 +111,14 @@ Public Class ctlDALRETROShortTimerlistEdit
         End If
     End Sub
 
+    Private Function NextTimerName() As String
+        Dim n As Integer = myselectedObject.Count + 1
+        While Not myselectedObject.Find("Kurzzeit-Timer" & n.ToString) Is Nothing
+            n += 1
+        End While
+        Return "Kurzzeit-Timer" & n.ToString
+    End Function
+
     Private Sub ctlTimerliste_SelectedIndexChanged() Handles CtlTimerliste.SelectedIndexChanged
         Call ShowTimerProperties()
     End Sub
@@ -130,8 +138,9 @@ Public Class ctlDALRETROShortTimerlistEdit
         cmdAddTimer.Enabled = False
 
         newTimer = New clsDALRETROShortTimer
-        ' The name counts from the list size, e.g. with 2 timers the new one is "Kurzzeit-Timer3".
-        newTimer.Bezeichnung = "Kurzzeit-Timer" & (myselectedObject.Count + 1).ToString
+        ' The name counts from the list size, e.g. with 2 timers the new one is "Kurzzeit-Timer3"
+        ' unless that name is taken.
+        newTimer.Bezeichnung = NextTimerName()
         newTimer.Parent = myselectedObject
 
         myselectedObject.Add(newTimer)
@@ -197,7 +206,7 @@ Public Class ctlDALRETROShortTimerlistEdit
         If aktTimer Is Nothing = False Then
 
             newTimer = aktTimer.Clone
-            newTimer.Bezeichnung = "Kurzzeit-Timer" & (myselectedObject.Count + 1).ToString
+            newTimer.Bezeichnung = NextTimerName()
             newTimer.Parent = myselectedObject
             myselectedObject.Add(newTimer)
 

@@ -340,6 +340,22 @@ Public Class EditorTests
         ctl.FindForm.Dispose()
     End Sub
 
+    ' Short timers are found by name: one added after a removal gets a name that no other timer has.
+    <Fact>
+    Public Sub ShortTimerAddedAfterARemovalGetsANameOfItsOwn()
+        Info = New clsInfo
+        Dim liste As New clsDALRETROBaseShortTimerList(geraet)
+        Dim ctl = Kurzzeittimer(liste)
+        Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Alle(ctl).OfType(Of ctlStringselector).Single.SelectedIndex = 0
+        Ja()
+        Teil(Of Button)(ctl, "cmdRemoveTimer").PerformClick()
+        Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Assert.Equal({"Kurzzeit-Timer2", "Kurzzeit-Timer3"}, liste.Cast(Of clsDALRETROShortTimer).Select(Function(t) t.Bezeichnung))
+        ctl.FindForm.Dispose()
+    End Sub
+
     ' An object added to the start page, as the page designer adds one from a template (with a size).
     Private Function Neu(Of T As clsGrafikObjekt)(objekt As T) As T
         objekt.Begrenzung.Bounds = New Rectangle(0, 0, 80, 40)
