@@ -94,7 +94,7 @@ Public Class ctlDALRETROShortTimerlistEdit
         End If
     End Sub
     Private Sub ShowTimerProperties()
-        If CtlTimerliste.SelectedItemText <> "" Then aktTimer = myselectedObject.Find(CtlTimerliste.SelectedItemText)
+        If CtlTimerliste.SelectedItemText <> "" Then aktTimer = myselectedObject.Find(CtlTimerliste.SelectedItemText) Else aktTimer = Nothing
 
         If aktTimer Is Nothing = False Then
             ctlTimerProperties.SelectedObject = aktTimer

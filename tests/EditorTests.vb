@@ -356,6 +356,20 @@ Public Class EditorTests
         ctl.FindForm.Dispose()
     End Sub
 
+    ' With its last timer removed the list shows none, and copy has nothing to copy.
+    <Fact>
+    Public Sub LastShortTimerRemovedIsNotCopiedBack()
+        Info = New clsInfo
+        Dim liste As New clsDALRETROBaseShortTimerList(geraet)
+        Dim ctl = Kurzzeittimer(liste)
+        Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Ja()
+        Teil(Of Button)(ctl, "cmdRemoveTimer").PerformClick()
+        Teil(Of Button)(ctl, "cmdCopyTimer").PerformClick()
+        Assert.Empty(liste)
+        ctl.FindForm.Dispose()
+    End Sub
+
     ' An object added to the start page, as the page designer adds one from a template (with a size).
     Private Function Neu(Of T As clsGrafikObjekt)(objekt As T) As T
         objekt.Begrenzung.Bounds = New Rectangle(0, 0, 80, 40)
