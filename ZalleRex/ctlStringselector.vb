@@ -108,17 +108,19 @@ Public Class ctlStringselector
             ' Checked rows follow the order of Editvalue. Values are matched by their ToString
             ' text, so a value with no matching option is dropped. A value listed twice also
             ' appears twice.
-            For Each myValue As Object In myEditvalue
-                For Each myOption As Object In myAuswahlliste
-                    If myOption.ToString = myValue.ToString Then
-                        myListItem = New ListViewItem(myValue.ToString)
-                        myListItem.Checked = True
-                        myListItem.Tag = myValue
-                        .Items.Add(myListItem)
-                        Exit For
-                    End If
+            If Not myAuswahlliste Is Nothing Then
+                For Each myValue As Object In myEditvalue
+                    For Each myOption As Object In myAuswahlliste
+                        If myOption.ToString = myValue.ToString Then
+                            myListItem = New ListViewItem(myValue.ToString)
+                            myListItem.Checked = True
+                            myListItem.Tag = myValue
+                            .Items.Add(myListItem)
+                            Exit For
+                        End If
+                    Next
                 Next
-            Next
+            End If
             'Nun alle restlichen Einträge der Auswahlliste anzeigen
             Dim mybfound As Boolean = False
             If Not myAuswahlliste Is Nothing Then

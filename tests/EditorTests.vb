@@ -370,6 +370,15 @@ Public Class EditorTests
         ctl.FindForm.Dispose()
     End Sub
 
+    ' A selector given a value but no list to choose from shows nothing to choose.
+    <Fact>
+    Public Sub StringSelectorWithoutAListShowsNoEntries()
+        Using auswahl As New ctlStringselector With {.Auswahlliste = Nothing}
+            auswahl.Editvalue = New ArrayList({"Timer1"})
+            Assert.Empty(auswahl.Editvalue)
+        End Using
+    End Sub
+
     ' An object added to the start page, as the page designer adds one from a template (with a size).
     Private Function Neu(Of T As clsGrafikObjekt)(objekt As T) As T
         objekt.Begrenzung.Bounds = New Rectangle(0, 0, 80, 40)
