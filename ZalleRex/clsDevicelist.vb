@@ -312,7 +312,7 @@ Public Class clsDevicelist
                 Case Else
                     Do While aktIndex < myListe.ToArray.Length
                         'sonstige in normale Liste übernehmen.
-                        If myFilter = CType(myListe(aktIndex), clsDevice).Devicetyp Then
+                        If Not myListe(aktIndex) Is Nothing AndAlso myFilter = CType(myListe(aktIndex), clsDevice).Devicetyp Then
                             Exit Do
                         Else
                             aktIndex += 1

@@ -59,6 +59,17 @@ Public Class PeripheralTests
         Assert.Equal({True, True, False}, belegt)
     End Sub
 
+    ' A device list filtered by one type passes over an empty entry, as its count does.
+    <Fact>
+    Public Sub FilteredDeviceListPassesOverAnEmptyEntry()
+        Dim liste As New clsDevicelist
+        liste.Add(Nothing)
+        liste.Add(New clsDeviceLCNKonverter)
+        liste.Filter = clsDevicelist.eDevicetype.LCNKonverter
+        Assert.Equal({"clsDeviceLCNKonverter"}, liste.Cast(Of Object).Select(Function(d) d.GetType.Name))
+        Assert.Equal(1, liste.Count)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Info = Nothing
         data.Dispose()
