@@ -360,9 +360,8 @@ Public Class clsMonitorsteuerungNational
                 End Select
             Case eKommando.User
                 port = (CType(Me.Parent.device, clsDeviceSerial).ComSettings.Port)
-                ' Here the user command goes to ConvertToHex unchanged. CreateBefehlGALDEVIK converts
-                ' it from decimal view first.
-                text = port.ToString & ":" & Divers.ConvertToHex(myUserbefehl, ",")
+                ' The user command is converted from decimal view first, as in CreateBefehlGALDEVIK.
+                text = port.ToString & ":" & Divers.ConvertToHex(Divers.ConvertFromDecimalview(myUserbefehl), ",")
         End Select
 
         Return text

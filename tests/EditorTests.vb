@@ -681,6 +681,16 @@ Public Class EditorTests
         Assert.Equal(ChrW(27) & "!EA12*34A", befehl.BefehlsSequenz)
     End Sub
 
+    ' A monitor's own command written in the decimal view: its short form names the bytes that are sent.
+    <Fact>
+    Public Sub MonitorUserCommandIsShortenedAsItIsSent()
+        geraet.Devices.Add(New clsDeviceMonitorNational)
+        Dim befehl As New clsSteuerbefehlDALRETRO With {.Parent = geraet, .Befehlsart = New clsBefehlsartMonitorNational}
+        befehl.Kommando = New clsMonitorsteuerungNational With {.Kommando = clsMonitorsteuerungNational.eKommando.User, .Steuerbefehl = "<013>"}
+        Assert.Equal(ChrW(27) & "1O*" & vbCr & "*", befehl.BefehlsSequenz)
+        Assert.Equal("1:0D", befehl.Kommando.CreateBefehl)
+    End Sub
+
     <Fact>
     Public Sub ThresholdsAreCheckedInTheFlagEditor()
         Dim schwellwerte = Peripheriebefehl(Of clsLCNSchwellwerte)(New clsDeviceLCNKonverter,
