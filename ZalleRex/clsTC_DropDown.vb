@@ -26,9 +26,11 @@ Public Class clsTC_DropDown
     ' ToString.
     Dim vals As ICollection = SourceAttribute.Collection(context.Instance)
     Dim Eintraege As New ArrayList
-    For Each item As Object In vals
-      Eintraege.Add(item.ToString)
-    Next
+    If Not vals Is Nothing Then
+      For Each item As Object In vals
+        Eintraege.Add(item.ToString)
+      Next
+    End If
     ' Return the collection.
     If SourceAttribute.Sorted Then
       If Not vals Is Nothing Then

@@ -133,6 +133,15 @@ Public Class EditorTests
         Assert.Equal("Licht", GeraetGelesen().Startseite)
     End Sub
 
+    ' The button style of a device whose styles are not listed yet offers "no source" to choose.
+    <Fact>
+    Public Sub ButtonStyleWithoutAStyleListOffersNoSource()
+        Dim ungeoeffnet = CType(Divers.LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
+        Dim kontext = CType(Eintrag(frmEigenschaften.ctlEigenschaften, ungeoeffnet.Buttondarstellung, "ButtonStyle"), ComponentModel.ITypeDescriptorContext)
+        kontext.PropertyDescriptor.Converter.GetStandardValuesExclusive(kontext)
+        Assert.Equal({"no source"}, kontext.PropertyDescriptor.Converter.GetStandardValues(kontext).Cast(Of String))
+    End Sub
+
     ' The macro editor opened from the device's UserMakros; each step acts on its dialog, then OK (a
     ' step's fault cancels the dialog and is thrown once it is closed).
     Private Sub Makroeditor(ParamArray schritte() As Action(Of Form))
