@@ -105,6 +105,8 @@ Public Class clsTerminalElementList : Inherits ArrayList : Implements Interfaces
             ' Only the top folder is loaded initially, but changes in subfolders still raise
             ' events.
             myFilewatcher.IncludeSubdirectories = True
+            ' Changes are handed to the main window's thread, which reads the list.
+            myFilewatcher.SynchronizingObject = frmMain
             myFilewatcher.EnableRaisingEvents = True
         Catch exPlatform As PlatformNotSupportedException
             ' Without a watcher the list stays a snapshot. close, SuspendLayout and
@@ -359,8 +361,8 @@ Public Class clsTerminalElementList : Inherits ArrayList : Implements Interfaces
     End Function
 
     ''' <summary>
-    ''' FileSystemWatcher raises this on a worker thread, so ListeChanged handlers may run off
-    ''' the UI thread.
+    ''' FileSystemWatcher raises this on the main window's thread; before that window exists, on a
+    ''' worker thread.
     ''' </summary>
     Private Sub myFilewatcher_Created(ByVal sender As Object, ByVal e As FileSystemEventArgs) Handles myFilewatcher.Created
         Add(New clsTerminalElement(Path.GetFileNameWithoutExtension(e.Name), e.FullPath))

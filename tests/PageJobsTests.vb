@@ -35,6 +35,24 @@ Public Class PageJobsTests
         data.Dispose()
     End Sub
 
+    ' A page file made in a watched folder joins its page list on the main window's thread, which
+    ' reads that list, and not beside it.
+    <Fact>
+    Public Sub PageFileJoinsThePageListOnTheWindowsThread()
+        Dim ordner = Path.Combine(data.Folder, "Seiten")
+        Directory.CreateDirectory(ordner)
+        Dim seiten As New clsTerminalElementList(ordner, eDALRETROVorlagentyp.bitmaps)
+        File.WriteAllBytes(Path.Combine(ordner, "Licht.pgx"), {})
+        Threading.Thread.Sleep(1000)
+        Assert.Empty(seiten)
+        Dim bis = Now.AddSeconds(5)
+        Do Until seiten.Contains("Licht") OrElse Now > bis
+            Application.DoEvents()
+        Loop
+        Assert.True(seiten.Contains("Licht"))
+        seiten.close()
+    End Sub
+
     Private ReadOnly Property Designer As clsfrmSeite
         Get
             Return CType(geraet.aktUserform, clsfrmSeite)
