@@ -94,7 +94,7 @@ Public Class ctlDALRETROShortTimerlistEdit
         End If
     End Sub
     Private Sub ShowTimerProperties()
-        If CtlTimerliste.SelectedItemText <> "" Then aktTimer = myselectedObject.Find(CtlTimerliste.SelectedItemText)
+        If CtlTimerliste.SelectedItemText <> "" Then aktTimer = myselectedObject.Find(CtlTimerliste.SelectedItemText) Else aktTimer = Nothing
 
         If aktTimer Is Nothing = False Then
             ctlTimerProperties.SelectedObject = aktTimer
@@ -111,6 +111,14 @@ Public Class ctlDALRETROShortTimerlistEdit
         End If
     End Sub
 
+    Private Function NextTimerName() As String
+        Dim n As Integer = myselectedObject.Count + 1
+        While Not myselectedObject.Find("Kurzzeit-Timer" & n.ToString) Is Nothing
+            n += 1
+        End While
+        Return "Kurzzeit-Timer" & n.ToString
+    End Function
+
     Private Sub ctlTimerliste_SelectedIndexChanged() Handles CtlTimerliste.SelectedIndexChanged
         Call ShowTimerProperties()
     End Sub
@@ -120,7 +128,7 @@ Public Class ctlDALRETROShortTimerlistEdit
         Dim newTimer As clsDALRETROShortTimer
 
         ' Only ordinary users are stopped; other user levels may go past maxTimer.
-        If myselectedObject.Count > myselectedObject.maxTimer Then
+        If myselectedObject.Count >= myselectedObject.maxTimer Then
             If aktUserlevel = eUserLevel.user Then
                 Info.ShowInfo(myselectedObject.maxTimer, "M_1013", clsInfo.eMsgBoxFontsizes.standard, False, clsInfo.eInfoTyp.Hinweis)
                 Exit Sub
@@ -130,8 +138,9 @@ Public Class ctlDALRETROShortTimerlistEdit
         cmdAddTimer.Enabled = False
 
         newTimer = New clsDALRETROShortTimer
-        ' The name counts from the list size, e.g. with 2 timers the new one is "Kurzzeit-Timer3".
-        newTimer.Bezeichnung = "Kurzzeit-Timer" & (myselectedObject.Count + 1).ToString
+        ' The name counts from the list size, e.g. with 2 timers the new one is "Kurzzeit-Timer3"
+        ' unless that name is taken.
+        newTimer.Bezeichnung = NextTimerName()
         newTimer.Parent = myselectedObject
 
         myselectedObject.Add(newTimer)
@@ -183,7 +192,7 @@ Public Class ctlDALRETROShortTimerlistEdit
 
         Dim newTimer As clsDALRETROShortTimer
 
-        If myselectedObject.Count > myselectedObject.maxTimer Then
+        If myselectedObject.Count >= myselectedObject.maxTimer Then
             If aktUserlevel = eUserLevel.user Then
                 Info.ShowInfo(myselectedObject.maxTimer, "M_1013", clsInfo.eMsgBoxFontsizes.standard, False, clsInfo.eInfoTyp.Hinweis)
                 Exit Sub
@@ -197,7 +206,7 @@ Public Class ctlDALRETROShortTimerlistEdit
         If aktTimer Is Nothing = False Then
 
             newTimer = aktTimer.Clone
-            newTimer.Bezeichnung = "Kurzzeit-Timer" & (myselectedObject.Count + 1).ToString
+            newTimer.Bezeichnung = NextTimerName()
             newTimer.Parent = myselectedObject
             myselectedObject.Add(newTimer)
 

@@ -133,6 +133,15 @@ Public Class EditorTests
         Assert.Equal("Licht", GeraetGelesen().Startseite)
     End Sub
 
+    ' The button style of a device whose styles are not listed yet offers "no source" to choose.
+    <Fact>
+    Public Sub ButtonStyleWithoutAStyleListOffersNoSource()
+        Dim ungeoeffnet = CType(Divers.LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
+        Dim kontext = CType(Eintrag(frmEigenschaften.ctlEigenschaften, ungeoeffnet.Buttondarstellung, "ButtonStyle"), ComponentModel.ITypeDescriptorContext)
+        kontext.PropertyDescriptor.Converter.GetStandardValuesExclusive(kontext)
+        Assert.Equal({"no source"}, kontext.PropertyDescriptor.Converter.GetStandardValues(kontext).Cast(Of String))
+    End Sub
+
     ' The macro editor opened from the device's UserMakros; each step acts on its dialog, then OK (a
     ' step's fault cancels the dialog and is thrown once it is closed).
     Private Sub Makroeditor(ParamArray schritte() As Action(Of Form))
@@ -342,6 +351,70 @@ Public Class EditorTests
         Bearbeiten(geraet, "Timer")
         Speichern()
         Assert.Equal({"Timer2", "Timer3"}, GeraetGelesen().Timer.Cast(Of clsDALRETROTimer).Select(Function(t) t.Bezeichnung))
+    End Sub
+
+    ' The short timer list control shown in a window of its own, on a list of the device.
+    Private Function Kurzzeittimer(liste As clsDALRETROBaseShortTimerList) As ctlDALRETROShortTimerlistEdit
+        Dim ctl As New ctlDALRETROShortTimerlistEdit With {.Dock = DockStyle.Fill}
+        Dim f As New Form
+        f.Controls.Add(ctl)
+        f.Show()
+        ctl.SelectedObject = liste
+        Return ctl
+    End Function
+
+    ' A user adds and copies short timers up to the list's maximum and no further.
+    <Fact>
+    Public Sub ShortTimersStopAtTheirMaximum()
+        Info = New clsInfo With {.ShowInfoMessages = False}
+        Dim liste As New clsDALRETROBaseShortTimerList(geraet)
+        Dim ctl = Kurzzeittimer(liste)
+        For i = 1 To liste.maxTimer
+            Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Next
+        Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Teil(Of Button)(ctl, "cmdCopyTimer").PerformClick()
+        Assert.Equal(liste.maxTimer, liste.Count)
+        ctl.FindForm.Dispose()
+    End Sub
+
+    ' Short timers are found by name: one added after a removal gets a name that no other timer has.
+    <Fact>
+    Public Sub ShortTimerAddedAfterARemovalGetsANameOfItsOwn()
+        Info = New clsInfo
+        Dim liste As New clsDALRETROBaseShortTimerList(geraet)
+        Dim ctl = Kurzzeittimer(liste)
+        Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Alle(ctl).OfType(Of ctlStringselector).Single.SelectedIndex = 0
+        Ja()
+        Teil(Of Button)(ctl, "cmdRemoveTimer").PerformClick()
+        Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Assert.Equal({"Kurzzeit-Timer2", "Kurzzeit-Timer3"}, liste.Cast(Of clsDALRETROShortTimer).Select(Function(t) t.Bezeichnung))
+        ctl.FindForm.Dispose()
+    End Sub
+
+    ' With its last timer removed the list shows none, and copy has nothing to copy.
+    <Fact>
+    Public Sub LastShortTimerRemovedIsNotCopiedBack()
+        Info = New clsInfo
+        Dim liste As New clsDALRETROBaseShortTimerList(geraet)
+        Dim ctl = Kurzzeittimer(liste)
+        Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
+        Ja()
+        Teil(Of Button)(ctl, "cmdRemoveTimer").PerformClick()
+        Teil(Of Button)(ctl, "cmdCopyTimer").PerformClick()
+        Assert.Empty(liste)
+        ctl.FindForm.Dispose()
+    End Sub
+
+    ' A selector given a value but no list to choose from shows nothing to choose.
+    <Fact>
+    Public Sub StringSelectorWithoutAListShowsNoEntries()
+        Using auswahl As New ctlStringselector With {.Auswahlliste = Nothing}
+            auswahl.Editvalue = New ArrayList({"Timer1"})
+            Assert.Empty(auswahl.Editvalue)
+        End Using
     End Sub
 
     ' An object added to the start page, as the page designer adds one from a template (with a size).
@@ -644,6 +717,16 @@ Public Class EditorTests
         Peripheriebefehl(Of clsLCNInfrarotSenden)(New clsDeviceIRTrans, Sub(grid) Setzen(grid, "IRKommando.IRCode", "12*34"))
         Dim befehl = Gelesen(Of clsDALRETROSteuerbutton)().BefehleKurz.Cast(Of clsSteuerbefehl).Single
         Assert.Equal(ChrW(27) & "!EA12*34A", befehl.BefehlsSequenz)
+    End Sub
+
+    ' A monitor's own command written in the decimal view: its short form names the bytes that are sent.
+    <Fact>
+    Public Sub MonitorUserCommandIsShortenedAsItIsSent()
+        geraet.Devices.Add(New clsDeviceMonitorNational)
+        Dim befehl As New clsSteuerbefehlDALRETRO With {.Parent = geraet, .Befehlsart = New clsBefehlsartMonitorNational}
+        befehl.Kommando = New clsMonitorsteuerungNational With {.Kommando = clsMonitorsteuerungNational.eKommando.User, .Steuerbefehl = "<013>"}
+        Assert.Equal(ChrW(27) & "1O*" & vbCr & "*", befehl.BefehlsSequenz)
+        Assert.Equal("1:0D", befehl.Kommando.CreateBefehl)
     End Sub
 
     <Fact>
