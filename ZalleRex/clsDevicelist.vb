@@ -230,7 +230,11 @@ Public Class clsDevicelist
     ''' objects.
     ''' </summary>
     Public Overrides Function Clone() As Object
-        Return Me.MemberwiseClone
+        ' The copy holds its entries in storage of its own: a MemberwiseClone shares the list's array, so
+        ' an entry removed from the copy (in an editor that is then cancelled) went missing in the original.
+        Dim Kopie As New clsDevicelist With {.Parent = Parent, .Filter = myFilter}
+        Kopie.AddRange(MyBase.ToArray)
+        Return Kopie
     End Function
     ''' <summary>
     ''' Filter is reset to alle so every entry is validated, and it stays at alle afterwards.

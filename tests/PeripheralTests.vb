@@ -81,6 +81,21 @@ Public Class PeripheralTests
         Assert.Equal({1}, liste.Cast(Of Object).OfType(Of clsDeviceSerial).Select(Function(d) d.ComSettings.Port))
     End Sub
 
+    ' The editor cancelled after it dropped a peripheral on a port the device lacks leaves the device's list as
+    ' it was.
+    <Fact>
+    Public Sub DeviceListEditorCancelledLeavesTheListAsItWas()
+        Info = New clsInfo With {.ShowInfoMessages = False}
+        Dim geraet = CType(LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "QUAREZO.mod"), ""), clsQUAREZO)
+        Dim peripherie As New clsDeviceSerial
+        peripherie.ComSettings.Port = 4
+        geraet.Devices.Add(peripherie)
+        TestData.AnswerDialog(Of clsfrmDevicelistEditor)(Sub(frm) frm.cmdAbbruch.PerformClick())
+        Call New clsfrmDevicelistEditor().Edit(geraet.Devices)
+        Assert.Contains(peripherie, geraet.Devices.ToArray)
+        Assert.DoesNotContain(Nothing, geraet.Devices.ToArray)
+    End Sub
+
     ' A device list filtered by one type passes over an empty entry, as its count does.
     <Fact>
     Public Sub FilteredDeviceListPassesOverAnEmptyEntry()
