@@ -199,22 +199,10 @@ Public Class OutputTests
         Dim geraet = NeuesGeraet("Flur")
         Assert.InRange(geraet.Basispfad.Length, 1, 29)
         Dim uebersicht = Me.Uebersicht(geraet)
-        Dim fehler As String = Nothing
-        ' an error box would be closed from this timer's ticks (it stops with the test)
-        Using antwort As New Timer With {.Interval = 100}
-            AddHandler antwort.Tick, Sub()
-                                         For Each f In Application.OpenForms.OfType(Of ExceptionHandling.frmExceptionInfo).ToList
-                                             fehler = String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text))
-                                             f.Close()
-                                         Next
-                                     End Sub
-            antwort.Start()
-            For Each knopf In {uebersicht.cmdCreaetGeraetAusgabe, uebersicht.cmdTransmitGeraet}
-                knopf.PerformClick()
-                Assert.Null(fehler)
-                Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Last.Text)
-            Next
-        End Using
+        For Each knopf In {uebersicht.cmdCreaetGeraetAusgabe, uebersicht.cmdTransmitGeraet}
+            Assert.Null(TestData.Fehlerbox(AddressOf knopf.PerformClick))
+            Assert.Equal("Protokoll", Application.OpenForms.OfType(Of clsfrmLog).Last.Text)
+        Next
     End Sub
 
     ' Gerät erstellen and Gerät übertragen on a device whose folder was removed outside the program show the

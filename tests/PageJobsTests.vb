@@ -191,19 +191,7 @@ Public Class PageJobsTests
         geraet.Load()
         Dim baum = Vorlagenbaum()
         AlleControls(frmVorlagen).OfType(Of ComboBox).Single.SelectedItem = eObjektListTyp.Multimedia
-        Dim fehler As String = Nothing
-        ' an error box would be closed from this timer's ticks (it stops with the test)
-        Using antwort As New Timer With {.Interval = 100}
-            AddHandler antwort.Tick, Sub()
-                                         For Each f In Application.OpenForms.OfType(Of ExceptionHandling.frmExceptionInfo).ToList
-                                             fehler = String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text))
-                                             f.Close()
-                                         Next
-                                     End Sub
-            antwort.Start()
-            Doppelklicken(baum, "Gong")
-        End Using
-        Assert.Null(fehler)
+        Assert.Null(Fehlerbox(Sub() Doppelklicken(baum, "Gong")))
         Assert.Empty(Designer.mySeite.TEObjekte)
     End Sub
 

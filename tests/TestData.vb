@@ -28,6 +28,23 @@ Public Class TestData
         Localizers.Clear()
     End Sub
 
+    ' Runs the action; an error box it shows is closed from a timer's ticks (the timer stops with the action)
+    ' and its text returned, Nothing when none was shown.
+    Public Shared Function Fehlerbox(handlung As Action) As String
+        Dim fehler As String = Nothing
+        Using antwort As New Timer With {.Interval = 100}
+            AddHandler antwort.Tick, Sub()
+                                         For Each f In Application.OpenForms.OfType(Of ExceptionHandling.frmExceptionInfo).ToList
+                                             fehler = String.Join(" ", f.Controls.OfType(Of Label).Select(Function(l) l.Text))
+                                             f.Close()
+                                         Next
+                                     End Sub
+            antwort.Start()
+            handlung()
+        End Using
+        Return fehler
+    End Function
+
     ' Answers the next modal dialog of type T (and, if given, of that Name) from the message loop, as a user would.
     Public Shared Sub AnswerDialog(Of T As Form)(answer As Action(Of T), Optional name As String = Nothing)
         Dim handler As EventHandler = Nothing
