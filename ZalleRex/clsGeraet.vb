@@ -393,7 +393,7 @@ Public Class clsGeraet
       Dim newTEObjekt As clsTEObjekt
       ' An empty name opens the new-object dialog with "<Objektvariante>_<short date>" as the
       ' default. Cancelling returns False before anything is created.
-      newTEObjekt = NewObject.GetNewBaseObject(myObjektvariante, myObjektvariante & "_" & Now.ToShortDateString)
+      newTEObjekt = NewObject.GetNewBaseObject(myObjektvariante, myObjektvariante & "_" & Now.ToShortDateString.Replace("/", "-"))
       If newTEObjekt Is Nothing Then Return False
       Bezeichnung = newTEObjekt.Bezeichnung
       myBeschreibung = newTEObjekt.Beschreibung

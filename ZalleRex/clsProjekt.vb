@@ -35,7 +35,7 @@ Public Class clsProjekt
         If Bezeichnung = "" Then
 
             Dim myDlg As New clsfrmneuesObjekt
-            Dim myBaseObject As clsTEObjekt = myDlg.GetNewBaseObject(myName, myName & "_" & Now.ToShortDateString)
+            Dim myBaseObject As clsTEObjekt = myDlg.GetNewBaseObject(myName, myName & "_" & Now.ToShortDateString.Replace("/", "-"))
             myDlg = Nothing
             ' A cancelled dialog returns False before any folder is created.
             If myBaseObject Is Nothing Then Return False

@@ -33,6 +33,25 @@ Public Class ProjectTests
         Assert.Equal("Villa", CType(Divers.LoadObjectfromFile(pjt, ""), clsProjekt).Bezeichnung)
     End Sub
 
+    ' Under a culture that writes dates with slashes, the proposed name is still one folder that holds the project.
+    <Fact>
+    Public Sub ProposedNameUnderASlashDateCultureIsOneFolder()
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Dim vorschlag As String = Nothing
+            TestData.AnswerDialog(Of clsfrmneuesObjekt)(Sub(dlg)
+                                                           vorschlag = dlg.txtBezeichnung.Text
+                                                           dlg.cmdOK.PerformClick()
+                                                       End Sub)
+            Assert.True(New clsProjekt().CreateNew("", data.Folder))
+            Assert.Contains(vorschlag, Directory.GetDirectories(data.Folder).Select(Function(d) Path.GetFileName(d)))
+            Assert.Single(Directory.GetFiles(Path.Combine(data.Folder, vorschlag), "*.pjt"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = kultur
+        End Try
+    End Sub
+
     <Fact>
     Public Sub CancelledNameDialogMakesNothing()
         TestData.AnswerDialog(Of clsfrmneuesObjekt)(Sub(dlg) dlg.cmdAbbrechen.PerformClick())
