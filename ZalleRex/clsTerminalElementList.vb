@@ -300,9 +300,8 @@ Public Class clsTerminalElementList : Inherits ArrayList : Implements Interfaces
     End Function
 
     Public Sub Save()
-        ' The name is built from Strings rather than EntryType, so every list saves as
-        ' Strings.xml in DateiPfad.
-        Dim dateiname As String = GlobalKonstsVars.eTerminalElementListType.Strings.ToString() & ".xml"
+        ' The name is built from EntryType, so the device strings save as Strings.xml in DateiPfad.
+        Dim dateiname As String = myEntryType.ToString() & ".xml"
         If Directory.Exists(DateiPfad) Then
             Divers.SaveObjecttoFile(Me, DateiPfad & "\" & dateiname, "Projekt", ".xml", "")
         Else

@@ -483,6 +483,17 @@ Public Class EditorTests
         Assert.Contains("Willkommen", GeraetGelesen().Geraetestrings.Cast(Of clsTerminalElement).Select(Function(e) e.Text))
     End Sub
 
+    ' Each list saves under the name of its kind: a macro list saved into the device's folder leaves its strings as they were.
+    <Fact>
+    Public Sub ListOfAnotherKindSavesBesideTheDeviceStrings()
+        geraet.Geraetestrings.Add("Willkommen")
+        geraet.Geraetestrings.Save()
+        Dim makros As New clsTerminalElementList(eTerminalElementListType.MMACROS) With {.DateiPfad = geraet.Basispfad}
+        makros.Add("M1")
+        makros.Save()
+        Assert.Equal({"Willkommen"}, GeraetGelesen().Geraetestrings.Cast(Of clsTerminalElement).Select(Function(e) e.Text))
+    End Sub
+
     <Fact>
     Public Sub NavigationBarTakesItsPagesAndItsButtonItsTarget()
         aktUserlevel = eUserLevel.admin
