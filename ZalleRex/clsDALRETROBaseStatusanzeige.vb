@@ -369,7 +369,7 @@ Public Class clsDALRETROBaseStatusanzeige
 		' Reading AnzeigeQuelle here can replace myAnzeigeQuelle, for example with the page
 		' clone in geerbt mode.
 		Dim DQuelle As clsQuelle = AnzeigeQuelle
-		If aktGeraet IsNot Nothing Then
+		If aktGeraet IsNot Nothing AndAlso DQuelle IsNot Nothing Then
 			' The filter is set on the device's list and stays set after this call.
 			aktGeraet.Devices.Filter = clsDevicelist.eDevicetype.alle
 			For Each aktDevice As clsDevice In aktGeraet.Devices

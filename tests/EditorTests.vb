@@ -617,6 +617,15 @@ Public Class EditorTests
         Assert.Equal(WELRONEX.MetaDraw.ObjectTypes.Picture, zeichnung.ObjType)
     End Sub
 
+    ' An inherited source that neither a container nor the page gives finds no device for the display.
+    <Fact>
+    Public Sub InheritedSourceThatNothingGivesFindsNoDevice()
+        geraet.Devices.Add(New clsDeviceLCNKonverter)
+        Dim anzeige = Neu(CType(LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "Buttons", "Statusanzeige.sta"), "TE_QUAREZO"), clsDALRETROStatusanzeige))
+        anzeige.QuelleAnzeigeQuelle = eDatenQuelle.geerbt
+        Assert.Null(anzeige.Device)
+    End Sub
+
     ' In the Bereiche editor a divider dragged with the left button moves the bounds of the areas beside it;
     ' a right click on another divider afterwards leaves every area as it is.
     <Fact>
