@@ -483,6 +483,17 @@ Public Class EditorTests
         Assert.Contains("Willkommen", GeraetGelesen().Geraetestrings.Cast(Of clsTerminalElement).Select(Function(e) e.Text))
     End Sub
 
+    ' Each list saves under the name of its kind: a macro list saved into the device's folder leaves its strings as they were.
+    <Fact>
+    Public Sub ListOfAnotherKindSavesBesideTheDeviceStrings()
+        geraet.Geraetestrings.Add("Willkommen")
+        geraet.Geraetestrings.Save()
+        Dim makros As New clsTerminalElementList(eTerminalElementListType.MMACROS) With {.DateiPfad = geraet.Basispfad}
+        makros.Add("M1")
+        makros.Save()
+        Assert.Equal({"Willkommen"}, GeraetGelesen().Geraetestrings.Cast(Of clsTerminalElement).Select(Function(e) e.Text))
+    End Sub
+
     <Fact>
     Public Sub NavigationBarTakesItsPagesAndItsButtonItsTarget()
         aktUserlevel = eUserLevel.admin
@@ -604,6 +615,15 @@ Public Class EditorTests
         Assert.Equal({"als Zahl von 0 bis 38", "als Text von 40 bis 100"}, gelesen.Bereiche.Cast(Of Object).Select(Function(b) b.ToString))
         zeichnung.Current = CType(gelesen.MDrawID, WELRONEX.MetaDraw.ObjHandle)
         Assert.Equal(WELRONEX.MetaDraw.ObjectTypes.Picture, zeichnung.ObjType)
+    End Sub
+
+    ' An inherited source that neither a container nor the page gives finds no device for the display.
+    <Fact>
+    Public Sub InheritedSourceThatNothingGivesFindsNoDevice()
+        geraet.Devices.Add(New clsDeviceLCNKonverter)
+        Dim anzeige = Neu(CType(LoadObjectfromFile(Path.Combine(KonfigLokal.VorlagenBasisPfad, "Buttons", "Statusanzeige.sta"), "TE_QUAREZO"), clsDALRETROStatusanzeige))
+        anzeige.QuelleAnzeigeQuelle = eDatenQuelle.geerbt
+        Assert.Null(anzeige.Device)
     End Sub
 
     ' In the Bereiche editor a divider dragged with the left button moves the bounds of the areas beside it;
