@@ -346,8 +346,9 @@ Public Class clsfrmAllgemein
                 Diagnostics.Debug.WriteLine("Tag : " & .SelectedItems(0).Tag)
                 Me.Cursor = Cursors.WaitCursor
                 aktHardwareAssembly = Nothing
-                ' The previously selected device is closed before another one is assigned.
-                If Not tempGeraet Is Nothing Then CType(tempGeraet, clsGeraet).Close(True)
+                ' The previously selected device is closed before another one is assigned, unless it
+                ' is the open device, which stays open in its editor.
+                If Not tempGeraet Is Nothing AndAlso Not tempGeraet Is aktGeraet Then CType(tempGeraet, clsGeraet).Close(True)
                 If Not aktGeraet Is Nothing Then
                     Diagnostics.Debug.WriteLine("Tag 2: " & .SelectedItems(0).Tag)
                     ' Tag holds the .mod path set in FillGeraeteListe. When it matches the open

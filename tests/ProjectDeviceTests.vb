@@ -289,4 +289,33 @@ Public Class ProjectDeviceTests
         End Try
     End Sub
 
+    ' A device opened, then another chosen in the list: the open one stays open for its editor, unsaved
+    ' changes and all, and no question about saving it comes up.
+    <Fact>
+    Public Sub OpenDeviceStaysOpenWhenAnotherIsChosen()
+        Dim haus = Projekt("Haus")
+        Geraet(haus, "Flur")
+        Geraet(haus, "Bad")
+        TestData.Hauptfenster()
+        Waehlen(Uebersicht.ctlProjektliste, "Haus")
+        Waehlen(Uebersicht.ctlGeraeteListe, "Flur")
+        Uebersicht.cmdOpenGeraet.PerformClick()
+        aktGeraet.Status = eStatus.ischanged ' an edit in the designer
+        Uebersicht.Activate()
+        Dim gefragt = False
+        Using antwort As New Timer With {.Interval = 50}
+            AddHandler antwort.Tick, Sub()
+                                         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
+                                             gefragt = True
+                                             f.Controls.OfType(Of Button).Single(Function(k) k.Text = "No").PerformClick()
+                                         Next
+                                     End Sub
+            antwort.Start()
+            Uebersicht.ctlGeraeteListe.SelectedItems(0).Selected = False
+            Waehlen(Uebersicht.ctlGeraeteListe, "Bad")
+        End Using
+        Assert.False(gefragt)
+        Assert.Equal(eStatus.ischanged, aktGeraet.Status)
+    End Sub
+
 End Class
