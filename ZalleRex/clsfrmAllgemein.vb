@@ -683,8 +683,8 @@ Public Class clsfrmAllgemein
     End Sub
 
     Private Sub ctlGeraeteListe_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ctlGeraeteListe.ItemCheck
-        ' Checking an item also selects the focused item and reruns the selection handler.
-        Me.ctlGeraeteListe.FocusedItem.Selected = True
+        ' Checking an item also selects the focused item, if any, and reruns the selection handler.
+        If Not Me.ctlGeraeteListe.FocusedItem Is Nothing Then Me.ctlGeraeteListe.FocusedItem.Selected = True
         ctlGeraeteListe_SelectedIndexChanged(sender, e)
     End Sub
 

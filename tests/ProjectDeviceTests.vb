@@ -318,4 +318,14 @@ Public Class ProjectDeviceTests
         Assert.Equal(eStatus.ischanged, aktGeraet.Status)
     End Sub
 
+    ' "alle" right after the list was filled, when no item has the focus, checks every device.
+    <Fact>
+    Public Sub SelectAllChecksTheDevicesOfAFreshList()
+        Geraet(Projekt("Haus"), "Flur")
+        TestData.Hauptfenster()
+        Waehlen(Uebersicht.ctlProjektliste, "Haus")
+        Klick(Uebersicht.cmdSelectAllGeraete, "Click", EventArgs.Empty)
+        Assert.True(Uebersicht.ctlGeraeteListe.Items(0).Checked)
+    End Sub
+
 End Class
