@@ -237,8 +237,9 @@ Public Class clsfrmAllgemein
             MsgBox("Cannot list folders of " & Projektverzeichnis & ": " & ex.ToString)
         End Try
         di = Nothing
-        ' The list was rebuilt, so the previous device selection is dropped.
+        ' The list was rebuilt, so the previous device selection is dropped; none is left to export.
         tempGeraet = Nothing
+        frmMain.mnuFileExport.Enabled = False
         bFillFlag = False
         Me.Cursor = Cursors.Default
 
@@ -628,7 +629,7 @@ Public Class clsfrmAllgemein
 
     ''' <summary>
     ''' Switches all device buttons and the export menu entry together; called with False around
-    ''' long actions.
+    ''' long actions. The export menu entry is enabled only while a device is selected.
     ''' </summary>
     Private Sub EnableGeraeteControls(ByVal enabled As Boolean)
         Me.cmdCreaetGeraetAusgabe.Enabled = enabled
@@ -639,7 +640,7 @@ Public Class clsfrmAllgemein
         Me.cmdCreaeteDoku.Enabled = enabled
         Me.cmdSupportEmail.Enabled = enabled
         Me.cmdUpdateFirmware.Enabled = enabled
-        frmMain.mnuFileExport.Enabled = enabled
+        frmMain.mnuFileExport.Enabled = enabled AndAlso Not tempGeraet Is Nothing
 
     End Sub
 

@@ -328,4 +328,14 @@ Public Class ProjectDeviceTests
         Assert.True(Uebersicht.ctlGeraeteListe.Items(0).Checked)
     End Sub
 
+    ' A new device refills the list, which then has no device chosen: Datei->Gerät exportieren is not offered.
+    <Fact>
+    Public Sub NoExportAfterTheListIsRefilled()
+        Projekt("Haus")
+        TestData.Hauptfenster()
+        Waehlen(Uebersicht.ctlProjektliste, "Haus")
+        NeuesGeraet("Flur")
+        Assert.False(frmMain.mnuFileExport.Enabled)
+    End Sub
+
 End Class
