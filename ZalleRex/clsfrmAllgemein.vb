@@ -237,8 +237,9 @@ Public Class clsfrmAllgemein
             MsgBox("Cannot list folders of " & Projektverzeichnis & ": " & ex.ToString)
         End Try
         di = Nothing
-        ' The list was rebuilt, so the previous device selection is dropped.
+        ' The list was rebuilt, so the previous device selection is dropped; none is left to export.
         tempGeraet = Nothing
+        frmMain.mnuFileExport.Enabled = False
         bFillFlag = False
         Me.Cursor = Cursors.Default
 
@@ -346,8 +347,9 @@ Public Class clsfrmAllgemein
                 Diagnostics.Debug.WriteLine("Tag : " & .SelectedItems(0).Tag)
                 Me.Cursor = Cursors.WaitCursor
                 aktHardwareAssembly = Nothing
-                ' The previously selected device is closed before another one is assigned.
-                If Not tempGeraet Is Nothing Then CType(tempGeraet, clsGeraet).Close(True)
+                ' The previously selected device is closed before another one is assigned, unless it
+                ' is the open device, which stays open in its editor.
+                If Not tempGeraet Is Nothing AndAlso Not tempGeraet Is aktGeraet Then CType(tempGeraet, clsGeraet).Close(True)
                 If Not aktGeraet Is Nothing Then
                     Diagnostics.Debug.WriteLine("Tag 2: " & .SelectedItems(0).Tag)
                     ' Tag holds the .mod path set in FillGeraeteListe. When it matches the open
@@ -627,7 +629,7 @@ Public Class clsfrmAllgemein
 
     ''' <summary>
     ''' Switches all device buttons and the export menu entry together; called with False around
-    ''' long actions.
+    ''' long actions. The export menu entry is enabled only while a device is selected.
     ''' </summary>
     Private Sub EnableGeraeteControls(ByVal enabled As Boolean)
         Me.cmdCreaetGeraetAusgabe.Enabled = enabled
@@ -638,7 +640,7 @@ Public Class clsfrmAllgemein
         Me.cmdCreaeteDoku.Enabled = enabled
         Me.cmdSupportEmail.Enabled = enabled
         Me.cmdUpdateFirmware.Enabled = enabled
-        frmMain.mnuFileExport.Enabled = enabled
+        frmMain.mnuFileExport.Enabled = enabled AndAlso Not tempGeraet Is Nothing
 
     End Sub
 
@@ -682,8 +684,8 @@ Public Class clsfrmAllgemein
     End Sub
 
     Private Sub ctlGeraeteListe_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ctlGeraeteListe.ItemCheck
-        ' Checking an item also selects the focused item and reruns the selection handler.
-        Me.ctlGeraeteListe.FocusedItem.Selected = True
+        ' Checking an item also selects the focused item, if any, and reruns the selection handler.
+        If Not Me.ctlGeraeteListe.FocusedItem Is Nothing Then Me.ctlGeraeteListe.FocusedItem.Selected = True
         ctlGeraeteListe_SelectedIndexChanged(sender, e)
     End Sub
 
