@@ -701,7 +701,7 @@ Public Class clsfrmSerKommando
         cmdOK.Enabled = True
     End Sub
     Private Sub cmdSaveKommando_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveKommando.Click
-        SaveData()
+        If aktKommando IsNot Nothing Then SaveData()
         Me.AcceptButton = cmdAddKommando
     End Sub
 
@@ -737,7 +737,7 @@ Public Class clsfrmSerKommando
     ''' </summary>
     Private Sub CheckDataSaved()
 
-        If DataChanged Then 'changes saven? 
+        If DataChanged AndAlso aktKommando IsNot Nothing Then 'changes saven? 
             If Info.ask(aktKommando.Bezeichnung, "M_1126", MsgBoxStyle.YesNo) = vbYes Then
                 SaveData()
             End If

@@ -92,6 +92,16 @@ Public Class SerialToolsTests
         dlg.cmdAddKommando.PerformClick()
     End Sub
 
+    ' Writes Kramer's type of the serial library holding the one command, and returns its file.
+    Private Function Typdatei(typ As String, kommando As String, code As String) As String
+        Dim liste As New clsTEBaseObjektliste
+        liste.Add(New clsDALRETROSerKommando With {.Bezeichnung = kommando, .Kommandosequenz = code})
+        Dim datei = Path.Combine(data.Folder, "SerCommand", "Kramer", typ & ".xml")
+        Directory.CreateDirectory(Path.GetDirectoryName(datei))
+        SaveObjecttoFile(liste, datei)
+        Return datei
+    End Function
+
     ' Opens the device's verb as the user does: the device list editor on a list holding the device on Com1,
     ' its slot clicked, the verb's link below the grid clicked (Mono's grid shows no verbs).
     Private Shared Sub Verb(device As clsDeviceSerial, verbText As String)
@@ -167,6 +177,26 @@ Public Class SerialToolsTests
         Dim liste = CType(LoadObjectfromFile(GetType(clsTEBaseObjektliste), Path.Combine(data.Folder, "SerCommand", "Kramer", "VS88.xml")), clsTEBaseObjektliste)
         Assert.Equal("<ESC>R", Assert.IsType(Of clsDALRETROSerKommando)(liste.Cast(Of Object).Single()).Kommandosequenz)
         Assert.True(StandInSah("command 'R'"))
+    End Sub
+
+    ' A code typed in before any command is chosen has no command to go to: "speichern", then picking
+    ' maker and type, asks nothing and shows the type's first command.
+    <Fact>
+    Public Sub CodeTypedBeforeAnyCommandIsChosenAsksNothing()
+        Info = New clsInfo
+        Typdatei("VS88", "Reset", "<ESC>R")
+        Dim gezeigt = ""
+        TestData.AnswerDialog(Of clsfrmSerKommando)(
+            Sub(dlg)
+                dlg.txtBefehlscode.Text = "<ESC>X"
+                dlg.cmdSaveKommando.PerformClick()
+                dlg.cboHersteller.SelectedIndex = 0
+                dlg.cboTyp.SelectedIndex = 0
+                gezeigt = dlg.txtBefehlscode.Text
+                dlg.cmdCancel.PerformClick()
+            End Sub)
+        Call New clsDeviceSerial().ShowSerKommandoEditor(Nothing, Nothing)
+        Assert.Equal("<ESC>R", gezeigt)
     End Sub
 
     ' The expert window as the device opens it, the stand-in on the options' COM
