@@ -450,6 +450,7 @@ Public Class clsfrmSerKommando
         Else
             aktKommandoliste = CType(LoadObjectfromFile(GetType(clsTEBaseObjektliste), fileName), clsTEBaseObjektliste)
         End If
+        Filepfad = fileName
 
         Cursor = Cursors.Default
 
@@ -542,6 +543,7 @@ Public Class clsfrmSerKommando
             typName = IO.Path.Combine(pfad, txtBez & Fileendung)
             If Not IO.File.Exists(typName) Then
                 'anlegen
+                CheckDataSaved()
                 aktKommandoliste = New clsTEBaseObjektliste
                 SaveObjecttoFile(aktKommandoliste, typName, "Projekt", ".xml", "")
             End If
@@ -658,6 +660,7 @@ Public Class clsfrmSerKommando
     ''' Reloads the list from disk, replacing the one held in aktKommandoliste.
     ''' </summary>
     Private Sub cboTyp_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboTyp.SelectedIndexChanged
+        CheckDataSaved()
         LoadKommandoliste(cboHersteller.Text, cboTyp.Text)
         FillKommandocombo()
         cmdDeleteTyp.Enabled = True
@@ -714,19 +717,15 @@ Public Class clsfrmSerKommando
 
     ''' <summary>
     ''' aktKommando must not be Nothing. It is the same object held in aktKommandoliste, so saving
-    ''' the list writes the new code.
+    ''' the list to the file it was loaded from writes the new code.
     ''' </summary>
     Private Sub SaveData()
-        Dim fileName, datName As String
 
         With CType(aktKommando, clsDALRETROSerKommando)
             .Kommandosequenz = txtBefehlscode.Text
         End With
 
-        datName = IO.Path.Combine(KonfigLokal.DatenBasisPfad, ListenSubDir) & "\" & cboHersteller.Text
-        fileName = IO.Path.Combine(datName, cboTyp.Text & Fileendung)
-
-        SaveObjecttoFile(aktKommandoliste, fileName, "Projekt", ".xml", "")
+        SaveObjecttoFile(aktKommandoliste, Filepfad, "Projekt", ".xml", "")
 
         DataChanged = False
 

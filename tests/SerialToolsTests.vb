@@ -92,6 +92,19 @@ Public Class SerialToolsTests
         dlg.cmdAddKommando.PerformClick()
     End Sub
 
+    ' Answers the next message box with its first button (Yes), as a user clicks it.
+    Private Shared Sub Ja()
+        Dim handler As EventHandler = Nothing
+        handler = Sub(s, e)
+                      Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
+                      If box IsNot Nothing Then
+                          RemoveHandler Application.Idle, handler
+                          box.Controls.OfType(Of Button).First.PerformClick()
+                      End If
+                  End Sub
+        AddHandler Application.Idle, handler
+    End Sub
+
     ' Writes Kramer's type of the serial library holding the one command, and returns its file.
     Private Function Typdatei(typ As String, kommando As String, code As String) As String
         Dim liste As New clsTEBaseObjektliste
@@ -100,6 +113,11 @@ Public Class SerialToolsTests
         Directory.CreateDirectory(Path.GetDirectoryName(datei))
         SaveObjecttoFile(liste, datei)
         Return datei
+    End Function
+
+    ' The code of the one command in a type file.
+    Private Shared Function Code(datei As String) As String
+        Return CType(LoadObjectfromFile(GetType(clsTEBaseObjektliste), datei), clsTEBaseObjektliste).Cast(Of clsDALRETROSerKommando).Single().Kommandosequenz
     End Function
 
     ' Opens the device's verb as the user does: the device list editor on a list holding the device on Com1,
@@ -197,6 +215,27 @@ Public Class SerialToolsTests
             End Sub)
         Call New clsDeviceSerial().ShowSerKommandoEditor(Nothing, Nothing)
         Assert.Equal("<ESC>R", gezeigt)
+    End Sub
+
+    ' A code edited, then another type picked and the question to save answered yes: the code is
+    ' saved with its command in its own type, and the other type stays as it was.
+    <Fact>
+    Public Sub CodeEditedThenAnotherTypePickedIsSavedInItsOwnType()
+        Info = New clsInfo
+        Dim vs88 = Typdatei("VS88", "Reset", "<ESC>R")
+        Dim vs44 = Typdatei("VS44", "Mute", "<ESC>M")
+        TestData.AnswerDialog(Of clsfrmSerKommando)(
+            Sub(dlg)
+                dlg.cboHersteller.SelectedIndex = 0
+                dlg.cboTyp.SelectedItem = "VS88"
+                dlg.txtBefehlscode.Text = "<ESC>X"
+                Ja()
+                dlg.cboTyp.SelectedItem = "VS44"
+                dlg.cmdCancel.PerformClick()
+            End Sub)
+        Call New clsDeviceSerial().ShowSerKommandoEditor(Nothing, Nothing)
+        Assert.Equal("<ESC>X", Code(vs88))
+        Assert.Equal("<ESC>M", Code(vs44))
     End Sub
 
     ' The expert window as the device opens it, the stand-in on the options' COM
