@@ -300,10 +300,10 @@ Public Class clsfrmSerKommando
 
         Tmp = InputBox("ComPort ? (1...16)", "ComPort", KonfigLokal.lastUsedCom)
 
-        If Tmp = "" Then Exit Sub
-        ' Port name is "Com" plus the entered number, e.g. 3 gives "Com3". An empty entry or a
-        ' cancelled InputBox leaves the port unchanged.
-        mySerial.Port = "Com" & Tmp
+        If Not IsNumeric(Tmp) Then Exit Sub
+        ' Port name is "Com" plus the entered number, e.g. 3 gives "Com3". An entry that is no
+        ' number, an empty one or a cancelled InputBox leaves the port unchanged.
+        mySerial.Port = "Com" & CInt(Tmp)
         KonfigLokal.lastUsedCom = CInt(Tmp)
 
 

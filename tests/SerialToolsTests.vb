@@ -238,6 +238,24 @@ Public Class SerialToolsTests
         Assert.Equal("<ESC>M", Code(vs44))
     End Sub
 
+    ' A port entered as a word under "Schnittstelle..." leaves the port as it was: a test send still
+    ' reaches the terminal on Com1.
+    <Fact>
+    Public Sub PortEnteredAsAWordLeavesThePort()
+        StartStandIn("terminal", "Com1")
+        TestData.AnswerDialog(Of clsfrmSerKommando)(
+            Sub(dlg)
+                Eingabe("drei")
+                dlg.cmdPCComSettings.PerformClick()
+                dlg.txtBefehlscode.Text = "<ESC>R"
+                dlg.cmdTestIRBefehl.PerformClick()
+                dlg.cmdCancel.PerformClick()
+            End Sub)
+        Call New clsDeviceSerial().ShowSerKommandoEditor(Nothing, Nothing)
+        Assert.Equal(1, KonfigLokal.lastUsedCom)
+        Assert.True(StandInSah("command 'R'"))
+    End Sub
+
     ' The expert window as the device opens it, the stand-in on the options' COM
     ' port. Sources are the terminal, its system device and an LCN coupler; the test tab is chosen
     ' when a test works on it.
