@@ -300,10 +300,10 @@ Public Class clsfrmSerKommando
 
         Tmp = InputBox("ComPort ? (1...16)", "ComPort", KonfigLokal.lastUsedCom)
 
-        If Tmp = "" Then Exit Sub
-        ' Port name is "Com" plus the entered number, e.g. 3 gives "Com3". An empty entry or a
-        ' cancelled InputBox leaves the port unchanged.
-        mySerial.Port = "Com" & Tmp
+        If Not IsNumeric(Tmp) Then Exit Sub
+        ' Port name is "Com" plus the entered number, e.g. 3 gives "Com3". An entry that is no
+        ' number, an empty one or a cancelled InputBox leaves the port unchanged.
+        mySerial.Port = "Com" & CInt(Tmp)
         KonfigLokal.lastUsedCom = CInt(Tmp)
 
 
@@ -450,6 +450,7 @@ Public Class clsfrmSerKommando
         Else
             aktKommandoliste = CType(LoadObjectfromFile(GetType(clsTEBaseObjektliste), fileName), clsTEBaseObjektliste)
         End If
+        Filepfad = fileName
 
         Cursor = Cursors.Default
 
@@ -542,6 +543,7 @@ Public Class clsfrmSerKommando
             typName = IO.Path.Combine(pfad, txtBez & Fileendung)
             If Not IO.File.Exists(typName) Then
                 'anlegen
+                CheckDataSaved()
                 aktKommandoliste = New clsTEBaseObjektliste
                 SaveObjecttoFile(aktKommandoliste, typName, "Projekt", ".xml", "")
             End If
@@ -658,6 +660,7 @@ Public Class clsfrmSerKommando
     ''' Reloads the list from disk, replacing the one held in aktKommandoliste.
     ''' </summary>
     Private Sub cboTyp_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboTyp.SelectedIndexChanged
+        CheckDataSaved()
         LoadKommandoliste(cboHersteller.Text, cboTyp.Text)
         FillKommandocombo()
         cmdDeleteTyp.Enabled = True
@@ -701,7 +704,7 @@ Public Class clsfrmSerKommando
         cmdOK.Enabled = True
     End Sub
     Private Sub cmdSaveKommando_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveKommando.Click
-        SaveData()
+        If aktKommando IsNot Nothing Then SaveData()
         Me.AcceptButton = cmdAddKommando
     End Sub
 
@@ -714,19 +717,15 @@ Public Class clsfrmSerKommando
 
     ''' <summary>
     ''' aktKommando must not be Nothing. It is the same object held in aktKommandoliste, so saving
-    ''' the list writes the new code.
+    ''' the list to the file it was loaded from writes the new code.
     ''' </summary>
     Private Sub SaveData()
-        Dim fileName, datName As String
 
         With CType(aktKommando, clsDALRETROSerKommando)
             .Kommandosequenz = txtBefehlscode.Text
         End With
 
-        datName = IO.Path.Combine(KonfigLokal.DatenBasisPfad, ListenSubDir) & "\" & cboHersteller.Text
-        fileName = IO.Path.Combine(datName, cboTyp.Text & Fileendung)
-
-        SaveObjecttoFile(aktKommandoliste, fileName, "Projekt", ".xml", "")
+        SaveObjecttoFile(aktKommandoliste, Filepfad, "Projekt", ".xml", "")
 
         DataChanged = False
 
@@ -737,7 +736,7 @@ Public Class clsfrmSerKommando
     ''' </summary>
     Private Sub CheckDataSaved()
 
-        If DataChanged Then 'changes saven? 
+        If DataChanged AndAlso aktKommando IsNot Nothing Then 'changes saven? 
             If Info.ask(aktKommando.Bezeichnung, "M_1126", MsgBoxStyle.YesNo) = vbYes Then
                 SaveData()
             End If
