@@ -192,7 +192,7 @@ Public Class EditorTests
         ' "übernehmen" with no macro shown, after "löschen"
         Makroeditor(Sub(f)
                         Teil(Of ComboBox)(f, "cboMakroname").SelectedItem = "Licht"
-                        Ja()
+                        TestData.Ja()
                         Teil(Of Button)(f, "cmdMakroLoeschen").PerformClick()
                         Teil(Of Button)(f, "cmdzwischenspeichern").PerformClick()
                         Teil(Of ComboBox)(f, "cboMakroname").SelectedItem = "Tuer"
@@ -210,7 +210,7 @@ Public Class EditorTests
                         Teil(Of Button)(f, "cmdMakroNeu").PerformClick()
                         Teil(Of TextBox)(f, "txtMakroname").Text = "Licht"
                         Teil(Of TextBox)(f, "txtMakrotext").Text = "L1aus"
-                        Ja()
+                        TestData.Ja()
                         Teil(Of Button)(f, "cmdMakroSpeichern").PerformClick()
                     End Sub)
         Assert.Equal({"Licht=L1aus"}, Makros())
@@ -234,18 +234,6 @@ Public Class EditorTests
         Assert.Equal(eValidateResult.Warnung, befehl.validate(New clsLog))
         Assert.Equal(ChrW(27) & "SCM5002;", befehl.CreateBefehl())
         Assert.Equal(1, geraet.UserMakros.Find("Auch", clsTerminalElementList.eFindMode.Text).used)
-    End Sub
-
-    ' Answers the next message box with its first button (Yes).
-    Private Shared Sub Ja()
-        Dim antwort As New Timer With {.Interval = 50}
-        AddHandler antwort.Tick, Sub()
-                                     For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
-                                         antwort.Dispose()
-                                         f.Controls.OfType(Of Button).First.PerformClick()
-                                     Next
-                                 End Sub
-        antwort.Start()
     End Sub
 
     <Fact>
@@ -343,7 +331,7 @@ Public Class EditorTests
                 Setzen(Teil(Of PropertyGrid)(f, "ctlKommando"), "Zielseite", "Start")
                 Teil(Of Button)(f, "cmdCopyTimer").PerformClick()
                 Alle(f).OfType(Of ctlStringselector).Single.SelectedIndex = 0
-                Ja()
+                TestData.Ja()
                 Teil(Of Button)(f, "cmdRemoveTimer").PerformClick()
                 Teil(Of Button)(f, "cmdCopyTimer").PerformClick()
                 Teil(Of Button)(f, "cmdOK").PerformClick()
@@ -387,7 +375,7 @@ Public Class EditorTests
         Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
         Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
         Alle(ctl).OfType(Of ctlStringselector).Single.SelectedIndex = 0
-        Ja()
+        TestData.Ja()
         Teil(Of Button)(ctl, "cmdRemoveTimer").PerformClick()
         Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
         Assert.Equal({"Kurzzeit-Timer2", "Kurzzeit-Timer3"}, liste.Cast(Of clsDALRETROShortTimer).Select(Function(t) t.Bezeichnung))
@@ -401,7 +389,7 @@ Public Class EditorTests
         Dim liste As New clsDALRETROBaseShortTimerList(geraet)
         Dim ctl = Kurzzeittimer(liste)
         Teil(Of Button)(ctl, "cmdAddTimer").PerformClick()
-        Ja()
+        TestData.Ja()
         Teil(Of Button)(ctl, "cmdRemoveTimer").PerformClick()
         Teil(Of Button)(ctl, "cmdCopyTimer").PerformClick()
         Assert.Empty(liste)
@@ -445,7 +433,7 @@ Public Class EditorTests
                 Dim menue = Teil(Of Control)(f, "ctlStBZiele").ContextMenuStrip.Items
                 menue("mnucopy").PerformClick()
                 menue("mnuPaste").PerformClick()
-                Ja()
+                TestData.Ja()
                 Teil(Of Button)(f, "cmdremove").PerformClick()
                 Teil(Of Button)(f, "cmdOK").PerformClick()
             End Sub)

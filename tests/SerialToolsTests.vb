@@ -92,19 +92,6 @@ Public Class SerialToolsTests
         dlg.cmdAddKommando.PerformClick()
     End Sub
 
-    ' Answers the next message box with its first button (Yes), as a user clicks it.
-    Private Shared Sub Ja()
-        Dim handler As EventHandler = Nothing
-        handler = Sub(s, e)
-                      Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
-                      If box IsNot Nothing Then
-                          RemoveHandler Application.Idle, handler
-                          box.Controls.OfType(Of Button).First.PerformClick()
-                      End If
-                  End Sub
-        AddHandler Application.Idle, handler
-    End Sub
-
     ' Writes Kramer's type of the serial library holding the one command, and returns its file.
     Private Function Typdatei(typ As String, kommando As String, code As String) As String
         Dim liste As New clsTEBaseObjektliste
@@ -229,7 +216,7 @@ Public Class SerialToolsTests
                 dlg.cboHersteller.SelectedIndex = 0
                 dlg.cboTyp.SelectedItem = "VS88"
                 dlg.txtBefehlscode.Text = "<ESC>X"
-                Ja()
+                TestData.Ja()
                 dlg.cboTyp.SelectedItem = "VS44"
                 dlg.cmdCancel.PerformClick()
             End Sub)

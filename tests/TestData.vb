@@ -45,6 +45,18 @@ Public Class TestData
         Return fehler
     End Function
 
+    ' Answers the next message box with its first button (Yes).
+    Public Shared Sub Ja()
+        Dim antwort As New Timer With {.Interval = 50}
+        AddHandler antwort.Tick, Sub()
+                                     For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
+                                         antwort.Dispose()
+                                         f.Controls.OfType(Of Button).First.PerformClick()
+                                     Next
+                                 End Sub
+        antwort.Start()
+    End Sub
+
     ' Answers the next modal dialog of type T (and, if given, of that Name) from the message loop, as a user would.
     Public Shared Sub AnswerDialog(Of T As Form)(answer As Action(Of T), Optional name As String = Nothing)
         Dim handler As EventHandler = Nothing
