@@ -198,14 +198,15 @@ Public Class clsSeite
     End Sub
      Public Overrides Function Clone() As Object
         Dim t As New clsSeite
-        ' MemberwiseClone is shallow, so the object list, background colour and palette are cloned
-        ' separately below. The instance created by New is discarded.
+        ' MemberwiseClone is shallow, so the object list, background colour, background picture and
+        ' palette are cloned separately below. The instance created by New is discarded.
         t = MyBase.MemberwiseClone()
         t.TEObjekte = CType(myTEObjekte.Clone, TE_QUAREZO.clsTEObjektliste)
         ' Points the copied objects at the clone, not at this page.
         t.TEObjekte.Parent = t
         With t
             .XMLHintergrund = CType(myBackcolor.Clone, ZalleRex.clsColorlight)
+            .myHintergrundbild = CType(myHintergrundbild, clsDALRETROBild).Clone
             .myPalette = CType(myPalette.Clone, ZalleRex.clsPalette)
         End With
         ' The copy counts as new regardless of the source's status.

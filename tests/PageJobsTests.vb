@@ -305,6 +305,14 @@ Public Class PageJobsTests
         Assert.Equal("Wohnen", knopf.Zielseite)
     End Sub
 
+    ' A copy of a page given a background picture of its own leaves the page's background as it was.
+    <Fact>
+    Public Sub PageCopyTakesABackgroundPictureOfItsOwn()
+        Dim seite = geraet.LoadSeitefromFile("Start", Nothing)
+        CType(seite.Clone, clsSeite).Hintergrundbild = "Keller.bmp"
+        Assert.Equal("", seite.Hintergrundbild)
+    End Sub
+
     <Fact>
     Public Sub SoundAddedToTheLibraryIsListedPreviewedAndChosen()
         Dim klang = Path.Combine(data.Folder, "Gong.wav")
