@@ -649,6 +649,11 @@ Public Class clsLCNStatusbereich
             .myFormatImage = CType(Me.myFormatImage.Clone, ZalleRex.clsFormatImage)
             .myFormatText = CType(Me.myFormatText.Clone, ZalleRex.clsFormatRasterText)
             .myVisibleProps = CType(Me.myVisibleProps.Clone, System.Collections.ArrayList)
+            ' The text table gets entries of its own, as its editor changes the entries' texts in place.
+            .myTextauswahltabelle = New ZalleRex.clsSimpleTerminalelementList
+            For Each Eintrag As ZalleRex.clsTerminalElement In Me.myTextauswahltabelle
+                .myTextauswahltabelle.Add(Eintrag.Clone)
+            Next
         End With
         ' The copy is marked as new, whatever the status of the original.
         aktStat.Status = ZalleRex.GlobalKonstsVars.eStatus.isnew

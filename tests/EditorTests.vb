@@ -527,6 +527,22 @@ Public Class EditorTests
         Assert.Contains("Beamer=1", GeraetGelesen().Devices.OfType(Of clsDeviceExtron).Single.Eingangsliste.Cast(Of clsTerminalElement).Select(Function(e) e.Text & "=" & e.Data))
     End Sub
 
+    ' A status area's copy whose text table is renamed in the dictionary editor leaves the area's table as it was.
+    <Fact>
+    Public Sub TextTableOfAnAreasCopyIsEditedApartFromTheArea()
+        Dim bereich As New clsLCNStatusbereich
+        bereich.Textauswahltabelle.Add(New clsTerminalElement("Aus", "0"))
+        Dim kopie = CType(bereich.Clone, clsLCNStatusbereich)
+        TestData.AnswerDialog(Of clsfrmDictionaryEditor)(
+            Sub(f)
+                Teil(Of ListView)(f, "ctlListeEintraege").Items(0).Text = "Zu"
+                Teil(Of Button)(f, "cmdOK").PerformClick()
+            End Sub)
+        kopie.Textauswahltabelle = New clsfrmDictionaryEditor(Nothing).SelectEntry(kopie.Textauswahltabelle)
+        Assert.Equal("Zu", CType(kopie.Textauswahltabelle(0), clsTerminalElement).Text)
+        Assert.Equal("Aus", CType(bereich.Textauswahltabelle(0), clsTerminalElement).Text)
+    End Sub
+
     ' A QUAREZO keeps no network device (it names none among the devices it stores), so the address
     ' is read from the device object.
     <Fact>
