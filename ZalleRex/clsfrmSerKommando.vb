@@ -512,6 +512,7 @@ Public Class clsfrmSerKommando
         Dim dirName As String
 
         If Info.ask(cboHersteller.Text, "M_1019", MsgBoxStyle.YesNo) = vbYes Then
+            CheckDataSaved()
             dirName = IO.Path.Combine(KonfigLokal.DatenBasisPfad, ListenSubDir) & "\" & cboHersteller.Text
             ' Removes the whole manufacturer folder, including all of its type files.
             DeleteToRecycleBin(dirName, False)
@@ -558,6 +559,7 @@ Public Class clsfrmSerKommando
         Dim pfad, datName As String
 
         If Info.ask(cboTyp.Text, "M_1019", MsgBoxStyle.YesNo) = vbYes Then
+            CheckDataSaved()
             pfad = IO.Path.Combine(KonfigLokal.DatenBasisPfad, ListenSubDir) & "\" & cboHersteller.Text
             datName = IO.Path.Combine(pfad, cboTyp.Text & Fileendung)
             If IO.File.Exists(datName) Then

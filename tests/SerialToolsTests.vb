@@ -225,6 +225,34 @@ Public Class SerialToolsTests
         Assert.Equal("<ESC>M", Code(vs44))
     End Sub
 
+    ' A code edited, then its maker deleted, with both questions answered yes: the maker's folder goes,
+    ' and no error is shown for the edit's save.
+    <Fact>
+    Public Sub MakerDeletedWithAnEditedCodeGoesWithoutAnError()
+        Info = New clsInfo
+        Dim kramer = Path.GetDirectoryName(Typdatei("VS88", "Reset", "<ESC>R"))
+        Dim fehler As String = Nothing
+        TestData.AnswerDialog(Of clsfrmSerKommando)(
+            Sub(dlg)
+                dlg.cboHersteller.SelectedIndex = 0
+                dlg.cboTyp.SelectedItem = "VS88"
+                dlg.txtBefehlscode.Text = "<ESC>X"
+                Using antwort As New Timer With {.Interval = 50}
+                    AddHandler antwort.Tick, Sub()
+                                                 For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
+                                                     f.Controls.OfType(Of Button).First.PerformClick()
+                                                 Next
+                                             End Sub
+                    antwort.Start()
+                    fehler = TestData.Fehlerbox(Sub() dlg.cmdDeleteHersteller.PerformClick())
+                End Using
+                dlg.cmdCancel.PerformClick()
+            End Sub)
+        Call New clsDeviceSerial().ShowSerKommandoEditor(Nothing, Nothing)
+        Assert.Null(fehler)
+        Assert.False(Directory.Exists(kramer))
+    End Sub
+
     ' A port entered as a word under "Schnittstelle..." leaves the port as it was: a test send still
     ' reaches the terminal on Com1.
     <Fact>
