@@ -141,16 +141,10 @@ Public Class PageDesignerTests
         SeiteSchreiben(datei)
         File.WriteAllText(geraet.Basispfad & "\Seiten\Wohnen.jpg", "")
         Info = New clsInfo
-        Using seiten As New clsfrmSeiten, antwort As New Timer With {.Interval = 100}
-            ' answers the confirmation with its first button (Yes)
-            AddHandler antwort.Tick, Sub()
-                                         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
-                                             f.Controls.OfType(Of Button).First.PerformClick()
-                                         Next
-                                     End Sub
-            antwort.Start()
-            seiten.GetType.GetMethod("CtlSeitenliste_MenuDeleteClick", BindingFlags.Instance Or BindingFlags.NonPublic) _
-                .Invoke(seiten, {Nothing, New ctlObjectTree.eObjektTreeEventArgs(False, datei, "Wohnen")})
+        Using seiten As New clsfrmSeiten
+            ' the confirmation answered Yes
+            TestData.JaZuAllem(Sub() seiten.GetType.GetMethod("CtlSeitenliste_MenuDeleteClick", BindingFlags.Instance Or BindingFlags.NonPublic) _
+                .Invoke(seiten, {Nothing, New ctlObjectTree.eObjektTreeEventArgs(False, datei, "Wohnen")}))
         End Using
         Assert.False(File.Exists(datei))
         Assert.False(File.Exists(geraet.Basispfad & "\Seiten\Wohnen.jpg"))

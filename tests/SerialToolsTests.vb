@@ -237,15 +237,7 @@ Public Class SerialToolsTests
                 dlg.cboHersteller.SelectedIndex = 0
                 dlg.cboTyp.SelectedItem = "VS88"
                 dlg.txtBefehlscode.Text = "<ESC>X"
-                Using antwort As New Timer With {.Interval = 50}
-                    AddHandler antwort.Tick, Sub()
-                                                 For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
-                                                     f.Controls.OfType(Of Button).First.PerformClick()
-                                                 Next
-                                             End Sub
-                    antwort.Start()
-                    fehler = TestData.Fehlerbox(Sub() dlg.cmdDeleteHersteller.PerformClick())
-                End Using
+                TestData.JaZuAllem(Sub() fehler = TestData.Fehlerbox(Sub() dlg.cmdDeleteHersteller.PerformClick()))
                 dlg.cmdCancel.PerformClick()
             End Sub)
         Call New clsDeviceSerial().ShowSerKommandoEditor(Nothing, Nothing)

@@ -57,6 +57,19 @@ Public Class TestData
         antwort.Start()
     End Sub
 
+    ' Answers every message box shown while the action runs with its first button (Yes).
+    Public Shared Sub JaZuAllem(handlung As Action)
+        Using antwort As New Timer With {.Interval = 50}
+            AddHandler antwort.Tick, Sub()
+                                         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
+                                             f.Controls.OfType(Of Button).First.PerformClick()
+                                         Next
+                                     End Sub
+            antwort.Start()
+            handlung()
+        End Using
+    End Sub
+
     ' Answers the next modal dialog of type T (and, if given, of that Name) from the message loop, as a user would.
     Public Shared Sub AnswerDialog(Of T As Form)(answer As Action(Of T), Optional name As String = Nothing)
         Dim handler As EventHandler = Nothing
